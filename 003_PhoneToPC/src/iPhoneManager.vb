@@ -1,0 +1,68 @@
+Public Class iPhoneManager
+    Friend WithEvents trackTableHandler As P2PMediaView
+    Dim thisManager As IDeviceLibrary.IDIDeviceManager
+
+    Public Sub Initialize()
+        Try
+            thisManager = New IDeviceLibrary.IDIDeviceManager(New IDeviceLibrary.ConnectEventHandler(AddressOf iPhoneConnectedHandler), New IDeviceLibrary.ConnectEventHandler(AddressOf iPhoneDisconnectedHandler))
+        Catch ex As Exception
+            MsgBox(My.Resources.LocalizedResources.txtIPhoneManagerErrorInitializing)
+        End Try
+    End Sub
+
+    Private Sub iPhoneConnectedHandler(sender As Object, args As IDeviceLibrary.ConnectEventArgs)
+        Dim thissockett As New IDeviceLibrary.IDIDevice
+        If thissockett.ConnectToPhone(args, False) Then
+            Dim idev As New PodObject
+            idev.isIPhone = True
+
+            ' Probe order matters: a phone holding MediaLibrary.sqlitedb is typed SQLite even if
+            ' Library.itdb also exists. With neither, iTunesDB is assumed without a check.
+            If thissockett.Exists("/iTunes_Control/iTunes/MediaLibrary.sqlitedb", "com.apple.afc") Then
+                idev.MediaDatabaseType = P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite
+            ElseIf thissockett.Exists("/iTunes_Control/iTunes/iTunes Library.itlp/Library.itdb", "com.apple.afc") Then
+                idev.MediaDatabaseType = P2PDATABASETYPE.P2PDATABASETYPE_iTunesLibraryItlp
+            Else
+                idev.MediaDatabaseType = P2PDATABASETYPE.P2PDATABASETYPE_iTunesDB
+            End If
+
+            idev.iphoneObject = thissockett
+            idev.DeviceName = thissockett.deviceName
+            ' A fresh GUID per connect, so a reconnected phone gets a new id.
+            idev.ipodGuid = Guid.NewGuid.ToString
+            connectedDevices.Add(idev)
+            globalConnectedDeviceHander.parseAndLoadNewDevice(idev)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Only the currently selected device is removed; other disconnecting phones stay in
+    ''' connectedDevices.
+    ''' </summary>
+    Private Sub iPhoneDisconnectedHandler(sender As Object, args As IDeviceLibrary.ConnectEventArgs)
+        Dim iPhoneObjectF As PodObject = Nothing
+        For Each thissocket As PodObject In connectedDevices
+            If thissocket.isIPhone Then
+                If thissocket.iphoneObject.eventArgsContainDeviceHandle(args) = True And ConnectedDeviceHandler.SharedInstance.SelectedDevice IsNot Nothing Then
+                    If thissocket.Equals(ConnectedDeviceHandler.SharedInstance.SelectedDevice) Then
+                        iPhoneObjectF = thissocket
+                        Try
+                            ' Errors clearing the view are ignored so removal still proceeds.
+                            P2PMediaView.SharedInstance.clearSongTracks()
+                        Catch ex As Exception
+                        End Try
+                    End If
+                End If
+            End If
+        Next
+
+        ' Removal waits until after the loop, since changing connectedDevices inside its For Each
+        ' would break the enumeration.
+        If iPhoneObjectF IsNot Nothing Then
+            connectedDevices.Remove(iPhoneObjectF)
+            globalConnectedDeviceHander.refreshConnectedDevices()
+            globalConnectedDeviceHander.refreshAllInfoToSelectedDevice()
+        End If
+    End Sub
+
+End Class
