@@ -10,8 +10,10 @@ Public Class LogViewerTests
         Dim window As Form = LogViewer.SharedInstance
         Dim handle As IntPtr = window.Handle
         Dim lines As String() = window.Controls.OfType(Of ListBox)().Single().Items.Cast(Of String)().ToArray()
-        Assert.EndsWith(" 03 EventLogWindowListsEachEventWithItsCaller - disk is full", lines(lines.Length - 2))
-        Assert.EndsWith(" 00 EventLogWindowListsEachEventWithItsCaller - plain note", lines(lines.Length - 1))
+        ' Other tests log at the same time, so the two lines are looked up, not taken from the end.
+        Dim full As Integer = Array.FindIndex(lines, Function(l) l.EndsWith(" 03 EventLogWindowListsEachEventWithItsCaller - disk is full"))
+        Dim note As Integer = Array.FindIndex(lines, Function(l) l.EndsWith(" 00 EventLogWindowListsEachEventWithItsCaller - plain note"))
+        Assert.InRange(full, 0, note - 1)
     End Sub
 
 End Class
