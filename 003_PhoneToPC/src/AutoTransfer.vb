@@ -86,7 +86,7 @@ Public Class AutoTransfer
     Private Function loadPlaylistsToListView(ByRef thisDevice As PodObject) As ListViewItem()
 
         ' With no device the list is left empty and no category rows are added.
-        If thisDevice Is Nothing Then MsgBox(My.Resources.LocalizedResources.txtCouldNotLoadedAutoTransferBecauseNoDevice) : Return New List(Of ListViewItem).ToArray
+        If thisDevice Is Nothing Then MsgBox(My.Resources.LocalizedResources.txtCouldNotLoadedAutoTransferBecauseNoDevice) : Return (New List(Of ListViewItem)).ToArray
 
         Dim playlists() As PodPlaylist = thisDevice.playlists
 

@@ -53,7 +53,7 @@ Public Class DeviceBackups
             If lbl_noBackups Is Nothing Then
                 lbl_noBackups = New Label
                 Me.Controls.Add(lbl_noBackups)
-                lbl_noBackups.Text = My.Resources.txtNoBackupsAvailable
+                lbl_noBackups.Text = My.Resources.LocalizedResources.txtNoBackupsAvailable
                 lbl_noBackups.AutoSize = False
                 lbl_noBackups.BackColor = Color.White
                 lbl_noBackups.TextAlign = ContentAlignment.MiddleCenter
@@ -146,7 +146,7 @@ Public Class DeviceBackups
     ''' failure gives txtUnknownBackup.
     ''' </summary>
     Public Function nameOfBackupDirectory(ByVal dirPath As String) As String
-        Dim finalText As String = My.Resources.txtUnknownBackup
+        Dim finalText As String = My.Resources.LocalizedResources.txtUnknownBackup
         Try
             Dim backupinfo As iPhoneBackup = ibb.getBackupInfo(dirPath)
             Dim lastBackupDate As String
@@ -203,7 +203,7 @@ Public Class DeviceBackups
         ' the apps node has no Tag.
         thisNode.Tag = backupAppList
 
-        Dim systemFilesNode As New TreeNode(My.Resources.txtBackupsNodeNameBackupContents, 10, 10)
+        Dim systemFilesNode As New TreeNode(My.Resources.LocalizedResources.txtBackupsNodeNameBackupContents, 10, 10)
         Dim specialTag As New BackupAppItemAndPath()
         specialTag.appItem = systemApp
         specialTag.dirPath = dirPath
@@ -220,7 +220,7 @@ Public Class DeviceBackups
 
 
         '//App node
-        Dim appsNode As New TreeNode(My.Resources.txtBackupsNodeNameAppContents, 9, 9)
+        Dim appsNode As New TreeNode(My.Resources.LocalizedResources.txtBackupsNodeNameAppContents, 9, 9)
 
         '//iterate over apps, creating node for each
         For Each thisApp As iphonebackupbrowser.iPhoneBackupApp In UserApps
@@ -666,7 +666,7 @@ Public Class DeviceBackups
 
             Else
                 ' One unsupported item cancels the whole drag, including items already gathered.
-                MsgBox(My.Resources.txtBackupsFolderNotAvailableForDragDrop)
+                MsgBox(My.Resources.LocalizedResources.txtBackupsFolderNotAvailableForDragDrop)
                 Exit Sub
             End If
 
@@ -764,9 +764,9 @@ Public Class DeviceBackups
 
                 End If
                 If IO.File.Exists(destinationPath) Then
-                    If MsgBox(My.Resources.txtFileExistsAtPath & ": " & ControlChars.NewLine _
+                    If MsgBox(My.Resources.LocalizedResources.txtFileExistsAtPath & ": " & ControlChars.NewLine _
                         & destinationPath & ControlChars.NewLine & ControlChars.NewLine _
-                        & My.Resources.txtFileExistsAtPathOverwriteFile, MsgBoxStyle.OkCancel, My.Resources.txtFileExistsAtPathOverwriteExisting) = MsgBoxResult.Ok Then
+                        & My.Resources.LocalizedResources.txtFileExistsAtPathOverwriteFile, MsgBoxStyle.OkCancel, My.Resources.LocalizedResources.txtFileExistsAtPathOverwriteExisting) = MsgBoxResult.Ok Then
                         IO.File.Copy(sourceLibraryPath, destinationPath, True)
                     Else
                         ' Cancel ends the whole copy here. Later pairs are not copied, and neither
@@ -785,7 +785,7 @@ Public Class DeviceBackups
         Next
 
         If Not copiedWithNoErrors Then
-            MsgBox(My.Resources.txtErrorCopyingOneOrMoreFiles)
+            MsgBox(My.Resources.LocalizedResources.txtErrorCopyingOneOrMoreFiles)
         End If
         SHChangeNotify(&H8000000, 0, 0, 0)
     End Sub

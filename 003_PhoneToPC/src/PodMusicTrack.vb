@@ -144,13 +144,13 @@ Public Class PodMusicTrack
                 Select Case Me.databaseOrigin
                     Case P2PDATABASETYPE.P2PDATABASETYPE_ITUNESDB
                         _cachedMediaType = MediaTypeForITunesDB()
-                    Case P2PDATABASETYPE.P2PDATABASETYPE_PURCHASES_FOLDER_ON_DISK
+                    Case P2PDATABASETYPE.P2PDATABASETYPE_PurchasesFolder
                         _cachedMediaType = MediaTypeForPurchasesFolder()
-                    Case P2PDATABASETYPE.P2PDATABASETYPE_RINGTONE_PLIST
+                    Case P2PDATABASETYPE.P2PDATABASETYPE_RingtonesFolder
                         _cachedMediaType = P2PMEDIATYPE.P2PMEDIATYPE_Ringtone
-                    Case P2PDATABASETYPE.P2PDATABASETYPE_SQLITE_MEDIA_LIBRARY
+                    Case P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite
                         _cachedMediaType = MediaTypeForMediaLibrarySQLiteDB()
-                    Case P2PDATABASETYPE.P2PDATABASETYPE_XML_iTunesDB
+                    Case P2PDATABASETYPE.P2PDATABASETYPE_iTunesLibraryItlp
                         _cachedMediaType = MediaTypeForItunesLibraryItlp()
                     Case Else
                         _cachedMediaType = P2PMEDIATYPE.P2PMEDIATYPE_Unknown

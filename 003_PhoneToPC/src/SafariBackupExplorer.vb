@@ -68,7 +68,7 @@ Public Class SafariBackupExplorer
             Dim dict As xdict = xdict.open(stream)
             If dict Is Nothing Then Exit Sub
 
-            Dim values As New Generic.Dictionary(Of String, Object)
+            Dim values As New Collections.Generic.Dictionary(Of String, Object)
             values = dict.toDictionary
 
             ' A missing key throws here, and the caller logs it.
@@ -157,7 +157,7 @@ Public Class SafariBackupExplorer
         Next
 
         ' Load history groups into treeview
-        Dim nodesToAdd As New Generic.List(Of TreeNode)
+        Dim nodesToAdd As New Collections.Generic.List(Of TreeNode)
         For Each group As BookmarkObject In currentDayHistoryGroups
             ' Groups with no visits get no tree node.
             If group._children.Count <= 0 Then Continue For

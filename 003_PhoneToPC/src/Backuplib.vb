@@ -1,0 +1,1 @@
+Namespace Backuplib : Friend Module BackuplibModule : End Module : End Namespace
