@@ -6,6 +6,7 @@ Imports System.Windows.Forms
 ''' The device's Library.itdb and Photos.sqlite, served by the device stand-in, and a backed-up
 ''' address book, each built here as a small SQLite file.
 ''' </summary>
+<Collection("Device")>
 Public Class SQLiteReaderTests
 
     <Fact>

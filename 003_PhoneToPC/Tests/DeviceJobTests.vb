@@ -1,0 +1,360 @@
+Imports System.Threading
+Imports System.Drawing
+Imports System.Windows.Forms
+
+<CollectionDefinition("Device")>
+Public Class DeviceCollection
+    Implements ICollectionFixture(Of MainWindow)
+End Class
+
+''' <summary>
+''' The program's main window, started on a UI thread of its own as the program starts it (its
+''' Shown handler: iTunes stand-in, library XML, registration check, device listener). Devices
+''' connect through the program's iPhoneManager, one test folder at a time.
+''' </summary>
+Public Class MainWindow
+    Implements IDisposable
+
+    Public Form As P2PMainView
+    Public ReadOnly Destination As String = TestDevice.NewFolder()
+
+    Public Sub New()
+        With Global.PhoneToPC.My.MySettings.Default
+            .iTunesMusicLibraryXMLpath = TestDevice.ITunesLibraryXml()
+            .destinationSavePath = Destination
+            .b_showWelcomeScreenOnStart = False
+            .showEventLogAtStartup = False
+            .b_failedToLaunchQuickTime = False
+            .checkForNewUpdatesOnStart = False
+            .checkItunesForExistingTracks = True
+            .shouldImportTracksToItunes = True
+            .shouldAddTracksToPlaylistsInItunes = True
+            .fileSaveStructure = "%a\%b\%n %t"
+        End With
+        Environment.SetEnvironmentVariable("PHONETOPC_DEVICE_DIR", Nothing)
+        Dim started As New ManualResetEvent(False)
+        Dim uiThread As New Thread(Sub()
+                                       Form = Global.PhoneToPC.My.MyProject.Forms.P2PMainView
+                                       AddHandler Form.Shown, Sub() started.Set()
+                                       Application.Run(Form)
+                                   End Sub)
+        uiThread.IsBackground = True
+        uiThread.SetApartmentState(ApartmentState.STA)
+        uiThread.Start()
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do Until Form IsNot Nothing AndAlso Form.IsHandleCreated
+            Assert.True(sw.ElapsedMilliseconds < 30000, "the main window did not open")
+            Thread.Sleep(50)
+        Loop
+        Dim nag As DLG_RegisterNow = Dialog(Of DLG_RegisterNow)()
+        Act(Sub() nag.btn_Close.PerformClick())
+        Assert.True(started.WaitOne(30000))
+        Act(Sub() Form.tabCtrl_MainTabControl.SelectedTab = Form.tab_Songs)
+    End Sub
+
+    ''' <summary>Connects the device folder once the previous one is unplugged, and waits until the program has loaded it into its views.</summary>
+    Friend Function Connect(device As TestDevice) As PodObject
+        Until(Function() Not GlobalVars.connectedDevices.ToArray().Cast(Of PodObject).Any(Function(d) d.isFinishedParsing))
+        Environment.SetEnvironmentVariable("PHONETOPC_DEVICE_DIR", device.Folder)
+        Call New iPhoneManager().Initialize()
+        Dim phone As PodObject = Nothing
+        Until(Function()
+                  phone = ConnectedDeviceHandler.SharedInstance.SelectedDevice
+                  Dim playlists As ListView = Form.P2PMediaView1.lv_Playlists
+                  Return phone IsNot Nothing AndAlso phone.iphoneObject.deviceName = Path.GetFileName(device.Folder) AndAlso
+                         playlists.Items.Count > 0 AndAlso CType(playlists.Items(0).Tag, PodPlaylist).parentDevice Is phone AndAlso
+                         phone.musicLib.All(Function(t) t.Name <> "Song 2" OrElse t.isAlreadyOnPC)
+              End Function)
+        Return phone
+    End Function
+
+    ''' <summary>Runs on the UI thread and returns its result.</summary>
+    Public Function Read(Of T)(f As Func(Of T)) As T
+        Dim result As IAsyncResult = Form.BeginInvoke(f)
+        Assert.True(result.AsyncWaitHandle.WaitOne(30000), "the UI thread is blocked")
+        Return CType(Form.EndInvoke(result), T)
+    End Function
+
+    Public Sub Act(a As Action)
+        Read(Function()
+                 a()
+                 Return 0
+             End Function)
+    End Sub
+
+    ''' <summary>Waits until the condition, checked on the UI thread, holds.</summary>
+    Public Sub Until(condition As Func(Of Boolean))
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do Until Read(condition)
+            Assert.True(sw.ElapsedMilliseconds < 30000, "timed out")
+            Thread.Sleep(50)
+        Loop
+    End Sub
+
+    ''' <summary>The shown dialog of the type on the program's UI thread, once it is open.</summary>
+    Public Function Dialog(Of T As Form)() As T
+        Dim found As T = Nothing
+        Until(Function()
+                  found = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso Not f.InvokeRequired)
+                  Return found IsNot Nothing
+              End Function)
+        Return found
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ConnectedDeviceHandler.programWillExit = True
+        Form.BeginInvoke(New Action(AddressOf Form.Close))
+    End Sub
+
+End Class
+
+<Collection("Device")>
+Public Class DeviceJobTests
+
+    Private Const MediaLibrary As P2PDATABASETYPE = P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite
+    Private ReadOnly window As MainWindow
+    Private ReadOnly media As P2PMediaView
+
+    Public Sub New(window As MainWindow)
+        Me.window = window
+        media = window.Form.P2PMediaView1
+    End Sub
+
+    <Theory>
+    <InlineData(P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite)>
+    <InlineData(P2PDATABASETYPE.P2PDATABASETYPE_iTunesLibraryItlp)>
+    <InlineData(P2PDATABASETYPE.P2PDATABASETYPE_iTunesDB)>
+    Public Sub EachKindOfDatabaseLoadsTheDeviceWithItsTracksAndPlaylists(kind As P2PDATABASETYPE)
+        Using device As New TestDevice(kind)
+            Dim phone As PodObject = window.Connect(device)
+            Assert.Equal(kind, phone.MediaDatabaseType)
+            Assert.Equal({"Song 1/Test Artist/Test Album/Rock False 1", "Song 2/Test Artist/Test Album/Jazz True 2"},
+                         phone.musicLib.Select(Function(t) String.Join("/", t.Name, t.Artist, t.Album, t.Genre) & " " & t.isAlreadyOnPC & " " & File.ReadAllBytes(t.getLocalFilePath())(10)))
+            Assert.Equal({"Test iPhone: Song 2, Song 1"}, phone.playlists.Select(Function(p) p.Name & ": " & String.Join(", ", p.TrackList.Select(Function(t) t.Name))))
+            Dim summary As P2PSummaryView = window.Form.P2PSummaryView1
+            Assert.Equal(Path.GetFileName(device.Folder) & " 2 1", window.Read(Function() String.Join(" ", summary.lbl_iPodName.Text, summary.lbl_totalTrackCount.Text, summary.lbl_iPod_Playlists.Text)))
+            window.Until(Function() summary.lbl_podAndTunesMusic.Text.StartsWith("1 ") AndAlso summary.lbl_podOnlyMusic.Text.StartsWith("1 "))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CategoriesAndPlaylistsListTheirTracks()
+        Using device As New TestDevice(MediaLibrary)
+            window.Connect(device)
+            Assert.Equal({"Music 2", "Movies 0", "TV Shows 0", "Audiobooks 0", "Ringtones 0", "Podcasts 0", "Test iPhone 2"},
+                         window.Read(Function() media.lv_Playlists.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text).ToArray()))
+            Assert.Equal({"Song 1", "Song 2"}, Shown())
+            window.Act(Sub() media.lv_Playlists.Items(6).Selected = True)
+            Assert.Equal({"Song 2", "Song 1"}, Shown())
+            Assert.Equal("Test iPhone", window.Read(Function() media.tbox_playlistDestinationName.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BoxesBrowserSearchAndSortNarrowAndOrderTheTracks()
+        Using device As New TestDevice(MediaLibrary)
+            window.Connect(device)
+            window.Act(Sub() media.checkBox_inItunes.Checked = False)
+            Assert.Equal({"Song 1"}, Shown())
+            window.Act(Sub() media.checkBox_inItunes.Checked = True)
+            window.Act(Sub() media.checkBox_Music.Checked = False)
+            Assert.Empty(Shown())
+            window.Act(Sub() media.checkBox_Music.Checked = True)
+            Assert.Equal({"Song 1", "Song 2"}, Shown())
+
+            window.Act(Sub()
+                           media.tbCtrl_PlaylistsAndFilters.SelectedTab = media.tab_filters
+                           media.FilterSelector1.lv_Genres.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Jazz").Selected = True
+                       End Sub)
+            Assert.Equal({"Song 2"}, Shown())
+            window.Act(Sub() window.Form.tbox_Search.Text = "SONG 1")
+            Assert.Equal({"Song 1"}, Shown())
+            window.Act(Sub() window.Form.tbox_Search.Text = "")
+            Assert.Equal({"Song 1", "Song 2"}, Shown())
+
+            Dim genre As Integer = window.Read(Function() media.PodMusicTrackDataGridView.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.DataPropertyName = "Genre").Index)
+            Dim clickHeader As Action = Sub() Raise(media.PodMusicTrackDataGridView, "OnColumnHeaderMouseClick", New DataGridViewCellMouseEventArgs(genre, -1, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))
+            window.Act(clickHeader)
+            Assert.Equal({"Song 2", "Song 1"}, Shown())
+            window.Act(clickHeader)
+            Assert.Equal({"Song 1", "Song 2"}, Shown())
+
+            window.Act(Sub()
+                           media.selectAll.PerformClick()
+                           media.checkSelected.PerformClick()
+                           media.PodMusicTrackDataGridView.ClearSelection()
+                           media.PodMusicTrackDataGridView.Rows(0).Selected = True
+                           media.unCheckSelected.PerformClick()
+                       End Sub)
+            Assert.Equal({"Song 2"}, window.Read(Function() media.CheckedTracks.Select(Function(t) t.Name).ToArray()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DetailsAndThumbnailShowTheTracksFieldsAndArtwork()
+        Using device As New TestDevice(MediaLibrary)
+            window.Connect(device)
+            window.Act(Sub()
+                           SelectRow(0)
+                           media.viewDetails.PerformClick()
+                       End Sub)
+            Dim details As DLG_TrackDetails = window.Dialog(Of DLG_TrackDetails)()
+            Assert.Equal("Song 1 (3:01)|Test Artist|Test Album|Rock|MPEG audio file|2011|1|Color [A=255, R=255, G=0, B=0]",
+                         window.Read(Function() String.Join("|", details.txtTrack.Text, details.txtArtist.Text, details.txtAlbum.Text, details.txtGenre.Text,
+                                                            details.txtFileType.Text, details.txtYear.Text, details.txtSize.Text, CType(details.AlbumArtwork.Image, Bitmap).GetPixel(4, 4))))
+            window.Act(Sub()
+                           details.OK_Button.PerformClick()
+                           Raise(media.PodMusicTrackDataGridView, "OnKeyUp", New KeyEventArgs(Keys.Down))
+                       End Sub)
+            window.Until(Function() media.picBx_PreviewThumb.Image IsNot Nothing)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PreviewPlaysTheTrackAndTheButtonsStepThroughTheList()
+        Using device As New TestDevice(MediaLibrary)
+            window.Connect(device)
+            Dim controls As PlaybackControls = window.Form.PlaybackControls1
+            Dim playing As Func(Of String) = Function() window.Read(Function() window.Form.PreviewPanel1.Label2.Text & " " & File.ReadAllBytes(window.Form.PreviewPanel1.AxQTControl1.URL)(10))
+            window.Act(Sub()
+                           SelectRow(0)
+                           controls.btn_PlayPause.PerformClick()
+                       End Sub)
+            Assert.Equal("Song 1 1", playing())
+            window.Act(Sub() controls.btn_NextTrack.PerformClick())
+            Assert.Equal("Song 2 2", playing())
+            window.Act(Sub() controls.btn_NextTrack.PerformClick())
+            Assert.Equal("Song 1 1", playing())
+            window.Act(Sub() controls.btn_PreviousTrack.PerformClick())
+            Assert.Equal("Song 2 2", playing())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TransferCopiesByThePatternImportsIntoITunesAndStopsAfterElevenUnregistered()
+        Using device As New TestDevice(MediaLibrary, 12)
+            Dim phone As PodObject = window.Connect(device)
+            window.Act(Sub()
+                           media.selectAll.PerformClick()
+                           media.checkSelected.PerformClick()
+                           media.tbox_playlistDestinationName.Text = "From Phone"
+                           media.btn_Transfer.PerformClick()
+                       End Sub)
+            Dim complete As DLG_TransferComplete = window.Dialog(Of DLG_TransferComplete)()
+            Assert.Equal("10 10 0", window.Read(Function() complete.successes & " " & complete.playlistAdds & " " & complete.fails))
+            window.Act(Sub() complete.OK_Button.PerformClick())
+            Dim nag As DLG_RegisterNow = window.Dialog(Of DLG_RegisterNow)()
+            window.Until(Function() nag.btn_Close.Enabled)
+            window.Act(Sub() nag.btn_Close.PerformClick())
+
+            ' Song 2 is in iTunes already, so it is not copied; Song 12 is past the unregistered limit.
+            Dim copied As Integer() = {1, 3, 4, 5, 6, 7, 8, 9, 10, 11}
+            Assert.Equal(copied, copied.Where(Function(i) File.ReadAllBytes(Path.Combine(window.Destination, "Test Artist\Test Album\" & i.ToString("00") & " Song " & i & ".mp3"))(10) = i))
+            Assert.Equal(10, Directory.GetFiles(window.Destination, "*", SearchOption.AllDirectories).Length)
+            Assert.Equal({"Song 12"}, phone.musicLib.Where(Function(t) t.IsChecked).Select(Function(t) t.Name))
+            Dim iTunes As iTunesLib.iTunesApp = GlobalVars.iTApp
+            Assert.Equal(10, iTunes.LibraryPlaylist.Tracks.Count)
+            Assert.Equal("Test Artist/Test Album", iTunes.LibraryPlaylist.Tracks(1).Artist & "/" & iTunes.LibraryPlaylist.Tracks(1).Album)
+            Assert.Equal(10, iTunes.LibrarySource.Playlists.ItemByName("From Phone").Tracks.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AutoTransferListsThePlaylistsAndStopsAtTheRegistrationDialog()
+        Using device As New TestDevice(MediaLibrary)
+            Dim phone As PodObject = window.Connect(device)
+            window.Form.BeginInvoke(New Action(AddressOf window.Form.AutomaticTransferToolStripMenuItem.PerformClick))
+            Dim auto As AutoTransfer = window.Dialog(Of AutoTransfer)()
+            Assert.Equal({"Test iPhone 2 True", "Music 2 False", "Movies 0 False", "TV Shows 0 False", "Audiobooks 0 False", "Ringtones 0 False", "Podcasts 0 False"},
+                         window.Read(Function() auto.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text & " " & i.Checked).ToArray()))
+            Assert.Equal("2 1 1 1", window.Read(Function() String.Join(" ", auto.lbl_tracksOnDevice.Text, auto.lbl_tracksAlreadyInItunes.Text, auto.lbl_tracksToTransfer.Text, auto.lbl_PlaylistsToBuild.Text)))
+            window.Act(Sub() auto.OK_Button.PerformClick())
+            Dim nag As DLG_RegisterNow = window.Dialog(Of DLG_RegisterNow)()
+            window.Act(Sub() nag.btn_Close.PerformClick())
+            Assert.DoesNotContain(phone.musicLib, Function(t) t.isTransfered)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub VideoTabListsPreviewsAndExportsTheCameraRollVideo()
+        Using device As New TestDevice(MediaLibrary)
+            window.Connect(device)
+            Dim video As P2PVideoView = window.Form.P2PVideoView1
+            Dim item As P2PVideoPreviewItem = window.Read(Function() video.DataGridView1.Rows.Cast(Of DataGridViewRow).Single().DataBoundItem)
+            Assert.Equal("1 IMG_0003.MOV .MOV", item.Index & " " & item.Name & " " & item.Extension)
+            window.Act(Sub()
+                           video.DataGridView1.Rows(0).Selected = True
+                           video.PreviewFileToolStripMenuItem.PerformClick()
+                       End Sub)
+            Assert.Equal("not really a movie", File.ReadAllText(window.Read(Function() video.qt_videoPreview.URL)))
+            Dim exported As String = Path.Combine(window.Destination, "exported.mov")
+            item.copyFileToPath(exported)
+            Assert.Equal("not really a movie", File.ReadAllText(exported))
+            File.Delete(exported)
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData(True, "", "Holiday (Album)", "IMG_0002")>
+    <InlineData(False, "", "Camera Roll", "IMG_0001.JPG IMG_0002.JPG")>
+    <InlineData(True, "ZGENERICALBUM", "Camera Roll", "IMG_0001.JPG IMG_0002.JPG")>
+    Public Sub PhotosTabShowsTheAlbumsTheirThumbnailsAndAPhoto(photosSqlite As Boolean, missingTable As String, album As String, thumbnails As String)
+        Using device As New TestDevice(MediaLibrary, photosSqlite:=photosSqlite)
+            If missingTable <> "" Then device.Sql("PhotoData/Photos.sqlite", "DROP TABLE " & missingTable)
+            window.Connect(device)
+            Dim photos As P2PPhotoView = window.Form.P2PPhotoView1
+            window.Act(Sub() window.Form.tabCtrl_MainTabControl.SelectedTab = window.Form.tab_PictureViewer)
+            window.Until(Function() photos.lv_PhotoAlbums.Items.Count > 0)
+            Assert.Equal(album, window.Read(Function() String.Join(" ", photos.lv_PhotoAlbums.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))))
+            window.Act(Sub()
+                           photos.lv_PhotoAlbums.Items(0).Selected = False
+                           photos.lv_PhotoAlbums.Items(0).Selected = True
+                       End Sub)
+            window.Until(Function() photos.lvThumbnails.Items.Count > 0)
+            Assert.Equal(thumbnails, window.Read(Function() String.Join(" ", photos.lvThumbnails.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(t) t))))
+            window.Act(Sub() photos.lvThumbnails.Items(0).Selected = True)
+            window.Until(Function() photos.picBx_LargePicture.Image IsNot Nothing)
+            Assert.True(window.Read(Function() CType(photos.picBx_LargePicture.Image, Bitmap).GetPixel(4, 4).R > 200))
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData(P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite)>
+    <InlineData(P2PDATABASETYPE.P2PDATABASETYPE_iTunesLibraryItlp)>
+    <InlineData(P2PDATABASETYPE.P2PDATABASETYPE_iTunesDB)>
+    Public Sub AnEmptyDatabaseLoadsTheDeviceWithoutTracks(kind As P2PDATABASETYPE)
+        Using device As New TestDevice(kind, 0)
+            Dim phone As PodObject = window.Connect(device)
+            Assert.Empty(phone.musicLib)
+            Assert.Empty(phone.playlists)
+            Assert.Equal({"Music 0", "Movies 0", "TV Shows 0", "Audiobooks 0", "Ringtones 0", "Podcasts 0"},
+                         window.Read(Function() media.lv_Playlists.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text).ToArray()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WithoutItsItemTableTheMediaLibraryLoadsNoTracksButItsPlaylist()
+        Using device As New TestDevice(MediaLibrary)
+            device.Sql("iTunes_Control/iTunes/MediaLibrary.sqlitedb", "DROP TABLE item")
+            Dim phone As PodObject = window.Connect(device)
+            Assert.Empty(phone.musicLib)
+            Assert.Equal("Test iPhone 2", phone.playlists.Single().Name & " " & phone.playlists.Single().trackIDs.Length)
+        End Using
+    End Sub
+
+    ''' <summary>The names of the tracks the grid shows.</summary>
+    Private Function Shown() As String()
+        Return window.Read(Function() media.PodMusicTrackDataGridView.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, PodMusicTrack).Name).ToArray())
+    End Function
+
+    Private Sub SelectRow(index As Integer)
+        media.PodMusicTrackDataGridView.ClearSelection()
+        media.PodMusicTrackDataGridView.Rows(index).Selected = True
+    End Sub
+
+    ''' <summary>Raises a control's event as a user's input does, through its protected On... method.</summary>
+    Private Shared Sub Raise(control As Control, onEvent As String, args As EventArgs)
+        control.GetType().GetMethod(onEvent, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {args.GetType()}, Nothing).Invoke(control, {args})
+    End Sub
+
+End Class
