@@ -16,6 +16,7 @@ Public Class MainWindow
     Implements IDisposable
 
     Public Form As P2PMainView
+    Private uiFailure As Exception
     Public ReadOnly Destination As String = TestDevice.NewFolder()
 
     Public Sub New()
@@ -35,7 +36,12 @@ Public Class MainWindow
         Dim started As New ManualResetEvent(False)
         Dim uiThread As New Thread(Sub()
                                        Form = Global.PhoneToPC.My.MyProject.Forms.P2PMainView
-                                       AddHandler Form.Shown, Sub() started.Set()
+                                       AddHandler Form.Shown, Sub()
+                                                                  ' An exception on the UI thread fails the test instead of opening the crash dialog.
+                                                                  RemoveHandler Application.ThreadException, AddressOf Form.Application_ThreadException
+                                                                  AddHandler Application.ThreadException, Sub(sender, e) uiFailure = e.Exception
+                                                                  started.Set()
+                                                              End Sub
                                        Application.Run(Form)
                                    End Sub)
         uiThread.IsBackground = True
@@ -72,6 +78,8 @@ Public Class MainWindow
     Public Function Read(Of T)(f As Func(Of T)) As T
         Dim result As IAsyncResult = Form.BeginInvoke(f)
         Assert.True(result.AsyncWaitHandle.WaitOne(30000), "the UI thread is blocked")
+        Dim failure As Exception = Interlocked.Exchange(uiFailure, Nothing)
+        If failure IsNot Nothing Then Throw New InvalidOperationException("The program failed on its UI thread", failure)
         Return CType(Form.EndInvoke(result), T)
     End Function
 
