@@ -24,9 +24,8 @@ Public Class AddressBookBackupExplorer
         MPCrashReporter.LogViewer.LogEvent("Initializing Address Book...")
         InitializeComponent()
 
-        ' This load runs before the Load handler hooks deviceBackupsInstance, so backup changes
-        ' are followed only after the control has loaded.
         loadAddressBookBackup(DeviceBackups.currentlyActiveBackup)
+        deviceBackupsInstance = DeviceBackups.commonInstance
     End Sub
 
     Private Sub loadAddressBookBackup(ByRef ibal As iPhoneBackupAppList)
@@ -488,7 +487,6 @@ Public Class AddressBookBackupExplorer
     End Sub
 
     Private Sub AddressBookBackupExplorer_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        deviceBackupsInstance = DeviceBackups.commonInstance
 
     End Sub
 End Class
