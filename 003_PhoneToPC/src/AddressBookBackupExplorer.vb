@@ -193,6 +193,7 @@ Public Class AddressBookBackupExplorer
         lstOfGrps.AddRange(tmpList.Values)
 
         'populate the datagrid
+        abGroups = tmpList
         dg_Groups.DataSource = lstOfGrps
         ' Row 0 always exists, because the ALL group is always added.
         dg_Groups.Rows(0).Selected = True
