@@ -105,8 +105,8 @@ Public Class NotesBackupExplorer
         sqlDBconn.Close()
 
         'Add the collection to the datagrid
-        dg_Documents.DataSource = itemList
         _noteList = itemList
+        dg_Documents.DataSource = itemList
 
         If itemList.Count > 0 Then
             dg_Documents.Rows(0).Selected = True
@@ -170,8 +170,8 @@ Public Class NotesBackupExplorer
         sqlDBconn.Close()
 
         'Add the collection to the datagrid
-        dg_Documents.DataSource = itemList
         _noteList = itemList
+        dg_Documents.DataSource = itemList
 
         If itemList.Count > 0 Then
             dg_Documents.Rows(0).Selected = True
