@@ -6,6 +6,7 @@ Imports System.Windows.Forms
 ''' The device's Library.itdb and Photos.sqlite, served by the device stand-in, and a backed-up
 ''' address book, each built here as a small SQLite file.
 ''' </summary>
+<Collection("Backups")>
 Public Class SQLiteReaderTests
 
     <Fact>
@@ -57,26 +58,29 @@ Public Class SQLiteReaderTests
         Assert.Same(phone, photo.iDevice)
     End Sub
 
+    ''' <summary>Anna Smith (a mobile number, an address, a note, a birthday; in group Friends) and Bob Jones of Acme.</summary>
+    Friend Shared ReadOnly AddressBookSql As String() = {
+        "CREATE TABLE ABPerson (ROWID INTEGER PRIMARY KEY, First TEXT, Last TEXT, Middle TEXT, Organization TEXT, Department TEXT, Note TEXT, Kind INTEGER, Birthday TEXT, JobTitle TEXT, Nickname TEXT, Prefix TEXT, Suffix TEXT, CreationDate INTEGER, ModificationDate INTEGER)",
+        "INSERT INTO ABPerson VALUES (1, 'Anna', 'Smith', NULL, NULL, NULL, 'likes tea', 0, '-650937600', NULL, NULL, NULL, NULL, 0, 0), (2, 'Bob', 'Jones', NULL, 'Acme', NULL, NULL, 0, NULL, NULL, NULL, NULL, NULL, 0, 0)",
+        "CREATE TABLE ABMultiValueLabel (value TEXT)",
+        "INSERT INTO ABMultiValueLabel VALUES ('_$!<Mobile>!$_'), ('_$!<Home>!$_')",
+        "CREATE TABLE ABMultiValueEntryKey (value TEXT)",
+        "INSERT INTO ABMultiValueEntryKey VALUES ('Street'), ('City')",
+        "CREATE TABLE ABMultiValue (UID INTEGER, record_id INTEGER, property INTEGER, identifier INTEGER, label INTEGER, value TEXT)",
+        "INSERT INTO ABMultiValue VALUES (1, 1, 3, 0, 1, '+1 (555) 123-0001'), (2, 2, 3, 0, 1, '555-123-0002'), (3, 1, 5, 0, 2, NULL)",
+        "CREATE TABLE ABMultiValueEntry (parent_id INTEGER, key INTEGER, value TEXT)",
+        "INSERT INTO ABMultiValueEntry VALUES (3, 1, '1 Main St'), (3, 2, 'Springfield')",
+        "CREATE TABLE ABGroup (ROWID INTEGER PRIMARY KEY, Name TEXT)",
+        "INSERT INTO ABGroup VALUES (1, 'Friends')",
+        "CREATE TABLE ABGroupMembers (group_id INTEGER, member_id INTEGER)",
+        "INSERT INTO ABGroupMembers VALUES (1, 1)"}
+
     <Fact>
     Public Sub AddressBookLoadsPersonsGroupsAndDetails()
         Dim folder As String = NewFolder()
         Dim addressBook As String = Path.Combine(folder, "AddressBook.sqlitedb")
         Dim images As String = Path.Combine(folder, "AddressBookImages.sqlitedb")
-        MakeDb(addressBook,
-            "CREATE TABLE ABPerson (ROWID INTEGER PRIMARY KEY, First TEXT, Last TEXT, Middle TEXT, Organization TEXT, Department TEXT, Note TEXT, Kind INTEGER, Birthday TEXT, JobTitle TEXT, Nickname TEXT, Prefix TEXT, Suffix TEXT, CreationDate INTEGER, ModificationDate INTEGER)",
-            "INSERT INTO ABPerson VALUES (1, 'Anna', 'Smith', NULL, NULL, NULL, 'likes tea', 0, '-650937600', NULL, NULL, NULL, NULL, 0, 0), (2, 'Bob', 'Jones', NULL, 'Acme', NULL, NULL, 0, NULL, NULL, NULL, NULL, NULL, 0, 0)",
-            "CREATE TABLE ABMultiValueLabel (value TEXT)",
-            "INSERT INTO ABMultiValueLabel VALUES ('_$!<Mobile>!$_'), ('_$!<Home>!$_')",
-            "CREATE TABLE ABMultiValueEntryKey (value TEXT)",
-            "INSERT INTO ABMultiValueEntryKey VALUES ('Street'), ('City')",
-            "CREATE TABLE ABMultiValue (UID INTEGER, record_id INTEGER, property INTEGER, identifier INTEGER, label INTEGER, value TEXT)",
-            "INSERT INTO ABMultiValue VALUES (1, 1, 3, 0, 1, '+1 (555) 123-0001'), (2, 2, 3, 0, 1, '555-123-0002'), (3, 1, 5, 0, 2, NULL)",
-            "CREATE TABLE ABMultiValueEntry (parent_id INTEGER, key INTEGER, value TEXT)",
-            "INSERT INTO ABMultiValueEntry VALUES (3, 1, '1 Main St'), (3, 2, 'Springfield')",
-            "CREATE TABLE ABGroup (ROWID INTEGER PRIMARY KEY, Name TEXT)",
-            "INSERT INTO ABGroup VALUES (1, 'Friends')",
-            "CREATE TABLE ABGroupMembers (group_id INTEGER, member_id INTEGER)",
-            "INSERT INTO ABGroupMembers VALUES (1, 1)")
+        MakeDb(addressBook, AddressBookSql)
         MakeDb(images, "CREATE TABLE ABThumbnailImage (record_id INTEGER, format INTEGER, data BLOB)")
 
         Using explorer As New AddressBookBackupExplorer
@@ -145,7 +149,7 @@ Public Class SQLiteReaderTests
         Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
     End Function
 
-    Private Shared Sub MakeDb(file As String, ParamArray statements As String())
+    Friend Shared Sub MakeDb(file As String, ParamArray statements As String())
         Using connection As New SQLiteConnection("Data Source=" & file)
             connection.Open()
             For Each statement As String In statements

@@ -13,7 +13,8 @@ Friend Class TestBackup
     Private ReadOnly manifest As New MemoryStream()
     Private inode As Long
 
-    Public Sub New(deviceName As String, lastBackupDate As Date)
+    Public Sub New(deviceName As String, lastBackupDate As Date, Optional parentFolder As String = Nothing)
+        If parentFolder IsNot Nothing Then Folder = Path.Combine(parentFolder, Path.GetRandomFileName())
         Me.deviceName = deviceName
         Me.lastBackupDate = lastBackupDate
         Directory.CreateDirectory(Folder)

@@ -103,26 +103,26 @@ Public Class SafariBackupExplorer
 
                 ' A redirect list takes precedence and its first entry is used as the URL. An
                 ' entry with neither a redirect nor a URL is logged and skipped.
-                If redirectURLsIndex > 0 Then
+                If redirectURLsIndex >= 0 Then
                     Dim redirecits As array = CType(dictItem.Items(redirectURLsIndex), array)
                     newHistory.url = redirecits.Items(0).ToString
-                ElseIf urlStrIndex > 0 Then
+                ElseIf urlStrIndex >= 0 Then
                     newHistory.url = dictItem.Items(urlStrIndex)
                 Else
                     LogViewer.LogEvent(MPCrashReporter.LogViewer.warningType.medium, "**No URL found**")
                     Continue For
                 End If
 
-                If titleIndex > 0 Then
+                If titleIndex >= 0 Then
                     newHistory.title = dictItem.Items(titleIndex)
                 Else
                     ' Without a title, the URL stands in so the tree and grid still show text.
                     newHistory.title = newHistory.url
                 End If
-                If lastVisitedIndex > 0 Then
+                If lastVisitedIndex >= 0 Then
                     newHistory.lastVisitedDate = SQLiteDBParser.polishSQLDate(dictItem.Items(lastVisitedIndex))
                 End If
-                If visitCountIndex > 0 Then
+                If visitCountIndex >= 0 Then
                     newHistory.visitCount = dictItem.Items(visitCountIndex)
                 End If
                 allHistoryObjs.Add(newHistory)
@@ -308,7 +308,7 @@ Public Class SafariBackupExplorer
         Dim booksmarkSource As List(Of BookmarkObject) = CType(dg_WebHistory.DataSource, List(Of BookmarkObject))
         ' The row index is used directly on the bound list, so grid rows must stay in list order.
         Dim selectedBookmarkObj As BookmarkObject = booksmarkSource(dg_WebHistory.SelectedRows(0).Index)
-        Utilities.openWebpageURL(selectedBookmarkObj._url)
+        Utilities.openWebpageURL(selectedBookmarkObj.URL)
     End Sub
 
 #End Region
