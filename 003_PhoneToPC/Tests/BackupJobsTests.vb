@@ -94,8 +94,9 @@ Public Class BackupJobsTests
             Assert.Equal({"Shopping", "Todo"}, Column(notes, "Title"))
             SelectRow(notes, 1)
             Dim exported As String = Path.Combine(w.Config, "todo.html")
-            AnswerFileDialog(exported)
-            Find(Of Button)(explorer, "btn_ExportTxt").PerformClick()
+            Using AnswerFileDialog(exported)
+                Find(Of Button)(explorer, "btn_ExportTxt").PerformClick()
+            End Using
             Assert.Equal("<html><body><p>Call <b>Bob</b></p></html></body>", File.ReadAllText(exported))
         End Using
     End Sub
@@ -107,8 +108,9 @@ Public Class BackupJobsTests
             Assert.Equal({"Anna Smith", "Bob Jones"}, Column(Find(Of DataGridView)(explorer, "dg_Contact"), "Name"))
             Assert.Equal({"Hi Anna", "Hi yourself"}, Column(Find(Of DataGridView)(explorer, "dg_SMSDisplay"), "Message"))
             Dim exported As String = Path.Combine(w.Config, "anna.txt")
-            AnswerFileDialog(exported)
-            Find(Of Button)(explorer, "Button1").PerformClick()
+            Using AnswerFileDialog(exported)
+                Find(Of Button)(explorer, "Button1").PerformClick()
+            End Using
             Dim sent As Date = New Date(2019, 6, 1, 10, 0, 0, DateTimeKind.Utc).ToLocalTime(), answered As Date = sent.AddMinutes(1)
             Assert.Equal({"Conversation with: Anna Smith", "",
                           "You: " & sent.ToShortDateString() & " - " & sent.ToShortTimeString() & ":  Hi Anna",
@@ -132,8 +134,9 @@ Public Class BackupJobsTests
             Environment.SetEnvironmentVariable("PATH", w.Config)
             Try
                 SelectRow(pages, 0)
-                AnswerDialog(Sub(d) d.Close())
-                GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pages, {EventArgs.Empty})
+                Using AnswerDialog(Sub(d) d.Close())
+                    GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pages, {EventArgs.Empty})
+                End Using
             Finally
                 Environment.SetEnvironmentVariable("PATH", searchPath)
             End Try
@@ -177,7 +180,8 @@ Public Class BackupJobsTests
         Public Backups As DeviceBackups
 
         Public Function Show() As BackupsWindow
-            ' The program joins the backup folder and file names with "\", which Mono maps only then.
+            ' The program joins the backup folder and file names with "\", which Mono maps to "/" only
+            ' with MONO_IOMAP=all; it finds the application-data folder from XDG_CONFIG_HOME.
             Assert.True(Environment.GetEnvironmentVariable("MONO_IOMAP") = "all", "Run the tests with MONO_IOMAP=all, as the program.")
             Dim config As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Me.Config)
@@ -208,8 +212,8 @@ Public Class BackupJobsTests
         End Sub
     End Class
 
-    ''' <summary>Answers the next modal dialog of this thread, as its user would.</summary>
-    Private Shared Sub AnswerDialog(answer As Action(Of Form))
+    ''' <summary>Answers the next modal dialog of this thread, as its user would, until disposed.</summary>
+    Private Shared Function AnswerDialog(answer As Action(Of Form)) As Timer
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    Dim dialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal)
@@ -218,15 +222,16 @@ Public Class BackupJobsTests
                                    answer(dialog)
                                End Sub
         timer.Start()
-    End Sub
+        Return timer
+    End Function
 
     ''' <summary>A file dialog answered with this name, typed into its name box, and its Save button.</summary>
-    Private Shared Sub AnswerFileDialog(fileName As String)
-        AnswerDialog(Sub(d)
-                         d.ActiveControl.Text = fileName
-                         d.AcceptButton.PerformClick()
-                     End Sub)
-    End Sub
+    Private Shared Function AnswerFileDialog(fileName As String) As Timer
+        Return AnswerDialog(Sub(d)
+                                d.ActiveControl.Text = fileName
+                                d.AcceptButton.PerformClick()
+                            End Sub)
+    End Function
 
     ''' <summary>The lines of the event log.</summary>
     Private Shared Function Logged() As String()
