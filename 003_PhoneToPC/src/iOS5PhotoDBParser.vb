@@ -17,7 +17,7 @@ Partial Public Class iOS5PhotoDBParser
          thisPhoto.id = polishSQLLong(reader("Z_PK"))
          thisPhoto.title = convSqlToStr(reader("ZTITLE"))
          thisPhoto.pathOnDevice = "/" & convSqlToStr(reader("ZDIRECTORY")) & "/" & convSqlToStr(reader("ZFILENAME"))
-         thisPhoto.dateCreated = polishSQLDate(reader("ZDATECREATED"))
+         thisPhoto.dateCreated = polishSQLDate(reader.GetDouble(reader.GetOrdinal("ZDATECREATED")))
          thisPhoto.thumbIndex = polishSQLInt(reader("ZTHUMBNAILINDEX"))
          thisPhoto.iDevice = iDevice
          foundAssets.Add(thisPhoto.id, thisPhoto)
