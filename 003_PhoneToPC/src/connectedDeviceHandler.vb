@@ -86,10 +86,10 @@ Public Class ConnectedDeviceHandler
     End Function
 
     Private Sub driveCheckThread()
-        Dim driveDidChange As Integer = numberOfConnectedDevicesDidChange()
-        ' Scans on every poll. If the scan yields Nothing, the count change is already recorded
+        ' Scans on every poll. If the scan yields Nothing, the count change is still recorded
         ' and will not be reported again.
         Dim thisDevice As PodObject = podFinder.driveScan_iterate
+        Dim driveDidChange As Integer = numberOfConnectedDevicesDidChange()
         If thisDevice IsNot Nothing Then
             Select Case driveDidChange
                 Case driveAdded
