@@ -123,6 +123,7 @@ Public Class PreviewPanel
       Else
         prevTrack = previewTrackList(0)
       End If
+      previewTrackNumber = previewTrackList.IndexOf(prevTrack)
       previewThisPodTrack(prevTrack)
 
      End If
