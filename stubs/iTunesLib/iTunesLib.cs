@@ -3,6 +3,9 @@
 // artwork it adds.
 using System;
 using System.Collections.Generic;
+using System.Linq;
+using System.Xml;
+using System.Xml.Linq;
 using System.IO;
 
 namespace iTunesLib
@@ -92,6 +95,11 @@ namespace iTunesLib
 	{
 		private readonly LibraryPlaylist library = new LibraryPlaylist();
 		private readonly List<Playlist> playlists = new List<Playlist>();
+
+		public iTunesAppClass()
+		{
+			library.Load(LibraryXMLPath);
+		}
 
 		public bool ForceToForegroundOnDialog { get; set; }
 
@@ -229,6 +237,28 @@ namespace iTunesLib
 	internal class LibraryPlaylist : Playlist, IITLibraryPlaylist
 	{
 		private long lastID;
+
+		// The library starts with the tracks that its "iTunes Music Library.xml" lists, found by
+		// their names and persistent IDs as in iTunes.
+		internal void Load(string xmlPath)
+		{
+			if (!File.Exists(xmlPath))
+				return;
+			XmlReaderSettings settings = new XmlReaderSettings { DtdProcessing = DtdProcessing.Ignore };
+			XElement top;
+			using (XmlReader reader = XmlReader.Create(xmlPath, settings))
+				top = XDocument.Load(reader).Root.Element("dict");
+			XElement tracksKey = top.Elements("key").FirstOrDefault(k => k.Value == "Tracks");
+			if (tracksKey == null)
+				return;
+			foreach (XElement d in tracksKey.ElementsAfterSelf().First().Elements("dict"))
+			{
+				Dictionary<string, string> v = d.Elements("key").ToDictionary(k => k.Value, k => k.ElementsAfterSelf().First().Value);
+				string id;
+				if (v.TryGetValue("Persistent ID", out id))
+					tracks.Add(new Track { Name = v.ContainsKey("Name") ? v["Name"] : "", PersistentID = Convert.ToInt64(id, 16) });
+			}
+		}
 
 		public IITOperationStatus AddFile(string filePath)
 		{
