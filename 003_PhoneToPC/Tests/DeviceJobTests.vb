@@ -17,11 +17,12 @@ Public Class MainWindow
 
     Public Form As P2PMainView
     Private uiFailure As Exception
+    Private ReadOnly uiThread As Thread
     Public ReadOnly Destination As String = TestDevice.NewFolder()
 
     Public Sub New()
         With Global.PhoneToPC.My.MySettings.Default
-            .iTunesMusicLibraryXMLpath = TestDevice.ITunesLibraryXml()
+            .iTunesMusicLibraryXMLpath = ""
             .destinationSavePath = Destination
             .b_showWelcomeScreenOnStart = False
             .showEventLogAtStartup = False
@@ -32,9 +33,10 @@ Public Class MainWindow
             .shouldAddTracksToPlaylistsInItunes = True
             .fileSaveStructure = "%a\%b\%n %t"
         End With
+        Environment.SetEnvironmentVariable("PHONETOPC_ITUNES_XML", TestDevice.ITunesLibraryXml())
         Environment.SetEnvironmentVariable("PHONETOPC_DEVICE_DIR", Nothing)
         Dim started As New ManualResetEvent(False)
-        Dim uiThread As New Thread(Sub()
+        uiThread = New Thread(Sub()
                                        Form = Global.PhoneToPC.My.MyProject.Forms.P2PMainView
                                        AddHandler Form.Shown, Sub()
                                                                   ' An exception on the UI thread fails the test instead of opening the crash dialog.
@@ -60,7 +62,7 @@ Public Class MainWindow
 
     ''' <summary>Connects the device folder once the previous one is unplugged, and waits until the program has loaded it into its views.</summary>
     Friend Function Connect(device As TestDevice) As PodObject
-        Until(Function() Not GlobalVars.connectedDevices.ToArray().Cast(Of PodObject).Any(Function(d) d.isFinishedParsing))
+        Unplugged()
         Environment.SetEnvironmentVariable("PHONETOPC_DEVICE_DIR", device.Folder)
         Call New iPhoneManager().Initialize()
         Dim phone As PodObject = Nothing
@@ -100,18 +102,27 @@ Public Class MainWindow
     End Sub
 
     ''' <summary>The shown dialog of the type on the program's UI thread, once it is open.</summary>
-    Public Function Dialog(Of T As Form)() As T
+    Public Function Dialog(Of T As Form)(Optional [is] As Func(Of T, Boolean) = Nothing) As T
         Dim found As T = Nothing
         Until(Function()
-                  found = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso Not f.InvokeRequired)
+                  found = Application.OpenForms.OfType(Of T)().LastOrDefault(Function(f) f.Visible AndAlso Not f.InvokeRequired AndAlso ([is] Is Nothing OrElse [is](f)))
                   Return found IsNot Nothing
               End Function)
         Return found
     End Function
 
+    ''' <summary>Waits until the program has dropped the last device, whose folder its test deleted.</summary>
+    Private Sub Unplugged()
+        Until(Function() Not GlobalVars.connectedDevices.ToArray().Cast(Of PodObject).Any(Function(d) d.isFinishedParsing))
+    End Sub
+
+    ''' <summary>Closes the window once the last device is dropped, so no callback of the stand-in reaches it closed; later tests find no main window.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
+        Unplugged()
         ConnectedDeviceHandler.programWillExit = True
         Form.BeginInvoke(New Action(AddressOf Form.Close))
+        uiThread.Join(10000)
+        P2PMainView.commonInstance = Nothing
     End Sub
 
 End Class
@@ -249,21 +260,21 @@ Public Class DeviceJobTests
                            media.btn_Transfer.PerformClick()
                        End Sub)
             Dim complete As DLG_TransferComplete = window.Dialog(Of DLG_TransferComplete)()
-            Assert.Equal("10 10 0", window.Read(Function() complete.successes & " " & complete.playlistAdds & " " & complete.fails))
+            Assert.Equal("10 11 0", window.Read(Function() complete.successes & " " & complete.playlistAdds & " " & complete.fails))
             window.Act(Sub() complete.OK_Button.PerformClick())
             Dim nag As DLG_RegisterNow = window.Dialog(Of DLG_RegisterNow)()
             window.Until(Function() nag.btn_Close.Enabled)
             window.Act(Sub() nag.btn_Close.PerformClick())
 
-            ' Song 2 is in iTunes already, so it is not copied; Song 12 is past the unregistered limit.
+            ' Song 2 is in iTunes already, so it is only added to the playlist; Song 12 is past the unregistered limit.
             Dim copied As Integer() = {1, 3, 4, 5, 6, 7, 8, 9, 10, 11}
             Assert.Equal(copied, copied.Where(Function(i) File.ReadAllBytes(Path.Combine(window.Destination, "Test Artist\Test Album\" & i.ToString("00") & " Song " & i & ".mp3"))(10) = i))
             Assert.Equal(10, Directory.GetFiles(window.Destination, "*", SearchOption.AllDirectories).Length)
             Assert.Equal({"Song 12"}, phone.musicLib.Where(Function(t) t.IsChecked).Select(Function(t) t.Name))
             Dim iTunes As iTunesLib.iTunesApp = GlobalVars.iTApp
-            Assert.Equal(10, iTunes.LibraryPlaylist.Tracks.Count)
-            Assert.Equal("Test Artist/Test Album", iTunes.LibraryPlaylist.Tracks(1).Artist & "/" & iTunes.LibraryPlaylist.Tracks(1).Album)
-            Assert.Equal(10, iTunes.LibrarySource.Playlists.ItemByName("From Phone").Tracks.Count)
+            Assert.Equal(11, iTunes.LibraryPlaylist.Tracks.Count)
+            Assert.Equal("Test Artist/Test Album", iTunes.LibraryPlaylist.Tracks(2).Artist & "/" & iTunes.LibraryPlaylist.Tracks(2).Album)
+            Assert.Equal(11, iTunes.LibrarySource.Playlists.ItemByName("From Phone").Tracks.Count)
         End Using
     End Sub
 
@@ -295,9 +306,15 @@ Public Class DeviceJobTests
                            video.PreviewFileToolStripMenuItem.PerformClick()
                        End Sub)
             Assert.Equal("not really a movie", File.ReadAllText(window.Read(Function() video.qt_videoPreview.URL)))
+            ' Export: the file dialog is answered as its user does, and the copy runs on a thread of its own.
             Dim exported As String = Path.Combine(window.Destination, "exported.mov")
-            item.copyFileToPath(exported)
-            Assert.Equal("not really a movie", File.ReadAllText(exported))
+            window.Form.BeginInvoke(New Action(AddressOf video.ExportFileToToolStripMenuItem.PerformClick))
+            Dim saveAs As Form = window.Dialog(Of Form)(Function(f) f.Modal)
+            window.Act(Sub()
+                           saveAs.ActiveControl.Text = exported
+                           saveAs.AcceptButton.PerformClick()
+                       End Sub)
+            window.Until(Function() File.Exists(exported) AndAlso File.ReadAllText(exported) = "not really a movie")
             File.Delete(exported)
         End Using
     End Sub
