@@ -37,15 +37,15 @@ Public Class MainWindow
         Environment.SetEnvironmentVariable("PHONETOPC_DEVICE_DIR", Nothing)
         Dim started As New ManualResetEvent(False)
         uiThread = New Thread(Sub()
-                                       Form = Global.PhoneToPC.My.MyProject.Forms.P2PMainView
-                                       AddHandler Form.Shown, Sub()
-                                                                  ' An exception on the UI thread fails the test instead of opening the crash dialog.
-                                                                  RemoveHandler Application.ThreadException, AddressOf Form.Application_ThreadException
-                                                                  AddHandler Application.ThreadException, Sub(sender, e) uiFailure = e.Exception
-                                                                  started.Set()
-                                                              End Sub
-                                       Application.Run(Form)
-                                   End Sub)
+                                  Form = Global.PhoneToPC.My.MyProject.Forms.P2PMainView
+                                  AddHandler Form.Shown, Sub()
+                                                             ' An exception on the UI thread fails the test instead of opening the crash dialog.
+                                                             RemoveHandler Application.ThreadException, AddressOf Form.Application_ThreadException
+                                                             AddHandler Application.ThreadException, Sub(sender, e) uiFailure = e.Exception
+                                                             started.Set()
+                                                         End Sub
+                                  Application.Run(Form)
+                              End Sub)
         uiThread.IsBackground = True
         uiThread.SetApartmentState(ApartmentState.STA)
         uiThread.Start()
@@ -151,7 +151,8 @@ Public Class DeviceJobTests
                          phone.musicLib.Select(Function(t) String.Join("/", t.Name, t.Artist, t.Album, t.Genre) & " " & t.isAlreadyOnPC & " " & File.ReadAllBytes(t.getLocalFilePath())(10)))
             Assert.Equal({"Test iPhone: Song 2, Song 1"}, phone.playlists.Select(Function(p) p.Name & ": " & String.Join(", ", p.TrackList.Select(Function(t) t.Name))))
             Dim summary As P2PSummaryView = window.Form.P2PSummaryView1
-            Assert.Equal(Path.GetFileName(device.Folder) & " 2 1", window.Read(Function() String.Join(" ", summary.lbl_iPodName.Text, summary.lbl_totalTrackCount.Text, summary.lbl_iPod_Playlists.Text)))
+            Dim name As String = Path.GetFileName(device.Folder)
+            Assert.Equal(name & " " & name & " 2 1", window.Read(Function() String.Join(" ", window.Form.cmbxConnectedDevices.Text, summary.lbl_iPodName.Text, summary.lbl_totalTrackCount.Text, summary.lbl_iPod_Playlists.Text)))
             window.Until(Function() summary.lbl_podAndTunesMusic.Text.StartsWith("1 ") AndAlso summary.lbl_podOnlyMusic.Text.StartsWith("1 "))
         End Using
     End Sub

@@ -65,6 +65,8 @@ Friend Class TestDevice
         Write("DCIM/100APPLE/IMG_0001.JPG", Picture(Imaging.ImageFormat.Jpeg))
         Write("DCIM/100APPLE/IMG_0002.JPG", Picture(Imaging.ImageFormat.Jpeg))
         Write("DCIM/100APPLE/IMG_0003.MOV", Encoding.ASCII.GetBytes("not really a movie"))
+        ' No PhotoData/Thumbnails/120x120.ithmb: Mono's libgdiplus cannot lock a 16-bit RGB555 bitmap,
+        ' so with that file the whole Photos.sqlite parse fails here.
         If photosSqlite Then
             Sql("PhotoData/Photos.sqlite",
                 "CREATE TABLE ZGENERICASSET (Z_PK INTEGER, ZTITLE TEXT, ZDIRECTORY TEXT, ZFILENAME TEXT, ZDATECREATED REAL, ZTHUMBNAILINDEX INTEGER)",
@@ -94,7 +96,7 @@ Friend Class TestDevice
     End Function
 
     ''' <summary>The local file behind a path of the device.</summary>
-    Public Function Local(devicePath As String) As String
+    Private Function Local(devicePath As String) As String
         Dim file As String = Path.Combine(Folder, devicePath)
         Directory.CreateDirectory(Path.GetDirectoryName(file))
         Return file
