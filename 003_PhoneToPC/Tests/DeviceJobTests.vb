@@ -321,9 +321,9 @@ Public Class DeviceJobTests
     End Sub
 
     <Theory>
-    <InlineData(True, "", "Holiday (Album)", "IMG_0002")>
-    <InlineData(False, "", "Camera Roll", "IMG_0001.JPG IMG_0002.JPG")>
-    <InlineData(True, "ZGENERICALBUM", "Camera Roll", "IMG_0001.JPG IMG_0002.JPG")>
+    <InlineData(True, "", "Holiday (Album)", "IMG_0002 0 255 0")>
+    <InlineData(False, "", "Camera Roll", "IMG_0001.JPG IMG_0002.JPG 254 0 0")>
+    <InlineData(True, "ZGENERICALBUM", "Camera Roll", "IMG_0001.JPG IMG_0002.JPG 254 0 0")>
     Public Sub PhotosTabShowsTheAlbumsTheirThumbnailsAndAPhoto(photosSqlite As Boolean, missingTable As String, album As String, thumbnails As String)
         Using device As New TestDevice(MediaLibrary, photosSqlite:=photosSqlite)
             If missingTable <> "" Then device.Sql("PhotoData/Photos.sqlite", "DROP TABLE " & missingTable)
@@ -337,7 +337,10 @@ Public Class DeviceJobTests
                            photos.lv_PhotoAlbums.Items(0).Selected = True
                        End Sub)
             window.Until(Function() photos.lvThumbnails.Items.Count > 0)
-            Assert.Equal(thumbnails, window.Read(Function() String.Join(" ", photos.lvThumbnails.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(t) t))))
+            Assert.Equal(thumbnails, window.Read(Function()
+                                                     Dim first As Color = CType(photos.lvThumbnails.LargeImageList.Images(photos.lvThumbnails.Items(0).ImageKey), Bitmap).GetPixel(20, 20)
+                                                     Return String.Join(" ", photos.lvThumbnails.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(t) t)) & " " & first.R & " " & first.G & " " & first.B
+                                                 End Function))
             window.Act(Sub() photos.lvThumbnails.Items(0).Selected = True)
             window.Until(Function() photos.picBx_LargePicture.Image IsNot Nothing)
             Assert.True(window.Read(Function() CType(photos.picBx_LargePicture.Image, Bitmap).GetPixel(4, 4).R > 200))

@@ -8,7 +8,7 @@ Imports System.Text
 ''' even ones Jazz; tiny MP3 files whose byte 10 is the track's number; Song 1 has artwork where
 ''' the kind keeps it) and the playlist "Test iPhone" holding them last to first (none when
 ''' n = 0); DCIM photos IMG_0001/2.JPG, a DCIM video IMG_0003.MOV and, if asked, Photos.sqlite with
-''' the album "Holiday" holding IMG_0002. Dispose deletes the folder.
+''' the album "Holiday" holding IMG_0002, whose green thumbnail is the first of 120x120.ithmb. Dispose deletes the folder.
 ''' </summary>
 Friend Class TestDevice
     Implements IDisposable
@@ -65,9 +65,9 @@ Friend Class TestDevice
         Write("DCIM/100APPLE/IMG_0001.JPG", Picture(Imaging.ImageFormat.Jpeg))
         Write("DCIM/100APPLE/IMG_0002.JPG", Picture(Imaging.ImageFormat.Jpeg))
         Write("DCIM/100APPLE/IMG_0003.MOV", Encoding.ASCII.GetBytes("not really a movie"))
-        ' No PhotoData/Thumbnails/120x120.ithmb: Mono's libgdiplus cannot lock a 16-bit RGB555 bitmap,
-        ' so with that file the whole Photos.sqlite parse fails here.
         If photosSqlite Then
+            ' One 28828-byte thumbnail record: 120 x 120 RGB555 pixels, all green (&H03E0), and 28 trailing bytes.
+            Write("PhotoData/Thumbnails/120x120.ithmb", Enumerable.Range(0, 28828).Select(Function(b) If(b >= 28800, 0, If(b Mod 2 = 0, &HE0, &H3))).Select(Function(b) CByte(b)).ToArray())
             Sql("PhotoData/Photos.sqlite",
                 "CREATE TABLE ZGENERICASSET (Z_PK INTEGER, ZTITLE TEXT, ZDIRECTORY TEXT, ZFILENAME TEXT, ZDATECREATED REAL, ZTHUMBNAILINDEX INTEGER)",
                 "INSERT INTO ZGENERICASSET VALUES (9, 'IMG_0002', 'DCIM/100APPLE', 'IMG_0002.JPG', 581079600, 0)",

@@ -578,7 +578,6 @@ Public Class ArtworkMethods
 
     Private Shared Function getArtworkAsBitmap(ByVal thisSubData As PodSubImageData, ByRef thisPod As PodObject)
 
-        Dim bitMapData As System.Drawing.Imaging.BitmapData
         Dim inByte As Byte() = Nothing
 
         Dim pixelFormatOfImage As Imaging.PixelFormat = Imaging.PixelFormat.Format16bppRgb565
@@ -610,12 +609,7 @@ Public Class ArtworkMethods
 
         End If
 
-        Dim four As Double = 1
-        Dim ThisPEC_bmp As Bitmap = New Bitmap(thisSubData.imageWidth + thisSubData.horizontalPadding, thisSubData.imageHeight + thisSubData.verticalPadding, pixelFormatOfImage)
-        bitMapData = ThisPEC_bmp.LockBits(New Rectangle(0, 0, thisSubData.imageWidth + thisSubData.horizontalPadding, thisSubData.imageHeight + thisSubData.verticalPadding), Imaging.ImageLockMode.ReadWrite, pixelFormatOfImage)
-        Dim Instance2 As Int32 = CInt(thisSubData.imageSize * four)
-        System.Runtime.InteropServices.Marshal.Copy(inByte, 0, bitMapData.Scan0, Instance2)
-        ThisPEC_bmp.UnlockBits(bitMapData)
+        Dim ThisPEC_bmp As Bitmap = bitmapFrom16bppPixels(inByte, thisSubData.imageWidth + thisSubData.horizontalPadding, thisSubData.imageHeight + thisSubData.verticalPadding, pixelFormatOfImage)
 
         Return ThisPEC_bmp
 
@@ -660,12 +654,7 @@ Public Class ArtworkMethods
             Else
 
                 'bitmap
-                Dim four As Double = 1
-                Dim bmpImg As Bitmap = New Bitmap(mai.sub_rect_width + mai.sub_rect_origin_x, mai.sub_rect_height + mai.sub_rect_origin_y, Imaging.PixelFormat.Format16bppArgb1555)
-                Dim bitMapData2 As System.Drawing.Imaging.BitmapData = bmpImg.LockBits(New Rectangle(0, 0, mai.sub_rect_width + mai.sub_rect_origin_x, mai.sub_rect_height + mai.sub_rect_origin_y), Imaging.ImageLockMode.ReadWrite, Imaging.PixelFormat.Format16bppArgb1555)
-                System.Runtime.InteropServices.Marshal.Copy(thumbData, 0, bitMapData2.Scan0, mai.length)
-                bmpImg.UnlockBits(bitMapData2)
-                Return bmpImg
+                Return bitmapFrom16bppPixels(thumbData, mai.sub_rect_width + mai.sub_rect_origin_x, mai.sub_rect_height + mai.sub_rect_origin_y, Imaging.PixelFormat.Format16bppArgb1555)
 
             End If
 

@@ -275,6 +275,7 @@ Public Class PodImageData
         ' Output size comes from the converter, because conversion can change the dimensions
         ' per correlation ID.
         Dim bmpRect As New Rectangle(0, 0, YUVImageConverter.outputWidth(imgSubData.correlationID, imgWidth + imgPadH), YUVImageConverter.outputHeight(imgSubData.correlationID, imgHeight + imgPadV))
+        If pformat <> Imaging.PixelFormat.Format24bppRgb Then Return bitmapFrom16bppPixels(iThumbData, bmpRect.Width, bmpRect.Height, pformat)
         Dim bmp As New Bitmap(bmpRect.Width, bmpRect.Height, pformat)
         Dim bmpData As System.Drawing.Imaging.BitmapData = bmp.LockBits(bmpRect, Imaging.ImageLockMode.ReadWrite, pformat)
 

@@ -190,6 +190,36 @@ Public Class Utilities
     Return "?utm_source=Pod+to+PC&utm_medium=desktop+app&utm_campaign=Pod+to+PC+" + My.Application.Info.Version.ToString
   End Function
 
+  ''' <summary>
+  ''' A Format32bppArgb bitmap of 16-bit pixels (little-endian, laid out in rows of the stride that a
+  ''' 16-bit bitmap has), since Mono cannot lock 16-bit bitmaps. Each 5-bit or 6-bit channel is widened
+  ''' by repeating its top bits; the 1-bit alpha of Format16bppArgb1555 becomes 0 or 255. Pixels that
+  ''' the data does not reach are 0, as in a new bitmap.
+  ''' </summary>
+  Public Shared Function bitmapFrom16bppPixels(ByVal pixels As Byte(), ByVal width As Integer, ByVal height As Integer, ByVal format As Imaging.PixelFormat) As Bitmap
+    Dim stride As Integer = (width * 2 + 3) And Not 3
+    Dim argb(width * height - 1) As Integer
+    For p As Integer = 0 To argb.Length - 1
+      Dim i As Integer = (p \ width) * stride + (p Mod width) * 2
+      Dim v As Integer = If(i + 1 < pixels.Length, pixels(i) Or (CInt(pixels(i + 1)) << 8), 0)
+      If format = Imaging.PixelFormat.Format16bppRgb565 Then
+        argb(p) = &HFF000000 Or (widen5(v >> 11) << 16) Or ((((v >> 3) And &HFC) Or ((v >> 9) And 3)) << 8) Or widen5(v)
+      Else
+        argb(p) = If(format = Imaging.PixelFormat.Format16bppArgb1555 AndAlso (v And &H8000) = 0, 0, &HFF000000) Or (widen5(v >> 10) << 16) Or (widen5(v >> 5) << 8) Or widen5(v)
+      End If
+    Next
+    Dim bmp As New Bitmap(width, height, Imaging.PixelFormat.Format32bppArgb)
+    Dim bmpData As Imaging.BitmapData = bmp.LockBits(New Rectangle(0, 0, width, height), Imaging.ImageLockMode.WriteOnly, Imaging.PixelFormat.Format32bppArgb)
+    Runtime.InteropServices.Marshal.Copy(argb, 0, bmpData.Scan0, argb.Length)
+    bmp.UnlockBits(bmpData)
+    Return bmp
+  End Function
+
+  ''' <summary>The low 5 bits of v as an 8-bit channel.</summary>
+  Private Shared Function widen5(ByVal v As Integer) As Integer
+    Return ((v And 31) << 3) Or ((v And 31) >> 2)
+  End Function
+
   Public Shared Sub openWebpageURL(ByVal url As String)
     If url Is Nothing Then Throw New System.ApplicationException("can't open a null URL")
     Logviewer.LogEvent("Opening webpage: " & url)

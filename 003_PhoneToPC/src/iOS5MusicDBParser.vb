@@ -178,11 +178,8 @@ Partial Public Class iOS5PhotoDBParser
          ' because of the header we have to do this and then read it into the bmp in portions.
          While reader.Read(antialiasBuffer, 0, arraySize) > 0
             'lets try to make a bmp out of this.
-            Dim tempBmp As New Bitmap(120, 120, PixelFormat.Format16bppRgb555)
-            Dim bmpData As BitmapData = tempBmp.LockBits(New Rectangle(0, 0, 120, 120), ImageLockMode.ReadWrite, PixelFormat.Format16bppRgb555)
             'copy over the pixel information to the bmp
-            Copy(antialiasBuffer, 0, bmpData.Scan0, arraySize - 28)
-            tempBmp.UnlockBits(bmpData)
+            Dim tempBmp As Bitmap = bitmapFrom16bppPixels(antialiasBuffer, 120, 120, PixelFormat.Format16bppRgb555)
             ' Keys count up from 0 in file order, so the n-th record becomes the image keyed "n".
             thumbs.Add(i, tempBmp)
             curCharPointer += 28 + arraySize
