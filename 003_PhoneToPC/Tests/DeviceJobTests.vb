@@ -147,8 +147,8 @@ Public Class DeviceJobTests
         Using device As New TestDevice(kind)
             Dim phone As PodObject = window.Connect(device)
             Assert.Equal(kind, phone.MediaDatabaseType)
-            Assert.Equal({"Song 1/Test Artist/Test Album/Rock False 1", "Song 2/Test Artist/Test Album/Jazz True 2"},
-                         phone.musicLib.Select(Function(t) String.Join("/", t.Name, t.Artist, t.Album, t.Genre) & " " & t.isAlreadyOnPC & " " & File.ReadAllBytes(t.getLocalFilePath())(10)))
+            Assert.Equal({"Song 1/Test Artist/Test Album/Rock 1000 False 1", "Song 2/Test Artist/Test Album/Jazz 2000 True 2"},
+                         phone.musicLib.Select(Function(t) String.Join("/", t.Name, t.Artist, t.Album, t.Genre) & " " & t.byteSize & " " & t.isAlreadyOnPC & " " & File.ReadAllBytes(t.getLocalFilePath())(10)))
             Assert.Equal({"Test iPhone: Song 2, Song 1"}, phone.playlists.Select(Function(p) p.Name & ": " & String.Join(", ", p.TrackList.Select(Function(t) t.Name))))
             Dim summary As P2PSummaryView = window.Form.P2PSummaryView1
             Dim name As String = Path.GetFileName(device.Folder)

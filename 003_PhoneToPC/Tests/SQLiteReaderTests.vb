@@ -11,21 +11,20 @@ Public Class SQLiteReaderTests
 
     <Fact>
     Public Sub LibraryItdbParsesIntoTracksAndPlaylists()
-        Dim itdb As String = DevicePath("iTunes_Control/iTunes/iTunes Library.itlp/Library.itdb")
+        Dim itdb As String = DevicePath(TestDevice.Itlp & "Library.itdb")
+        MakeDb(itdb, TestDevice.LibraryItdbTables)
         MakeDb(itdb,
-            "CREATE TABLE item (pid INTEGER, title TEXT, artist TEXT, album TEXT, composer TEXT, genre TEXT, location TEXT, track_number INTEGER, year INTEGER, total_time_ms INTEGER, file_size INTEGER, is_audio_book INTEGER, is_podcast INTEGER, is_music_video INTEGER, is_ringtone INTEGER, is_tv_show INTEGER, is_movie INTEGER)",
-            "INSERT INTO item VALUES (1001, 'Song One', 'Test Artist', 'Test Album', NULL, 'Rock', 'iTunes_Control/Music/F00/AAAA.mp3', 1, 2011, 185000, 12345, 0, 0, 0, 0, 0, 0), (1002, 'Show Two', 'Host', 'Casts', NULL, 'Talk', 'iTunes_Control/Music/F01/BBBB.mp3', 2, 2011, 200000, 23456, 0, 1, 0, 0, 0, 0)",
-            "CREATE TABLE container (pid INTEGER, name TEXT, is_hidden INTEGER)",
+            "INSERT INTO item (pid, media_kind, is_song, is_podcast, year, total_time_ms, track_number, genre_id, title, artist, album, composer) VALUES (1001, 1, 1, 0, 2011, 185000.0, 1, 1, 'Song One', 'Test Artist', 'Test Album', NULL), (1002, 4, 0, 1, 2011, 200000.0, 2, 0, 'Show Two', 'Host', 'Casts', NULL)",
             "INSERT INTO container VALUES (501, 'Test iPhone', 0), (502, 'Favourites', 0)",
-            "CREATE TABLE item_to_container (item_pid INTEGER, container_pid INTEGER, physical_order INTEGER)",
-            "INSERT INTO item_to_container VALUES (1001, 501, 0), (1002, 501, 1), (1001, 502, 5), (1002, 502, 4)",
-            "CREATE TABLE db_info (primary_container_pid INTEGER)",
-            "INSERT INTO db_info VALUES (501)")
+            "INSERT INTO item_to_container VALUES (1001, 501, 0), (1002, 501, 1), (1001, 502, 5), (1002, 502, 4)")
+        MakeDb(DevicePath(TestDevice.Itlp & "Locations.itdb"), TestDevice.LocationsItdbTables)
+        MakeDb(DevicePath(TestDevice.Itlp & "Locations.itdb"),
+            "INSERT INTO location (item_pid, base_location_id, location, file_size) VALUES (1001, 1, 'F00/AAAA.mp3', 12345), (1002, 4, 'BBBB.mp3', 23456)")
 
         Dim phone As PodObject = ParsedPhone()
-        Assert.Equal({"1001 Song One/Test Artist/Test Album/Rock iTunes_Control/Music/F00/AAAA.mp3 " & P2PMEDIATYPE.P2PMEDIATYPE_Music.ToString,
-                      "1002 Show Two/Host/Casts/Talk iTunes_Control/Music/F01/BBBB.mp3 " & P2PMEDIATYPE.P2PMEDIATYPE_Podcast.ToString},
-                     phone.musicLib.Select(Function(t) t.TrackIDNum & " " & String.Join("/", t.Name, t.Artist, t.Album, t.Genre) & " " & t.FileSource & " " & t.MediaType.ToString))
+        Assert.Equal({"1001 Song One/Test Artist/Test Album/Rock iTunes_Control/Music/F00/AAAA.mp3 12345 " & P2PMEDIATYPE.P2PMEDIATYPE_Music.ToString,
+                      "1002 Show Two/Host/Casts/ Podcasts/BBBB.mp3 23456 " & P2PMEDIATYPE.P2PMEDIATYPE_Podcast.ToString},
+                     phone.musicLib.Select(Function(t) t.TrackIDNum & " " & String.Join("/", t.Name, t.Artist, t.Album, t.Genre) & " " & t.FileSource & " " & t.byteSize & " " & t.MediaType.ToString))
         Assert.Equal({"Test iPhone True 1001,1002", "Favourites False 1002,1001"},
                      phone.playlists.Select(Function(p) p.Name & " " & p.isMasterList & " " & String.Join(",", p.trackIDs)))
         Assert.Equal("Test iPhone", phone.DeviceName)

@@ -48,16 +48,14 @@ Friend Class TestDevice
                     "INSERT INTO container_items VALUES (501, X'" & String.Concat(ids.Reverse().Select(Function(i) BitConverter.ToString(BitConverter.GetBytes(1000L + i)).Replace("-", ""))) & "')")
             End If
         ElseIf kind = P2PDATABASETYPE.P2PDATABASETYPE_iTunesLibraryItlp Then
-            Sql("iTunes_Control/iTunes/iTunes Library.itlp/Library.itdb",
-                "CREATE TABLE item (pid INTEGER, title TEXT, artist TEXT, album TEXT, composer TEXT, genre TEXT, location TEXT, track_number INTEGER, year INTEGER, total_time_ms INTEGER, file_size INTEGER, is_audio_book INTEGER, is_podcast INTEGER, is_music_video INTEGER, is_ringtone INTEGER, is_tv_show INTEGER, is_movie INTEGER)",
-                "CREATE TABLE container (pid INTEGER, name TEXT, is_hidden INTEGER)",
-                "CREATE TABLE item_to_container (item_pid INTEGER, container_pid INTEGER, physical_order INTEGER)",
-                "CREATE TABLE db_info (primary_container_pid INTEGER)", "INSERT INTO db_info VALUES (501)")
+            Sql(Itlp & "Library.itdb", LibraryItdbTables)
+            Sql(Itlp & "Locations.itdb", LocationsItdbTables)
             If tracks > 0 Then
-                Sql("iTunes_Control/iTunes/iTunes Library.itlp/Library.itdb",
-                    "INSERT INTO item VALUES " & values("({1}, 'Song {0}', 'Test Artist', 'Test Album', NULL, '{2}', 'iTunes_Control/Music/F00/S{0}.mp3', {0}, 2011, {3}, {4}, 0, 0, 0, 0, 0, 0)"),
+                Sql(Itlp & "Library.itdb",
+                    "INSERT INTO item (pid, media_kind, is_song, year, total_time_ms, track_number, genre_id, title, artist, album) VALUES " & values("({1}, 1, 1, 2011, {3}.0, {0}, 2 - {0} % 2, 'Song {0}', 'Test Artist', 'Test Album')"),
                     "INSERT INTO container VALUES (501, 'Test iPhone', 0)",
                     "INSERT INTO item_to_container VALUES " & values("({1}, 501, {5})"))
+                Sql(Itlp & "Locations.itdb", "INSERT INTO location (item_pid, base_location_id, location, file_size) VALUES " & values("({1}, 1, 'F00/S{0}.mp3', {4})"))
             End If
         Else
             Write("iTunes_Control/iTunes/iTunesDB", ITunesDB(ids))
@@ -77,6 +75,22 @@ Friend Class TestDevice
                 "CREATE TABLE Z_6ASSETS (Z_6ALBUMS INTEGER, Z_11ASSETS INTEGER)", "INSERT INTO Z_6ASSETS VALUES (1, 9)")
         End If
     End Sub
+
+    Friend Const Itlp As String = "iTunes_Control/iTunes/iTunes Library.itlp/"
+
+    ''' <summary>The tables of Library.itdb as iTunes writes them (the columns read here), with its genres Rock (1) and Jazz (2).</summary>
+    Friend Shared ReadOnly LibraryItdbTables As String() = {
+        "CREATE TABLE item (pid INTEGER NOT NULL, media_kind INTEGER, is_song INTEGER DEFAULT 0, is_audio_book INTEGER DEFAULT 0, is_music_video INTEGER DEFAULT 0, is_movie INTEGER DEFAULT 0, is_tv_show INTEGER DEFAULT 0, is_ringtone INTEGER DEFAULT 0, is_podcast INTEGER DEFAULT 0, year INTEGER DEFAULT 0, total_time_ms REAL DEFAULT 0, track_number INTEGER DEFAULT 0, genre_id INTEGER DEFAULT 0, title TEXT, artist TEXT, album TEXT, composer TEXT, PRIMARY KEY (pid))",
+        "CREATE TABLE genre_map (id INTEGER NOT NULL, genre TEXT NOT NULL UNIQUE, PRIMARY KEY (id))", "INSERT INTO genre_map VALUES (1, 'Rock'), (2, 'Jazz')",
+        "CREATE TABLE container (pid INTEGER NOT NULL, name TEXT, is_hidden INTEGER DEFAULT 0, PRIMARY KEY (pid))",
+        "CREATE TABLE item_to_container (item_pid INTEGER, container_pid INTEGER, physical_order INTEGER)",
+        "CREATE TABLE db_info (pid INTEGER NOT NULL, primary_container_pid INTEGER, PRIMARY KEY (pid))", "INSERT INTO db_info VALUES (1, 501)"}
+
+    ''' <summary>The tables of Locations.itdb as iTunes writes them, with their base locations.</summary>
+    Friend Shared ReadOnly LocationsItdbTables As String() = {
+        "CREATE TABLE location (item_pid INTEGER NOT NULL, sub_id INTEGER NOT NULL DEFAULT 0, base_location_id INTEGER DEFAULT 0, location_type INTEGER, location TEXT, extension INTEGER, kind_id INTEGER DEFAULT 0, date_created INTEGER DEFAULT 0, file_size INTEGER DEFAULT 0, PRIMARY KEY (item_pid, sub_id))",
+        "CREATE TABLE base_location (id INTEGER NOT NULL, path TEXT NOT NULL, PRIMARY KEY (id))",
+        "INSERT INTO base_location VALUES (1, 'iTunes_Control/Music'), (4, 'Podcasts'), (6, 'iTunes_Control/Ringtones')"}
 
     ''' <summary>The iTunes library XML that the iTunes stand-in names: it holds "Song 2" of Test Artist / Test Album.</summary>
     Public Shared Function ITunesLibraryXml() As String

@@ -32,13 +32,15 @@ Public Class sqliteDBParser
         Dim tracks As New List(Of PodMusicTrack)
         Dim playlists As New List(Of PodPlaylist)
         Try
-            Dim itdbPath As String
+            Dim itdbPath As String, locationsPath As String
             If thisIPod.isIPhone Then
                 itdbPath = iPhoneImporter.loadTempFileFromDevice("/iTunes_Control/iTunes/iTunes Library.itlp/Library.itdb", thisIPod.iphoneObject, 0, False)
+                locationsPath = iPhoneImporter.loadTempFileFromDevice("/iTunes_Control/iTunes/iTunes Library.itlp/Locations.itdb", thisIPod.iphoneObject, 0, False)
             Else
                 itdbPath = Path.Combine(thisIPod.driveInfo.Name, "iPod_Control\iTunes\iTunes Library.itlp\Library.itdb")
+                locationsPath = Path.Combine(thisIPod.driveInfo.Name, "iPod_Control\iTunes\iTunes Library.itlp\Locations.itdb")
             End If
-            getItems(itdbPath, tracks)
+            getItems(itdbPath, locationsPath, tracks)
             getPlaylists(itdbPath, playlists)
         Catch ex As Exception
             LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Error, "**ERROR LOADING Library.itdb**  " & ex.ToString)
@@ -49,11 +51,21 @@ Public Class sqliteDBParser
     End Sub
 
     ''' <summary>
-    ''' location is the file's path from the device root, e.g. "iTunes_Control/Music/F00/ABCD.mp3".
+    ''' The genre comes from genre_map by the item's genre_id. Locations.itdb gives the file's size and
+    ''' its path from the device root, the base_location path and the location joined, e.g.
+    ''' "iTunes_Control/Music" and "F00/ABCD.mp3".
     ''' </summary>
-    Private Sub getItems(ByVal itdbPath As String, ByVal tracks As List(Of PodMusicTrack))
-        Dim sqlConnect As SQLiteConnection = Nothing
-        Dim sqlReader As SQLiteDataReader = loadSQLiteReader(itdbPath, "item", sqlConnect)
+    Private Sub getItems(ByVal itdbPath As String, ByVal locationsPath As String, ByVal tracks As List(Of PodMusicTrack))
+        Dim sqlConnect As New SQLiteConnection("Data Source=" & itdbPath & ";")
+        sqlConnect.Open()
+        Dim sqlCommand As SQLiteCommand = sqlConnect.CreateCommand
+        sqlCommand.CommandText = "ATTACH DATABASE @locations AS locations"
+        sqlCommand.Parameters.AddWithValue("@locations", locationsPath)
+        sqlCommand.ExecuteNonQuery()
+        sqlCommand.CommandText = "SELECT item.*, genre_map.genre, base_location.path || '/' || location.location AS location, location.file_size FROM item " &
+            "LEFT JOIN genre_map ON genre_map.id = item.genre_id LEFT JOIN locations.location ON location.item_pid = item.pid " &
+            "LEFT JOIN locations.base_location ON base_location.id = location.base_location_id"
+        Dim sqlReader As SQLiteDataReader = sqlCommand.ExecuteReader
         While sqlReader.Read
             Dim track As New PodMusicTrack(thisIPod, P2PDATABASETYPE.P2PDATABASETYPE_iTunesLibraryItlp)
             track.TrackIDNum = polishRawSQLLong(sqlReader("pid"))
