@@ -60,11 +60,16 @@ Public Class MainWindow
         Act(Sub() Form.tabCtrl_MainTabControl.SelectedTab = Form.tab_Songs)
     End Sub
 
-    ''' <summary>Connects the device folder once the previous one is unplugged, and waits until the program has loaded it into its views.</summary>
-    Friend Function Connect(device As TestDevice) As PodObject
+    ''' <summary>Connects the device folder once the previous one is unplugged.</summary>
+    Friend Sub Plug(device As TestDevice)
         Unplugged()
         Environment.SetEnvironmentVariable("PHONETOPC_DEVICE_DIR", device.Folder)
         Call New iPhoneManager().Initialize()
+    End Sub
+
+    ''' <summary>Connects the device folder, and waits until the program has loaded it into its views.</summary>
+    Friend Function Connect(device As TestDevice) As PodObject
+        Plug(device)
         Dim phone As PodObject = Nothing
         Until(Function()
                   phone = ConnectedDeviceHandler.SharedInstance.SelectedDevice
@@ -111,6 +116,15 @@ Public Class MainWindow
         Return found
     End Function
 
+    ''' <summary>Closes, each on its own thread, the modal dialogs and message boxes that are open, and tells how many there were.</summary>
+    Public Function CloseDialogs() As Integer
+        Dim open As Form() = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible).ToArray()
+        For Each f As Form In open
+            f.BeginInvoke(New Action(AddressOf f.Close))
+        Next
+        Return open.Length
+    End Function
+
     ''' <summary>Waits until the program has dropped the last device, whose folder its test deleted.</summary>
     Private Sub Unplugged()
         Until(Function() Not GlobalVars.connectedDevices.ToArray().Cast(Of PodObject).Any(Function(d) d.isFinishedParsing))
@@ -129,6 +143,7 @@ End Class
 
 <Collection("Device")>
 Public Class DeviceJobTests
+    Implements IDisposable
 
     Private Const MediaLibrary As P2PDATABASETYPE = P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite
     Private ReadOnly window As MainWindow
@@ -137,6 +152,15 @@ Public Class DeviceJobTests
     Public Sub New(window As MainWindow)
         Me.window = window
         media = window.Form.P2PMediaView1
+    End Sub
+
+    ''' <summary>
+    ''' Closes what a failed test leaves open: its dialogs and message boxes, and a transfer, whose thread goes
+    ''' on to open the completion and registration dialogs and at its end enables the playlists again. Left open, they fail the next test, and a window
+    ''' still running beside those that later tests build on other threads can hang the run.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        window.Until(Function() window.CloseDialogs() = 0 AndAlso GlobalVars.globalPlaylistTableHanlder.lv_playlists.Enabled)
     End Sub
 
     <Theory>
@@ -198,6 +222,9 @@ Public Class DeviceJobTests
             Assert.Equal({"Song 2", "Song 1"}, Shown())
             window.Act(clickHeader)
             Assert.Equal({"Song 1", "Song 2"}, Shown())
+            Dim time As Integer = window.Read(Function() media.PodMusicTrackDataGridView.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.DataPropertyName = "Time").Index)
+            window.Act(Sub() Raise(media.PodMusicTrackDataGridView, "OnColumnHeaderMouseClick", New DataGridViewCellMouseEventArgs(time, -1, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))))
+            Assert.Equal({"Song 1", "Song 2"}, Shown())
 
             window.Act(Sub()
                            media.selectAll.PerformClick()
@@ -254,6 +281,7 @@ Public Class DeviceJobTests
     Public Sub TransferCopiesByThePatternImportsIntoITunesAndStopsAfterElevenUnregistered()
         Using device As New TestDevice(MediaLibrary, 12)
             Dim phone As PodObject = window.Connect(device)
+            File.Delete(Path.Combine(device.Folder, "iTunes_Control/Music/F00/S3.mp3"))
             window.Act(Sub()
                            media.selectAll.PerformClick()
                            media.checkSelected.PerformClick()
@@ -261,21 +289,22 @@ Public Class DeviceJobTests
                            media.btn_Transfer.PerformClick()
                        End Sub)
             Dim complete As DLG_TransferComplete = window.Dialog(Of DLG_TransferComplete)()
-            Assert.Equal("10 11 0", window.Read(Function() complete.successes & " " & complete.playlistAdds & " " & complete.fails))
+            Assert.Equal("9 10 1", window.Read(Function() complete.successes & " " & complete.playlistAdds & " " & complete.fails))
             window.Act(Sub() complete.OK_Button.PerformClick())
             Dim nag As DLG_RegisterNow = window.Dialog(Of DLG_RegisterNow)()
             window.Until(Function() nag.btn_Close.Enabled)
             window.Act(Sub() nag.btn_Close.PerformClick())
 
-            ' Song 2 is in iTunes already, so it is only added to the playlist; Song 12 is past the unregistered limit.
-            Dim copied As Integer() = {1, 3, 4, 5, 6, 7, 8, 9, 10, 11}
+            ' Song 2 is in iTunes already, so it is only added to the playlist; Song 3's file is missing on the
+            ' device, so it fails; Song 12 is past the unregistered limit.
+            Dim copied As Integer() = {1, 4, 5, 6, 7, 8, 9, 10, 11}
             Assert.Equal(copied, copied.Where(Function(i) File.ReadAllBytes(Path.Combine(window.Destination, "Test Artist\Test Album\" & i.ToString("00") & " Song " & i & ".mp3"))(10) = i))
-            Assert.Equal(10, Directory.GetFiles(window.Destination, "*", SearchOption.AllDirectories).Length)
+            Assert.Equal(9, Directory.GetFiles(window.Destination, "*", SearchOption.AllDirectories).Length)
             Assert.Equal({"Song 12"}, phone.musicLib.Where(Function(t) t.IsChecked).Select(Function(t) t.Name))
             Dim iTunes As iTunesLib.iTunesApp = GlobalVars.iTApp
-            Assert.Equal(11, iTunes.LibraryPlaylist.Tracks.Count)
-            Assert.Equal("Test Artist/Test Album", iTunes.LibraryPlaylist.Tracks(2).Artist & "/" & iTunes.LibraryPlaylist.Tracks(2).Album)
-            Assert.Equal(11, iTunes.LibrarySource.Playlists.ItemByName("From Phone").Tracks.Count)
+            Assert.Equal(10, iTunes.LibraryPlaylist.Tracks.Count)
+            Assert.Equal("Song 1/Test Artist/Test Album", iTunes.LibraryPlaylist.Tracks(2).Name & "/" & iTunes.LibraryPlaylist.Tracks(2).Artist & "/" & iTunes.LibraryPlaylist.Tracks(2).Album)
+            Assert.Equal(10, iTunes.LibrarySource.Playlists.ItemByName("From Phone").Tracks.Count)
         End Using
     End Sub
 
@@ -307,7 +336,12 @@ Public Class DeviceJobTests
                            video.PreviewFileToolStripMenuItem.PerformClick()
                        End Sub)
             Assert.Equal("not really a movie", File.ReadAllText(window.Read(Function() video.qt_videoPreview.URL)))
-            ' Export: the file dialog is answered as its user does, and the copy runs on a thread of its own.
+            ' A right-click on the row opens the menu with Export. The file dialog is answered as its user
+            ' does, and the copy runs on a thread of its own.
+            Assert.True(window.Read(Function()
+                                        Raise(video.DataGridView1, "OnCellMouseClick", New DataGridViewCellMouseEventArgs(0, 0, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)))
+                                        Return video.ContextMenuStrip1.Visible
+                                    End Function))
             Dim exported As String = Path.Combine(window.Destination, "exported.mov")
             window.Form.BeginInvoke(New Action(AddressOf video.ExportFileToToolStripMenuItem.PerformClick))
             Dim saveAs As Form = window.Dialog(Of Form)(Function(f) f.Modal)
@@ -368,6 +402,27 @@ Public Class DeviceJobTests
             Dim phone As PodObject = window.Connect(device)
             Assert.Empty(phone.musicLib)
             Assert.Equal("Test iPhone 2", phone.playlists.Single().Name & " " & phone.playlists.Single().trackIDs.Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BeforeAnyDeviceSortingAndTheCheckedTracksFindAnEmptyList()
+        window.Act(Sub()
+                       Using view As New P2PMediaView
+                           Raise(view.PodMusicTrackDataGridView, "OnColumnHeaderMouseClick", New DataGridViewCellMouseEventArgs(2, -1, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))
+                           Assert.Empty(view.CheckedTracks)
+                       End Using
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub APhoneWithoutAMusicDatabaseIsListedOnceItsMessagesAreAnswered()
+        Using device As New TestDevice(P2PDATABASETYPE.P2PDATABASETYPE_iTunesDB)
+            File.Delete(Path.Combine(device.Folder, "iTunes_Control/iTunes/iTunesDB"))
+            window.Plug(device)
+            ' The parse error, then the program's messages for a device without a track list.
+            window.Until(Function() window.CloseDialogs() = 0 AndAlso window.Form.cmbxConnectedDevices.Text = Path.GetFileName(device.Folder) AndAlso
+                                    ConnectedDeviceHandler.SharedInstance.SelectedDevice.isFinishedParsing AndAlso Not window.Form.progBar1.Visible)
         End Using
     End Sub
 

@@ -22,7 +22,7 @@ Friend Class TestDevice
             For f = 0 To 417 Step 417 : mp3(f) = &HFF : mp3(f + 1) = &HFB : mp3(f + 2) = &H90 : mp3(f + 3) = &H64 : mp3(f + 10) = CByte(i) : Next
             Write("iTunes_Control/Music/F00/S" & i & ".mp3", mp3)
         Next
-        Dim values = Function(format As String) String.Join(", ", ids.Select(Function(i) String.Format(format, i, 1000 + i, If(i Mod 2 = 1, "Rock", "Jazz"), 180000 + i * 1000, 1000 * i, tracks - i)))
+        Dim values = Function(format As String) String.Join(", ", ids.Select(Function(i) String.Format(format, i, 1000 + i, If(i Mod 2 = 1, "Rock", "Jazz"), Millis(i), 1000 * i, tracks - i)))
         If kind = P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite Then
             Dim art As Byte() = Picture(Imaging.ImageFormat.Png)
             Write("iTunes_Control/iTunes/MediaLibrary-artwork.data", art)
@@ -75,6 +75,11 @@ Friend Class TestDevice
                 "CREATE TABLE Z_6ASSETS (Z_6ALBUMS INTEGER, Z_11ASSETS INTEGER)", "INSERT INTO Z_6ASSETS VALUES (1, 9)")
         End If
     End Sub
+
+    ''' <summary>Song 2 lasts 10:05, so as text its time sorts before the 3:00 plus i seconds of the others.</summary>
+    Private Shared Function Millis(i As Integer) As Integer
+        Return If(i = 2, 605000, 180000 + i * 1000)
+    End Function
 
     Friend Const Itlp As String = "iTunes_Control/iTunes/iTunes Library.itlp/"
 
@@ -148,7 +153,7 @@ Friend Class TestDevice
         For Each i In ids
             Dim mhods As Byte() = {Text(1, "Song " & i), Text(2, ":iTunes_Control:Music:F00:S" & i & ".mp3"), Text(3, "Test Album"), Text(4, "Test Artist"),
                                    Text(5, If(i Mod 2 = 1, "Rock", "Jazz")), Text(6, "MPEG audio file")}.SelectMany(Function(b) b).ToArray()
-            db.AddRange(Record("mhit", &H184, 4, &H184, 8, &H184 + mhods.Length, &HC, 6, &H10, 1000 + i, &H24, 1000 * i, &H28, 180000 + i * 1000,
+            db.AddRange(Record("mhit", &H184, 4, &H184, 8, &H184 + mhods.Length, &HC, 6, &H10, 1000 + i, &H24, 1000 * i, &H28, Millis(i),
                                &H2C, i, &H34, 2011, &H68, 3600000000L, &HD0, 1))
             db.AddRange(mhods)
         Next

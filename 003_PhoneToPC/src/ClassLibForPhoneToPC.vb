@@ -225,6 +225,8 @@ Public Class PodMuiscTrackComparer
         Set(ByVal Value As String)
             If Value = "StatusImage" Then
                 Value = "imageIndexForListItem"
+            ElseIf Value = "Time" Then
+                Value = "timeInSeconds"
             End If
             _propertyName = Value
         End Set

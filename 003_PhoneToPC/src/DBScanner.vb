@@ -351,14 +351,12 @@ Public Class DBScanner
          Dim iTunesDBstr As String
          If thisDevice.isIPhone = True Then
             iTunesDBstr = iPhoneImporter.loadTempFileFromDevice("/iTunes_Control/iTunes/iTunesDB", thisDevice.iphoneObject, 0, False)
-            ' Leaving here returns before the completion event is raised.
-            If iTunesDBstr Is Nothing Then Exit Sub
          Else
             iTunesDBstr = IO.Path.Combine(thisDevice.driveInfo.RootDirectory.ToString, "iPod_Control\iTunes\iTunesDB")
          End If
 
-         ' FileMode.Open throws if the database file is missing; the catch below reports it as a
-         ' parse error.
+         ' FileMode.Open throws if the database file is missing (on an iPhone the path is then
+         ' Nothing); the catch below reports it as a parse error.
          Dim dbFileStream As New FileStream(iTunesDBstr, FileMode.Open)
          ' The tags are four ASCII letters, each one byte in UTF-8, so ReadChars(4) consumes
          ' exactly four bytes; ReadUInt32 reads little-endian.

@@ -228,7 +228,7 @@ Public Class P2PMediaView
         Dim sortableList As New List(Of PodMusicTrack)
         ' The rows are sorted in a separate copy, because trackList is cleared and refilled from
         ' it next.
-        sortableList.AddRange(trackList.List)
+        sortableList.AddRange(trackList.List.Cast(Of PodMusicTrack))
 
 
         sortableList.Sort(pmtComparer)
@@ -245,7 +245,7 @@ Public Class P2PMediaView
         Get
             Dim new_addition As New List(Of PodMusicTrack)
             ' This returns a copy, so callers can change it without touching the grid.
-            new_addition.AddRange(trackList.List)
+            new_addition.AddRange(trackList.List.Cast(Of PodMusicTrack))
             Return new_addition
         End Get
     End Property

@@ -42,6 +42,14 @@ Public Class P2PVideoView
         previewSelectedItem()
     End Sub
 
+    Private Sub DataGridView1_CellMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseClick
+        ' Mono's grid never opens the row template's menu, so a right-click on a row opens it here.
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            DataGridView1.Rows(e.RowIndex).Selected = True
+            ContextMenuStrip1.Show(Cursor.Position)
+        End If
+    End Sub
+
     Private Sub PreviewFileToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles PreviewFileToolStripMenuItem.Click
         previewSelectedItem()
     End Sub

@@ -180,9 +180,10 @@ Public Class TransferSongs
         Try
             If ipodSourceDevice.isIPhone Then
                 LogEvent(4, "copying from iPhone@: " & currentTrack.FileSource.Replace(":", "/") & " ::: to: " & destinationPathFileName)
-                ' A failed device copy returns False without adding to failedTransfers.
+                ' A failed device copy returns False and counts in failedTransfers.
                 If Not ipodSourceDevice.iphoneObject.CopyFromDeviceToComputer(currentTrack.FileSource, destinationPathFileName, "com.apple.afc") Then
                     LogEvent(4, "file not copied from iphone")
+                    failedTransfers += 1
                     Return False
                 End If
             Else
@@ -217,6 +218,7 @@ Public Class TransferSongs
 
         Catch ex As Exception
             LogEvent(4, "!!copyFromPod failed!! from: " & currentTrack.FileSource & " to " & destinationPathFileName & "!!ex: " & ex.ToString)
+            failedTransfers += 1
             Return False
         End Try
 
@@ -401,7 +403,7 @@ Public Class TransferSongs
 
         If thisIITtrack Is Nothing Then Exit Sub
 
-        addMetaDataItem(thisPodTrack.Name, thisPodTrack.Name)
+        addMetaDataItem(thisPodTrack.Name, thisIITtrack.Name)
         Try
 
             ' Update the basic ID3 tags

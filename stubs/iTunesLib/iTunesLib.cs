@@ -93,12 +93,14 @@ namespace iTunesLib
 
 	public class iTunesAppClass : iTunesApp, IITSource, IITPlaylistCollection
 	{
-		private readonly LibraryPlaylist library = new LibraryPlaylist();
+		private LibraryPlaylist library = new LibraryPlaylist();
 		private readonly List<Playlist> playlists = new List<Playlist>();
 
+		// Like iTunes, it starts whatever its library XML holds: an unreadable one leaves the library empty.
 		public iTunesAppClass()
 		{
-			library.Load(LibraryXMLPath);
+			try { library.Load(LibraryXMLPath); }
+			catch (Exception) { library = new LibraryPlaylist(); }
 		}
 
 		public bool ForceToForegroundOnDialog { get; set; }
