@@ -49,7 +49,12 @@ namespace MPCrashReporter
 			Button upgrade = new Button();
 			upgrade.Text = "Get the Latest Version";
 			upgrade.AutoSize = true;
-			upgrade.Click += delegate { Process.Start(upgradeUrl); };
+			upgrade.Click += delegate
+			{
+				// Where the URL has no handler (Mono), the desktop's opener takes it.
+				try { Process.Start(upgradeUrl); }
+				catch (Exception) { Process.Start("xdg-open", upgradeUrl); }
+			};
 
 			FlowLayoutPanel buttons = new FlowLayoutPanel();
 			buttons.FlowDirection = FlowDirection.RightToLeft;

@@ -68,6 +68,8 @@ Public Class BackupJobsTests
             month.SelectedDates.Add(New Date(2019, 6, 3))
             CType(GetType(Pabo.Calendar.MonthCalendar).GetField("DaySelected", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(month), Pabo.Calendar.DaySelectedEventHandler).Invoke(month, New Pabo.Calendar.DaySelectedEventArgs())
             Assert.Equal({"Conference Hall two days"}, Column(events, "Summary", "Location", "Description"))
+            SelectRow(events, 0)
+            Assert.Equal("Hall", Find(Of Label)(explorer, "lbl_location").Text)
         End Using
     End Sub
 
@@ -106,15 +108,17 @@ Public Class BackupJobsTests
         Using w As New BackupsWindow, backup As TestBackup = FullBackup(w.Root)
             Dim explorer As SMSBackupExplorer = w.Show().Open(Of SMSBackupExplorer)("tab_SMS")
             Assert.Equal({"Anna Smith", "Bob Jones"}, Column(Find(Of DataGridView)(explorer, "dg_Contact"), "Name"))
-            Assert.Equal({"Hi Anna", "Hi yourself"}, Column(Find(Of DataGridView)(explorer, "dg_SMSDisplay"), "Message"))
+            Assert.Equal({"Hi Anna", "Hi yourself", "New phone?", "Yes!"}, Column(Find(Of DataGridView)(explorer, "dg_SMSDisplay"), "Message"))
             Dim exported As String = Path.Combine(w.Config, "anna.txt")
             Using AnswerFileDialog(exported)
                 Find(Of Button)(explorer, "Button1").PerformClick()
             End Using
-            Dim sent As Date = New Date(2019, 6, 1, 10, 0, 0, DateTimeKind.Utc).ToLocalTime(), answered As Date = sent.AddMinutes(1)
-            Assert.Equal({"Conversation with: Anna Smith", "",
-                          "You: " & sent.ToShortDateString() & " - " & sent.ToShortTimeString() & ":  Hi Anna",
-                          "Anna Smith: " & answered.ToShortDateString() & " - " & answered.ToShortTimeString() & ":  Hi yourself"}, File.ReadAllLines(exported))
+            Dim at = Function(minute As Integer)
+                         Dim sent As Date = New Date(2019, 6, 1, 10, minute, 0, DateTimeKind.Utc).ToLocalTime()
+                         Return sent.ToShortDateString() & " - " & sent.ToShortTimeString()
+                     End Function
+            Assert.Equal({"Conversation with: Anna Smith", "", "You: " & at(0) & ":  Hi Anna", "Anna Smith: " & at(1) & ":  Hi yourself",
+                          "Anna Smith: " & at(3) & ":  New phone?", "You: " & at(4) & ":  Yes!"}, File.ReadAllLines(exported))
         End Using
     End Sub
 
@@ -272,7 +276,8 @@ Public Class BackupJobsTests
         Return backup
     End Function
 
-    ' Dates: 2001-epoch 581076000 = Unix 1559383200 = 2019-06-01 10:00 UTC.
+    ' Dates: 2001-epoch 581076000 = Unix 1559383200 = 2019-06-01 10:00 UTC. In sms.db an SMS (with an address) holds
+    ' Unix time, an iMessage (madrid_handle; madrid_flags 12289 received, 36869 sent) seconds from 2001.
     Private Shared ReadOnly Databases As New Dictionary(Of String, String()) From {
         {"Library/AddressBook/AddressBook.sqlitedb", SQLiteReaderTests.AddressBookSql},
         {"Library/AddressBook/AddressBookImages.sqlitedb", {
@@ -293,7 +298,8 @@ Public Class BackupJobsTests
             "INSERT INTO ZNOTE VALUES (1, 'Shopping', 10, 581076000, 581079600), (2, 'Todo', 11, 581076000, 581079600)"}},
         {"Library/SMS/sms.db", {
             "CREATE TABLE message (ROWID INTEGER PRIMARY KEY, address TEXT, date INTEGER, text TEXT, flags INTEGER, group_id INTEGER NOT NULL, UIFlags INTEGER NOT NULL, madrid_handle TEXT, madrid_roomname TEXT, madrid_flags INTEGER)",
-            "INSERT INTO message VALUES (1, '+15551230001', 581076000, 'Hi Anna', 3, 1, 0, NULL, NULL, 0), (2, '+15551230001', 581076060, 'Hi yourself', 2, 1, 0, NULL, NULL, 0), (3, '5551230002', 581076120, 'Bob here', 2, 2, 0, NULL, NULL, 0)",
+            "INSERT INTO message VALUES (1, '+15551230001', 1559383200, 'Hi Anna', 3, 1, 0, NULL, NULL, 0), (2, '+15551230001', 1559383260, 'Hi yourself', 2, 1, 0, NULL, NULL, 0), (3, '5551230002', 1559383320, 'Bob here', 2, 2, 0, NULL, NULL, 0)",
+            "INSERT INTO message VALUES (4, NULL, 581076180, 'New phone?', 0, 0, 0, '+15551230001', NULL, 12289), (5, NULL, 581076240, 'Yes!', 0, 0, 0, '+15551230001', NULL, 36869)",
             "CREATE TABLE group_member (group_id INTEGER, address TEXT)",
             "INSERT INTO group_member VALUES (1, '+15551230001'), (2, '5551230002')"}},
         {"Library/Safari/Bookmarks.db", {

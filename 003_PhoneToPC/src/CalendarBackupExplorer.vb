@@ -444,8 +444,8 @@ Public Class CalendarBackupExplorer
     End Sub
 
     ''' <summary>
-    ''' All-day events show dates only and timed ones show date and time; location and repeats are
-    ''' not filled here.
+    ''' All-day events show dates only and timed ones show date and time; repeats are not filled
+    ''' here.
     ''' </summary>
     Private Sub displayEventDetails(ByRef thisEvent As CalendarEventItem)
         If thisEvent Is Nothing Then
@@ -453,6 +453,7 @@ Public Class CalendarBackupExplorer
             lbl_startDate.Text = ""
             lbl_EndDate.Text = ""
             lbl_eventDetails.Text = ""
+            lbl_location.Text = ""
             Exit Sub
         End If
 
@@ -466,6 +467,7 @@ Public Class CalendarBackupExplorer
         End If
 
         lbl_eventDetails.Text = thisEvent._description
+        lbl_location.Text = thisEvent.Location
 
     End Sub
 

@@ -84,10 +84,15 @@ Public Class SMSBackupExplorer
             Dim msg As New SMSMessageItem()
             msg._flags = sqliteDBParser.polishSQLUInt(reader("flags"))
             Dim rowID As UInteger = CUInt(reader("ROWID"))
-            msg._date = sqliteDBParser.polishSQLDate(reader("date")).ToLocalTime()
             msg._groupID = CUInt(reader("group_id"))
             msg._message = sqliteDBParser.polishSQLStr(reader("text"))
             msg._contactAddress = sqliteDBParser.polishSQLStr(reader("address"))
+            ' An SMS row (one with an address) holds Unix time; an iMessage row, seconds from 2001.
+            If msg._contactAddress Is Nothing Then
+                msg._date = sqliteDBParser.polishSQLDate(reader("date")).ToLocalTime()
+            Else
+                msg._date = sqliteDBParser.polishSQLDateFrom1970(reader("date")).ToLocalTime()
+            End If
             msg.MadridRoomName = sqliteDBParser.polishSQLStr(reader("madrid_roomname"))
             msg.MadridFlags = sqliteDBParser.polishSQLUInt(reader("madrid_flags"))
             msg.UIFlags = CUInt(reader("UIFlags"))

@@ -107,12 +107,13 @@ Public Class SMSMessageItem
     End Property
     Public ReadOnly Property OwnerIsSelf() As Boolean
         Get
-            ' Nonzero MadridFlags take precedence over _flags; only when they are zero does _flags
-            ' = 2 mean the owner sent it.
+            ' True for a message that the contact wrote, as the callers read it. Nonzero MadridFlags
+            ' take precedence over _flags; only when they are zero does _flags = 2 (a received SMS)
+            ' give True.
             If _madridFlags > 0 Then
-                ' Nonzero converts to True. For example, 5 And 4 = 4 gives True, and 3 And 4 = 0
-                ' gives False.
-                Return _madridFlags And 4
+                ' Bit 4 marks a sent iMessage: a received one (12289) gives True, a sent one (36869)
+                ' False.
+                Return (_madridFlags And 4) = 0
             Else
                 Return _flags = 2
             End If

@@ -18,7 +18,7 @@ Namespace Global.MPUpdater
 
         Public Sub checkUrlForUpdate(ByVal url As String)
             Dim newest As String = readNewestVersion()
-            If newest IsNot Nothing AndAlso isNewer(newest, runningVersion()) Then offerDownload(url, newest)
+            If newest IsNot Nothing AndAlso isNewer(newest, runningVersion()) Then offerDownload(url, newest, True)
         End Sub
 
         Public Sub manualUpdateCheck(ByVal url As String)
@@ -26,7 +26,7 @@ Namespace Global.MPUpdater
             If newest Is Nothing Then
                 MessageBox.Show("The check for updates failed.", "Check for Updates")
             ElseIf isNewer(newest, runningVersion()) Then
-                offerDownload(url, newest)
+                offerDownload(url, newest, False)
             Else
                 MessageBox.Show("You have the newest version (" & runningVersion() & ").", "Check for Updates")
             End If
@@ -60,14 +60,13 @@ Namespace Global.MPUpdater
             Return Nothing
         End Function
 
-        Private Sub offerDownload(ByVal url As String, ByVal newest As String)
-            If MessageBox.Show("Version " & newest & " is available (you have " & runningVersion() & "). Open the download page and close the program?", "Check for Updates", MessageBoxButtons.YesNo) = DialogResult.Yes Then
-                Try
-                    Process.Start(url)
-                    shouldCloseProgram = True
-                Catch ex As Exception
-                    MessageBox.Show("Could not open " & url & ": " & ex.Message, "Check for Updates")
-                End Try
+        ''' <summary>
+        ''' Only the check at start-up closes the program after opening the page, so only its offer says so.
+        ''' </summary>
+        Private Sub offerDownload(ByVal url As String, ByVal newest As String, ByVal closesProgram As Boolean)
+            If MessageBox.Show("Version " & newest & " is available (you have " & runningVersion() & "). Open the download page" & If(closesProgram, " and close the program", "") & "?", "Check for Updates", MessageBoxButtons.YesNo) = DialogResult.Yes Then
+                Global.PhoneToPC.Utilities.openWebpageURL(url)
+                shouldCloseProgram = closesProgram
             End If
         End Sub
 

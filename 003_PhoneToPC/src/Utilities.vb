@@ -227,13 +227,17 @@ Public Class Utilities
       Process.Start(url)
       Logviewer.LogEvent("done.")
     Catch ex As Exception
-      ' If the default handler fails, Internet Explorer is started from its standard path. The
-      ' message shows the first exception.
+      ' If the default handler fails, Internet Explorer is started from its standard path, and
+      ' failing that the desktop's opener, xdg-open. The message shows the first exception.
       Try
         Process.Start("C:\Program Files\Internet Explorer\iexplore.exe", url)
       Catch ex2 As Exception
-        LogViewer.LogEvent("Failed to open page.  " & ex.ToString)
-        MsgBox(My.Resources.LocalizedResources.txtFailedToOpenWebpage & "  " & ex.ToString)
+        Try
+          Process.Start("xdg-open", url)
+        Catch ex3 As Exception
+          LogViewer.LogEvent("Failed to open page.  " & ex.ToString)
+          MsgBox(My.Resources.LocalizedResources.txtFailedToOpenWebpage & "  " & ex.ToString)
+        End Try
       End Try
     End Try
 
