@@ -1,4 +1,3 @@
-Imports System.Data.SQLite
 Imports System.Drawing
 Imports System.Text
 
@@ -122,14 +121,7 @@ Friend Class TestDevice
     End Function
 
     Public Sub Sql(devicePath As String, ParamArray statements As String())
-        Using connection As New SQLiteConnection("Data Source=" & Local(devicePath))
-            connection.Open()
-            For Each statement As String In statements
-                Using command As New SQLiteCommand(statement, connection)
-                    command.ExecuteNonQuery()
-                End Using
-            Next
-        End Using
+        SQLiteReaderTests.MakeDb(Local(devicePath), statements)
     End Sub
 
     Private Sub Write(devicePath As String, data As Byte())
