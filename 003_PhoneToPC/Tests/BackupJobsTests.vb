@@ -171,6 +171,26 @@ Public Class BackupJobsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ChoosingAnotherBackupShowsItsContactsAndNotes()
+        ' The older backup lacks Bob Jones and the note Shopping.
+        Dim fewer As New Dictionary(Of String, String()) From {
+            {"Library/AddressBook/AddressBook.sqlitedb", {"DELETE FROM ABPerson WHERE ROWID = 2"}}, {"Library/Notes/notes.sqlite", {"DELETE FROM ZNOTE WHERE Z_PK = 1"}}}
+        Using w As New BackupsWindow, older As TestBackup = FullBackup(w.Root, Nothing, #1/2/2018 8:00:00 AM#, fewer), newer As TestBackup = FullBackup(w.Root)
+            w.Show()
+            Dim contacts As AddressBookBackupExplorer = w.Open(Of AddressBookBackupExplorer)("tab_AddressBook")
+            Dim notes As NotesBackupExplorer = w.Open(Of NotesBackupExplorer)("tab_Notes")
+            w.Backups.cmbxBackupSelector.SelectedIndex = 1
+            Assert.Equal({"Anna Smith"}, Column(Find(Of DataGridView)(contacts, "dg_Persons"), "Description"))
+            Assert.Equal({"Todo"}, Column(Find(Of DataGridView)(notes, "dg_Documents"), "Title"))
+            Dim exported As String = Path.Combine(w.Config, "todo.html")
+            Using AnswerFileDialog(exported)
+                Find(Of Button)(notes, "btn_ExportTxt").PerformClick()
+            End Using
+            Assert.Equal("<html><body><p>Call <b>Bob</b></p></html></body>", File.ReadAllText(exported))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The Backups tab in a window of its own, reading the backups under Root (the MobileSync folder of
     ''' the application-data folder Config).
@@ -260,13 +280,17 @@ Public Class BackupJobsTests
         Return grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(" ", columns.Select(Function(c) r.Cells(c).Value))).ToArray()
     End Function
 
-    ''' <summary>A backup with every database the explorers read (section 5 of the backup notes), but the one left out.</summary>
-    Private Shared Function FullBackup(folder As String, Optional leftOut As String = Nothing, Optional backupDate As Date = #6/5/2019 12:00:00 PM#) As TestBackup
+    ''' <summary>
+    ''' A backup with every database the explorers read (section 5 of the backup notes), but the one left out; the
+    ''' statements under a database's name in "changes" are run on it.
+    ''' </summary>
+    Private Shared Function FullBackup(folder As String, Optional leftOut As String = Nothing, Optional backupDate As Date = #6/5/2019 12:00:00 PM#, Optional changes As Dictionary(Of String, String()) = Nothing) As TestBackup
         Dim backup As New TestBackup("Test iPhone", DateTime.SpecifyKind(backupDate, DateTimeKind.Utc), folder)
         For Each db As KeyValuePair(Of String, String()) In Databases
             If db.Key = leftOut Then Continue For
             Dim file As String = Path.GetTempFileName()
             SQLiteReaderTests.MakeDb(file, db.Value)
+            If changes IsNot Nothing AndAlso changes.ContainsKey(db.Key) Then SQLiteReaderTests.MakeDb(file, changes(db.Key))
             backup.AddFile(If(db.Key.StartsWith("Library/CallHistory"), "WirelessDomain", "HomeDomain"), db.Key, IO.File.ReadAllBytes(file))
             IO.File.Delete(file)
         Next
