@@ -488,8 +488,13 @@ Public Class DeviceBackups
             Else
                 Dim thisBackupApp As BackupAppItemAndPath = CType(TreeView1.SelectedNode.Tag, BackupAppItemAndPath)
                 ' Explorer opens with the backup file, named by its key inside the backup
-                ' directory, selected. The path is quoted because it may contain spaces.
-                Dim strExplorerArg As String = "/select, " & Chr(34) & IO.Path.Combine(thisBackupApp.dirPath, thisVirtualDirectory.fileInfo.Key) & Chr(34)
+                ' directory, selected; or its ".mddata" variant when only that exists. The path is
+                ' quoted because it may contain spaces.
+                Dim backupFilePath As String = IO.Path.Combine(thisBackupApp.dirPath, thisVirtualDirectory.fileInfo.Key)
+                If Not IO.File.Exists(backupFilePath) AndAlso IO.File.Exists(IO.Path.ChangeExtension(backupFilePath, ".mddata")) Then
+                    backupFilePath = IO.Path.ChangeExtension(backupFilePath, ".mddata")
+                End If
+                Dim strExplorerArg As String = "/select, " & Chr(34) & backupFilePath & Chr(34)
 
 
                 MPCrashReporter.LogViewer.LogEvent(3, "explore " & strExplorerArg)
