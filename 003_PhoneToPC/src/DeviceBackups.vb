@@ -11,6 +11,7 @@ Public Class DeviceBackups
     Private Declare Auto Function SHGetFileInfo Lib "shell32.dll" (ByVal pszPath As String, _
             ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, _
             ByVal uFlags As Integer) As IntPtr
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
     Public WithEvents cmbxBackupSelector As ComboBox
     Public Shared currentlyActiveBackup As iPhoneBackupAppList
@@ -441,6 +442,9 @@ Public Class DeviceBackups
 
                 Dim icon As Drawing.Icon = Drawing.Icon.FromHandle(shinfo.hIcon)
                 Dim bmp As Bitmap = icon.ToBitmap()
+                ' The bitmap is a copy, so the icon and the shell's icon handle are released.
+                icon.Dispose()
+                DestroyIcon(shinfo.hIcon)
                 Me.ImageList1.Images.Add(extension, bmp)
                 Try
                     ' A failed delete is only logged, because the icon is already stored.
@@ -722,8 +726,10 @@ Public Class DeviceBackups
 
 
         ' GetTempFileName creates an empty ".tmp" file. Appending the extension names a second
-        ' file, so the drag file always ends in ".podtopc_file".
-        Dim tempDragFilePath As String = System.IO.Path.GetTempFileName & ".podtopc_file"
+        ' file, so the drag file always ends in ".podtopc_file"; the empty one is deleted.
+        Dim tempFilePath As String = System.IO.Path.GetTempFileName
+        Dim tempDragFilePath As String = tempFilePath & ".podtopc_file"
+        IO.File.Delete(tempFilePath)
         ' The text is written as UTF-16, so the reading side must decode it the same way.
         IO.File.WriteAllText(tempDragFilePath, copyFileLines, System.Text.Encoding.Unicode)
 
