@@ -71,12 +71,16 @@ Public Class NotesBackupExplorer
         'build dictionary of note bodies and the note they belong to
         Dim notesBodyDict As New Dictionary(Of UInt32, String)
 
-        While tempNoteBodiesReader.Read()
-            Dim noteid As UInt32 = tempNoteBodiesReader("note_id")
-            Dim noteData As String = tempNoteBodiesReader("data")
-            notesBodyDict.Add(noteid, noteData)
-        End While
-        sqlDBconn.Close()
+        Try
+            While tempNoteBodiesReader.Read()
+                Dim noteid As UInt32 = tempNoteBodiesReader("note_id")
+                Dim noteData As String = tempNoteBodiesReader("data")
+                notesBodyDict.Add(noteid, noteData)
+            End While
+        Finally
+            tempNoteBodiesReader.Close()
+            sqlDBconn.Close()
+        End Try
 
         'open the notes database
         Dim readerNotesTable As sqliteDataReader = sqliteDBParser.loadSQLiteReader(notesDBPath, "Note", sqlDBconn)
@@ -89,20 +93,24 @@ Public Class NotesBackupExplorer
         Dim dateModifiedColIndex As Integer = colIndexForName("modification_date", readerNotesTable)
 
         'read the rows into objects
-        While readerNotesTable.Read()
-            Dim newNote As NoteBackupItem = New NoteBackupItem
-            newNote._title = readerNotesTable("title")
-            Dim bodyID As UInt32 = CType(readerNotesTable("ROWID"), UInt32)
-            newNote.body = notesBodyDict(bodyID)
+        Try
+            While readerNotesTable.Read()
+                Dim newNote As NoteBackupItem = New NoteBackupItem
+                newNote._title = readerNotesTable("title")
+                Dim bodyID As UInt32 = CType(readerNotesTable("ROWID"), UInt32)
+                newNote.body = notesBodyDict(bodyID)
 
-            Dim unconvertedCreateDate As Double = readerNotesTable.GetDouble(dateCreatedColIndex)
-            Dim unconvertedModifiedDate As Double = readerNotesTable.GetDouble(dateModifiedColIndex)
-            newNote.dateCreated = sqliteDBParser.polishSQLDate(unconvertedCreateDate)
-            newNote.dateModified = sqliteDBParser.polishSQLDate(unconvertedModifiedDate)
+                Dim unconvertedCreateDate As Double = readerNotesTable.GetDouble(dateCreatedColIndex)
+                Dim unconvertedModifiedDate As Double = readerNotesTable.GetDouble(dateModifiedColIndex)
+                newNote.dateCreated = sqliteDBParser.polishSQLDate(unconvertedCreateDate)
+                newNote.dateModified = sqliteDBParser.polishSQLDate(unconvertedModifiedDate)
 
-            itemList.Add(newNote)
-        End While
-        sqlDBconn.Close()
+                itemList.Add(newNote)
+            End While
+        Finally
+            readerNotesTable.Close()
+            sqlDBconn.Close()
+        End Try
 
         'Add the collection to the datagrid
         _noteList = itemList
@@ -136,12 +144,16 @@ Public Class NotesBackupExplorer
 		'build dictionary of note bodies and the note they belong to
 		Dim notesBodyDict As New Dictionary(Of UInt32, String)
 
-		While tempNoteBodiesReader.Read()
-			Dim noteid As UInt32 = tempNoteBodiesReader("Z_PK")
-			Dim noteData As String = tempNoteBodiesReader("ZCONTENT")
-			notesBodyDict.Add(noteid, noteData)
-		End While
-		sqlDBconn.Close()
+		Try
+			While tempNoteBodiesReader.Read()
+				Dim noteid As UInt32 = tempNoteBodiesReader("Z_PK")
+				Dim noteData As String = tempNoteBodiesReader("ZCONTENT")
+				notesBodyDict.Add(noteid, noteData)
+			End While
+		Finally
+			tempNoteBodiesReader.Close()
+			sqlDBconn.Close()
+		End Try
 
         'open the notes database
         Dim readerNotesTable As sqliteDataReader = sqliteDBParser.loadSQLiteReader(notesDBPath, "ZNOTE", sqlDBconn)
@@ -154,20 +166,24 @@ Public Class NotesBackupExplorer
         Dim dateModifiedColIndex As Integer = colIndexForName("ZMODIFICATIONDATE", readerNotesTable)
 
         'read the rows into objects
-        While readerNotesTable.Read()
-            Dim newNote As NoteBackupItem = New NoteBackupItem
-            newNote._title = readerNotesTable("ZTITLE")
-            Dim bodyID As UInt32 = CType(readerNotesTable("ZBODY"), UInt32)
-            newNote.body = notesBodyDict(bodyID)
+        Try
+            While readerNotesTable.Read()
+                Dim newNote As NoteBackupItem = New NoteBackupItem
+                newNote._title = readerNotesTable("ZTITLE")
+                Dim bodyID As UInt32 = CType(readerNotesTable("ZBODY"), UInt32)
+                newNote.body = notesBodyDict(bodyID)
 
-            Dim unconvertedCreateDate As Double = readerNotesTable.GetDouble(dateCreatedColIndex)
-            Dim unconvertedModifiedDate As Double = readerNotesTable.GetDouble(dateModifiedColIndex)
-            newNote.dateCreated = sqliteDBParser.polishSQLDate(unconvertedCreateDate)
-            newNote.dateModified = sqliteDBParser.polishSQLDate(unconvertedModifiedDate)
+                Dim unconvertedCreateDate As Double = readerNotesTable.GetDouble(dateCreatedColIndex)
+                Dim unconvertedModifiedDate As Double = readerNotesTable.GetDouble(dateModifiedColIndex)
+                newNote.dateCreated = sqliteDBParser.polishSQLDate(unconvertedCreateDate)
+                newNote.dateModified = sqliteDBParser.polishSQLDate(unconvertedModifiedDate)
 
-            itemList.Add(newNote)
-        End While
-        sqlDBconn.Close()
+                itemList.Add(newNote)
+            End While
+        Finally
+            readerNotesTable.Close()
+            sqlDBconn.Close()
+        End Try
 
         'Add the collection to the datagrid
         _noteList = itemList
@@ -204,12 +220,16 @@ Public Class NotesBackupExplorer
 			fileCounter += 1
 			fullTempPath = path + fileCounter.ToString + ".html"
 		End While
+		'the empty file GetTempFileName made is not used
+		IO.File.Delete(path)
 
 		IO.File.AppendAllText(fullTempPath, "<html><body><p>", System.Text.Encoding.Unicode)
 		IO.File.AppendAllText(fullTempPath, thisNoteItem.body, System.Text.Encoding.Unicode)
 		IO.File.AppendAllText(fullTempPath, "</p></html></body>", System.Text.Encoding.Unicode)
 		WebBrowser1.Navigate(New Uri(fullTempPath))
 
+		'the page of the note shown before is no longer used
+		If currentlyDisplayedNotePath IsNot Nothing Then IO.File.Delete(currentlyDisplayedNotePath)
 		currentlyDisplayedNotePath = fullTempPath
 		btn_ExportTxt.Enabled = True
 	End Sub
@@ -246,7 +266,7 @@ Public Class NotesBackupExplorer
 		End If
 
 		Try
-			File.Copy(currentlyDisplayedNotePath, sd.FileName)
+			File.Copy(currentlyDisplayedNotePath, sd.FileName, True)
 		Catch ex As Exception
 			MsgBox(My.Resources.LocalizedResources.txtBackupsNotesErrorExportingMessage + vbCrLf + vbCrLf + vbCrLf + ex.ToString)
 		End Try
