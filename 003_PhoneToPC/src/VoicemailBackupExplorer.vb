@@ -38,9 +38,10 @@ Public Class VoicemailBackupExplorer
             Throw New ApplicationException("Voicemail database was not found.")
         End If
         Dim listOfVoicemails As New List(Of VoicemailItem)
+        Dim conn As SQLiteConnection = Nothing
+        Dim sqlReader As SQLiteDataReader = Nothing
         Try
-            Dim conn As SQLiteConnection = Nothing
-            Dim sqlReader As SQLiteDataReader = sqliteDBParser.loadSQLiteReader(voicemailDBPath, "voicemail", conn)
+            sqlReader = sqliteDBParser.loadSQLiteReader(voicemailDBPath, "voicemail", conn)
             Do While sqlReader.Read
                 Dim vItem As New VoicemailItem
                 vItem.ROWID = CType(sqlReader("ROWID"), Integer)
@@ -54,10 +55,12 @@ Public Class VoicemailBackupExplorer
                 vItem._flags = sqlReader("flags")
                 listOfVoicemails.Add(vItem)
             Loop
-            conn.Close()
         Catch ex As Exception
             ' After a read error the rows read so far are still shown.
             MsgBox(My.Resources.LocalizedResources.txtBackupsVoicemailErrorParsingDB & vbCrLf & vbCrLf & ex.ToString)
+        Finally
+            If sqlReader IsNot Nothing Then sqlReader.Close()
+            If conn IsNot Nothing Then conn.Close()
         End Try
         Me.dg_Voicemail.DataSource = listOfVoicemails
         Me.dg_Voicemail.Refresh()
@@ -94,9 +97,11 @@ Public Class VoicemailBackupExplorer
         If vmRealFilePath Is Nothing Then
             Return
         End If
-        ' GetTempFileName creates an empty file at the base path; the audio goes to a separate
-        ' path with ".amr" added.
-        Dim tempPath As String = IO.Path.GetTempFileName & ".amr"
+        ' GetTempFileName creates an empty file at the base path, which is deleted; the audio goes
+        ' to a separate path with ".amr" added.
+        Dim tempFilePath As String = IO.Path.GetTempFileName
+        Dim tempPath As String = tempFilePath & ".amr"
+        IO.File.Delete(tempFilePath)
         IO.File.Copy(vmRealFilePath, tempPath, True)
         PreviewPanel.SharedInstance.ShowPreview(tempPath)
         PreviewPanel.SharedInstance.Label1.Text = item.ContactName
@@ -131,14 +136,23 @@ Public Class VoicemailBackupExplorer
             For Each voicemailItem As VoicemailItem In listOfSelected
                 Dim voicemailVirtualFilePath As String = "/Library/Voicemail/" & voicemailItem.ROWID.ToString & ".amr"
                 Dim voicemailRealFilePath As String = DeviceBackups.realSystemFilePathFromVirtualFile(voicemailVirtualFilePath)
+                ' A voicemail whose recording is not in the backup is left out.
+                If voicemailRealFilePath Is Nothing Then Continue For
                 dragFile &= voicemailRealFilePath & vbCrLf
-                ' Hyphens stand in for colons, which file names cannot hold; "%d" drops the day's
-                ' leading zero, e.g. "Anna - 2013-04-5 09-07.amr".
-                dragFile &= voicemailItem.ContactName & " - " & voicemailItem._dateCreated.ToString("yyyy-MM-%d HH-mm") & ".amr" & vbCrLf
+                ' Hyphens stand in for colons and for the characters of the contact's name that file
+                ' names cannot hold, such as "/"; "%d" drops the day's leading zero, e.g. "Anna -
+                ' 2013-04-5 09-07.amr".
+                Dim contactName As String = voicemailItem.ContactName
+                For Each c As Char In New String(IO.Path.GetInvalidFileNameChars()) & "\"
+                    contactName = contactName.Replace(c, "-"c)
+                Next
+                dragFile &= contactName & " - " & voicemailItem._dateCreated.ToString("yyyy-MM-%d HH-mm") & ".amr" & vbCrLf
             Next
             ' Only this hidden list file is dragged; the audio copies are made later by
             ' ReadDragDropFile.
-            Dim tempPath As String = IO.Path.GetTempFileName & ".podtopc_file"
+            Dim tempFilePath As String = IO.Path.GetTempFileName
+            Dim tempPath As String = tempFilePath & ".podtopc_file"
+            IO.File.Delete(tempFilePath)
             IO.File.WriteAllText(tempPath, dragFile)
             IO.File.SetAttributes(tempPath, IO.FileAttributes.Hidden)
             transferFiles.Add(tempPath)
