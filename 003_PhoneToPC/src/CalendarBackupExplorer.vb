@@ -60,10 +60,10 @@ Public Class CalendarBackupExplorer
     Private Sub parseLocationDictionary(ByVal calendarDBPath As String)
         locationDictionary = Nothing
 
+        Dim calendarsConnection As SQLiteConnection = Nothing
+        Dim locationReader As SQLiteDataReader = Nothing
         Try
 
-            Dim calendarsConnection As SQLiteConnection = Nothing
-            Dim locationReader As SQLiteDataReader = Nothing
             locationReader = sqliteDBParser.loadSQLiteReader(calendarDBPath, "Location", calendarsConnection)
             locationDictionary = New Dictionary(Of Integer, String)
             While locationReader.Read
@@ -72,6 +72,9 @@ Public Class CalendarBackupExplorer
             End While
         Catch ex As Exception
 
+        Finally
+            If locationReader IsNot Nothing Then locationReader.Close()
+            If calendarsConnection IsNot Nothing Then calendarsConnection.Close()
         End Try
 
     End Sub
@@ -89,9 +92,9 @@ Public Class CalendarBackupExplorer
 
         parseLocationDictionary(calendarDBPath)
 
+        Dim calendarsConnection As SQLiteConnection = Nothing
+        Dim calendarReader As SQLiteDataReader = Nothing
         Try
-            Dim calendarsConnection As SQLiteConnection = Nothing
-            Dim calendarReader As SQLiteDataReader = Nothing
 
             ' The events table is read as Event first and as CalendarItem when that fails; if both
             ' fail nothing more is loaded, groups included.
@@ -152,8 +155,6 @@ Public Class CalendarBackupExplorer
 
                 End While
 
-                calendarsConnection.Close()
-
                 ' Sorted by start so the event list and each calendar's children come out in date
                 ' order.
                 allCalItems.Sort(Function(p1 As CalendarEventItem, p2 As CalendarEventItem) p1.DateStart.CompareTo(p2.DateStart))
@@ -164,6 +165,9 @@ Public Class CalendarBackupExplorer
             End If
         Catch ex As Exception
             MPCrashReporter.LogViewer.LogEvent(1, "Error parsing calendar events database.  " & ex.ToString)
+        Finally
+            If calendarReader IsNot Nothing Then calendarReader.Close()
+            If calendarsConnection IsNot Nothing Then calendarsConnection.Close()
         End Try
 
 
@@ -219,9 +223,9 @@ Public Class CalendarBackupExplorer
         End If
 
         Dim tempCalGroupsDict As New Dictionary(Of String, CalendarGroup)
+        Dim calendarsConnection As SQLiteConnection = Nothing
+        Dim calendarsReader As SQLiteDataReader = Nothing
         Try
-            Dim calendarsConnection As SQLiteConnection = Nothing
-            Dim calendarsReader As SQLiteDataReader = Nothing
             Dim newCal As CalendarGroup
             calendarsReader = sqliteDBParser.loadSQLiteReader(calendarDBPath, "Calendar", calendarsConnection)
 
@@ -250,11 +254,12 @@ Public Class CalendarBackupExplorer
 
             End While
 
-            calendarsConnection.Close()
-
         Catch ex As Exception
             ' After an error the groups read so far are still listed with the "All" entry.
             MsgBox(My.Resources.LocalizedResources.txtBackupsCalendarErrorParsingGroupsDB & "  " & ex.ToString)
+        Finally
+            If calendarsReader IsNot Nothing Then calendarsReader.Close()
+            If calendarsConnection IsNot Nothing Then calendarsConnection.Close()
         End Try
 
         allCalGroups = New List(Of CalendarGroup)
@@ -355,7 +360,7 @@ Public Class CalendarBackupExplorer
             For Each event_I As CalendarEventItem In selectedGroup._children
                 If Not allOtherCalendarIDs.Contains(event_I._calendarGroupID) Then
                     Dim newDI As New Pabo.Calendar.DateItem
-                    newDI.Date = event_I._displayDate
+                    newDI.Date = event_I._dateStart
                     newDI.BackColor1 = Color.LightGray
                     mc_BackupCalendar.AddDateInfo(newDI)
                 End If
