@@ -51,10 +51,9 @@ Public Class CallHistoryBackupExplorer
 
         Dim allCHItems As New List(Of CallHistoryItem)
 
+        Dim sqliteConn As SQLite.SQLiteConnection = Nothing
+        Dim rdr As SQLite.SQLiteDataReader = Nothing
         Try
-
-            Dim sqliteConn As SQLite.SQLiteConnection = Nothing
-            Dim rdr As SQLite.SQLiteDataReader = Nothing
 
 
             ' A null path returns without rebinding the groups.
@@ -79,8 +78,6 @@ Public Class CallHistoryBackupExplorer
 
             End While
 
-            sqliteConn.Close()
-
             loadCHGroupList(allCHItems)
 
         Catch ex As Exception
@@ -89,6 +86,9 @@ Public Class CallHistoryBackupExplorer
             ' and logs it as a warning.
             Throw New ApplicationException("Error parsing voicemail database.  " & ex.ToString)
 
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
+            If sqliteConn IsNot Nothing Then sqliteConn.Close()
         End Try
 
     End Sub
