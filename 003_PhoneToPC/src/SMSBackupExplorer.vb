@@ -80,47 +80,51 @@ Public Class SMSBackupExplorer
         Dim conn As SQLiteConnection = Nothing
         Dim reader As SQLiteDataReader = sqliteDBParser.loadSQLiteReader(smsDBPath, "message", conn)
         _smsList = New List(Of SMSMessageItem)
-        While reader.Read()
-            Dim msg As New SMSMessageItem()
-            msg._flags = sqliteDBParser.polishSQLUInt(reader("flags"))
-            Dim rowID As UInteger = CUInt(reader("ROWID"))
-            msg._groupID = CUInt(reader("group_id"))
-            msg._message = sqliteDBParser.polishSQLStr(reader("text"))
-            msg._contactAddress = sqliteDBParser.polishSQLStr(reader("address"))
-            ' An SMS row (one with an address) holds Unix time; an iMessage row, seconds from 2001.
-            If msg._contactAddress Is Nothing Then
-                msg._date = sqliteDBParser.polishSQLDate(reader("date")).ToLocalTime()
-            Else
-                msg._date = sqliteDBParser.polishSQLDateFrom1970(reader("date")).ToLocalTime()
-            End If
-            msg.MadridRoomName = sqliteDBParser.polishSQLStr(reader("madrid_roomname"))
-            msg.MadridFlags = sqliteDBParser.polishSQLUInt(reader("madrid_flags"))
-            msg.UIFlags = CUInt(reader("UIFlags"))
-
-            ' A message without an address is taken as an iMessage and uses madrid_handle instead.
-            ' Any error reading that column is ignored and leaves the address Nothing.
-            If msg._contactAddress Is Nothing Then
-                msg.IsIMessage = True
-                Try
-                    msg._contactAddress = sqliteDBParser.polishSQLStr(reader("madrid_handle"))
-                Catch ex As Exception
-                End Try
-            End If
-
-            ' Every piece is scanned for every message. _pieces stays Nothing when a message has
-            ' no pieces.
-            For Each piece As SMSMessagePiece In pieces
-                If piece.messageID = rowID Then
-                    If msg._pieces Is Nothing Then
-                        msg._pieces = New List(Of SMSMessagePiece)
-                    End If
-                    msg._pieces.Add(piece)
+        Try
+            While reader.Read()
+                Dim msg As New SMSMessageItem()
+                msg._flags = sqliteDBParser.polishSQLUInt(reader("flags"))
+                Dim rowID As UInteger = CUInt(reader("ROWID"))
+                msg._groupID = CUInt(reader("group_id"))
+                msg._message = sqliteDBParser.polishSQLStr(reader("text"))
+                msg._contactAddress = sqliteDBParser.polishSQLStr(reader("address"))
+                ' An SMS row (one with an address) holds Unix time; an iMessage row, seconds from 2001.
+                If msg._contactAddress Is Nothing Then
+                    msg._date = sqliteDBParser.polishSQLDate(reader("date")).ToLocalTime()
+                Else
+                    msg._date = sqliteDBParser.polishSQLDateFrom1970(reader("date")).ToLocalTime()
                 End If
-            Next
+                msg.MadridRoomName = sqliteDBParser.polishSQLStr(reader("madrid_roomname"))
+                msg.MadridFlags = sqliteDBParser.polishSQLUInt(reader("madrid_flags"))
+                msg.UIFlags = CUInt(reader("UIFlags"))
 
-            _smsList.Add(msg)
-        End While
-        conn.Close()
+                ' A message without an address is taken as an iMessage and uses madrid_handle instead.
+                ' Any error reading that column is ignored and leaves the address Nothing.
+                If msg._contactAddress Is Nothing Then
+                    msg.IsIMessage = True
+                    Try
+                        msg._contactAddress = sqliteDBParser.polishSQLStr(reader("madrid_handle"))
+                    Catch ex As Exception
+                    End Try
+                End If
+
+                ' Every piece is scanned for every message. _pieces stays Nothing when a message has
+                ' no pieces.
+                For Each piece As SMSMessagePiece In pieces
+                    If piece.messageID = rowID Then
+                        If msg._pieces Is Nothing Then
+                            msg._pieces = New List(Of SMSMessagePiece)
+                        End If
+                        msg._pieces.Add(piece)
+                    End If
+                Next
+
+                _smsList.Add(msg)
+            End While
+        Finally
+            reader.Close()
+            conn.Close()
+        End Try
 
         ' Children are added in this list's order, so sorting by date here keeps every
         ' conversation chronological.
@@ -133,10 +137,11 @@ Public Class SMSBackupExplorer
     ''' </summary>
     Private Function parseMsgPieces(ByVal smsDBPath As String) As List(Of SMSMessagePiece)
         Dim pieces As New List(Of SMSMessagePiece)
+        Dim conn As SQLiteConnection = Nothing
+        Dim reader As SQLiteDataReader = Nothing
         Try
             LogViewer.LogEvent("Parsing message pieces")
-            Dim conn As SQLiteConnection = Nothing
-            Dim reader As SQLiteDataReader = sqliteDBParser.loadSQLiteReader(smsDBPath, "msg_pieces", conn)
+            reader = sqliteDBParser.loadSQLiteReader(smsDBPath, "msg_pieces", conn)
             While reader.Read()
                 Dim piece As New SMSMessagePiece()
                 piece.messageID = CUInt(reader("message_id"))
@@ -145,10 +150,12 @@ Public Class SMSBackupExplorer
                 piece.data = sqliteDBParser.polishSQLData(reader("data"))
                 pieces.Add(piece)
             End While
-            conn.Close()
             LogViewer.LogEvent("done")
         Catch ex As Exception
             LogViewer.LogEvent("Error parsing pieces: " + ex.ToString())
+        Finally
+            If reader IsNot Nothing Then reader.Close()
+            If conn IsNot Nothing Then conn.Close()
         End Try
         Return pieces
     End Function
@@ -356,8 +363,9 @@ Public Class SMSBackupExplorer
 
                 'date string
                 Dim dataStr As String = drv._date.ToShortDateString() + " - " + drv._date.ToShortTimeString()
-                Dim smallFont As New Font(e.CellStyle.Font, FontStyle.Italic)
-                e.Graphics.DrawString(dataStr, smallFont, Brushes.Gray, dateStringRectangle, fmt)
+                Using smallFont As New Font(e.CellStyle.Font, FontStyle.Italic)
+                    e.Graphics.DrawString(dataStr, smallFont, Brushes.Gray, dateStringRectangle, fmt)
+                End Using
 
                 e.Handled = True
             Finally
@@ -403,7 +411,14 @@ Public Class SMSBackupExplorer
 
 		Dim selectedComp As SMSGroup = CType(dg_Contact.SelectedRows.Item(0).DataBoundItem, SMSGroup)
 
-		Dim output As New System.IO.StreamWriter(fileSelector.FileName)
+		'a file that cannot be written, e.g. in a folder without write access, is reported
+		Dim output As System.IO.StreamWriter = Nothing
+		Try
+			output = New System.IO.StreamWriter(fileSelector.FileName)
+		Catch ex As Exception
+			MsgBox(ex.Message)
+			Return
+		End Try
 		output.WriteLine(LocalizedResources.txtBackupsSMSConversationWith + ": " + selectedComp.Name + vbCrLf)
 		For Each msg As SMSMessageItem In selectedComp.children
 			Dim senderName As String
