@@ -234,35 +234,39 @@ Public Class SafariBackupExplorer
         Dim reader As SQLiteDataReader = SQLiteDBParser.loadSQLiteReader(bookmarksDBPath, "bookmarks", bmConnect)
 
         Dim rootDirectoryBookmarks As BookmarkObject = Nothing
-        While reader.Read
-            Dim titleStr As String = SQLiteDBParser.polishSQLStr(reader.Item("title"))
-            ' True marks a folder. Only non-folders get a URL, which is what later keeps folders
-            ' out of the grid.
-            Dim bkmkObjType As Boolean = reader.Item("type")
-            Dim newBookmarkObject As New BookmarkObject(titleStr,
-                                                        bkmkObjType,
-                                                        reader.Item("id"))
-            If Not bkmkObjType Then
-                ' This is a bookmark object, thus we need to get the url
-                newBookmarkObject._url = SQLiteDBParser.polishSQLStr(reader.Item("url"))
-            End If
-            Dim bookmarkParentRowId As Object = reader.Item("parent")
+        Try
+            While reader.Read
+                Dim titleStr As String = SQLiteDBParser.polishSQLStr(reader.Item("title"))
+                ' True marks a folder. Only non-folders get a URL, which is what later keeps folders
+                ' out of the grid.
+                Dim bkmkObjType As Boolean = reader.Item("type")
+                Dim newBookmarkObject As New BookmarkObject(titleStr,
+                                                            bkmkObjType,
+                                                            reader.Item("id"))
+                If Not bkmkObjType Then
+                    ' This is a bookmark object, thus we need to get the url
+                    newBookmarkObject._url = SQLiteDBParser.polishSQLStr(reader.Item("url"))
+                End If
+                Dim bookmarkParentRowId As Object = reader.Item("parent")
 
-            If bookmarkParentRowId Is DBNull.Value Then
-                ' This means this object is a root object
-                rootDirectoryBookmarks = newBookmarkObject
-                ' Add the title of the first bookmark obj to the name the bookmark root dir
-                rootDirectoryBookmarks._title = My.Resources.LocalizedResources.txtBookmarks
-            Else
-                ' Create bookmark obj and add it to its parent obj children list
-                Dim unsignedParentRowID As UInteger = CUInt(bookmarkParentRowId)
-                ' The parent is looked up from rootDirectoryBookmarks, so the root row (null
-                ' parent) and every parent must be read before their children.
-                Dim parentBookmarkObj As BookmarkObject = BookmarkObject.bookmarkObjWithRowID(unsignedParentRowID, rootDirectoryBookmarks)
-                parentBookmarkObj._children.Add(newBookmarkObject)
-            End If
-        End While
-        bmConnect.Close() ' Close connection as we are done reading it
+                If bookmarkParentRowId Is DBNull.Value Then
+                    ' This means this object is a root object
+                    rootDirectoryBookmarks = newBookmarkObject
+                    ' Add the title of the first bookmark obj to the name the bookmark root dir
+                    rootDirectoryBookmarks._title = My.Resources.LocalizedResources.txtBookmarks
+                Else
+                    ' Create bookmark obj and add it to its parent obj children list
+                    Dim unsignedParentRowID As UInteger = CUInt(bookmarkParentRowId)
+                    ' The parent is looked up from rootDirectoryBookmarks, so the root row (null
+                    ' parent) and every parent must be read before their children.
+                    Dim parentBookmarkObj As BookmarkObject = BookmarkObject.bookmarkObjWithRowID(unsignedParentRowID, rootDirectoryBookmarks)
+                    parentBookmarkObj._children.Add(newBookmarkObject)
+                End If
+            End While
+        Finally
+            reader.Close()
+            bmConnect.Close() ' Close connection as we are done reading it
+        End Try
 
         Dim rootTreeNode As New TreeNode(rootDirectoryBookmarks._title)
         rootTreeNode.Tag = rootDirectoryBookmarks
