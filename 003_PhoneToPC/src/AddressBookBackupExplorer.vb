@@ -93,8 +93,9 @@ Public Class AddressBookBackupExplorer
 
     Public Shared Function abPersonWithPhoneNumber(ByVal phoneNumber As String) As ABPerson
         If (phoneNumber Is Nothing) Then Return Nothing
-        ' Values that are Nothing normalize to "", so an empty query would match them.
-        If (phoneNumber = "") Then Return Nothing
+        ' Values that are Nothing normalize to "", so a query that is empty, or becomes empty
+        ' once its separators are removed, would match them.
+        If (removeSpecialCharsFromPhoneNumber(phoneNumber) = "") Then Return Nothing
         If abPersons Is Nothing Then Return Nothing
         'First off. eliminate any non-numbers
         phoneNumber = removeSpecialCharsFromPhoneNumber(phoneNumber)
@@ -129,24 +130,28 @@ Public Class AddressBookBackupExplorer
         Dim imgData As Byte()
         sqlReader = sqliteDBParser.loadSQLiteReader(addressBookImagesDBPath, "ABThumbnailImage", dbc)
 
-        While sqlReader.Read()
-            Dim imgFormat As Integer = sqliteDBParser.polishSQLInt(sqlReader("format"))
-            Dim forUID As Integer = sqliteDBParser.polishSQLInt(sqlReader("record_id"))
-            imgData = sqliteDBParser.polishSQLData(sqlReader("data"))
+        Try
+            While sqlReader.Read()
+                Dim imgFormat As Integer = sqliteDBParser.polishSQLInt(sqlReader("format"))
+                Dim forUID As Integer = sqliteDBParser.polishSQLInt(sqlReader("record_id"))
+                imgData = sqliteDBParser.polishSQLData(sqlReader("data"))
 
-            If (imgData IsNot Nothing) Then
-                ' Image.FromStream throws on unreadable data. That ends the whole thumbnail pass,
-                ' and the error is logged by loadAddressBookBackup.
-                Dim tmpImg As Image = Image.FromStream(New System.IO.MemoryStream(imgData, 0, imgData.Length))
-                If abPersonList.ContainsKey(forUID) Then
-                    ' Sized to 60x60 to match the 60-pixel row height set in dg_Persons_RowsAdded.
-                    ' If several rows share a record_id, the last one read wins.
-                    abPersonList(forUID)._image = tmpImg.GetThumbnailImage(60, 60, Nothing, Nothing)
+                If (imgData IsNot Nothing) Then
+                    ' Image.FromStream throws on unreadable data. That ends the whole thumbnail pass,
+                    ' and the error is logged by loadAddressBookBackup.
+                    Dim tmpImg As Image = Image.FromStream(New System.IO.MemoryStream(imgData, 0, imgData.Length))
+                    If abPersonList.ContainsKey(forUID) Then
+                        ' Sized to 60x60 to match the 60-pixel row height set in dg_Persons_RowsAdded.
+                        ' If several rows share a record_id, the last one read wins.
+                        abPersonList(forUID)._image = tmpImg.GetThumbnailImage(60, 60, Nothing, Nothing)
+                    End If
+                    Continue While
                 End If
-                Continue While
-            End If
-        End While
-        dbc.Close()
+            End While
+        Finally
+            sqlReader.Close()
+            dbc.Close()
+        End Try
     End Sub
 
     Private Function parseABGroups(ByVal addressBookDBPath As String, ByRef abPersonList As Dictionary(Of UInteger, ABPerson))
