@@ -16,13 +16,17 @@ Public Class AlbumArtManager
         Dim albumArtImageFromTagLib As Image
 
         'Method 1 - Try the ipod's copy first
-        If Not IsNothing(track.artworkFilePath) And Not IsNothing(iPodDevice.iphoneObject) Then
+        If Not IsNothing(track.artworkFilePath) AndAlso Not IsNothing(iPodDevice) AndAlso Not IsNothing(iPodDevice.iphoneObject) Then
             Try
                 Dim readSize As UInt64 = iPodDevice.iphoneObject.FileSize(track.artworkFilePath)
                 If readSize > 0 Then
                     Dim imgDataBuffer As Byte() = iPodDevice.iphoneObject.copyBytesFromDevice(track.artworkFilePath, 0, readSize)
                     Dim stream As New System.IO.MemoryStream(imgDataBuffer)
-                    Return New Bitmap(stream)
+                    albumArtImage = New Bitmap(stream)
+                    If loadToAlbumArtThumbnail = True Then
+                        AlbumArtManager.thumbImage = albumArtImage
+                    End If
+                    Return albumArtImage
                 End If
             Catch ex As Exception
             End Try
@@ -533,30 +537,31 @@ Public Class ArtworkDBParser
 
             If System.IO.File.Exists(strPhotoDbFile) Then
 
-                Dim photoDbFile As System.IO.FileStream = New System.IO.FileStream(strPhotoDbFile, FileMode.Open)
+                Using photoDbFile As System.IO.FileStream = New System.IO.FileStream(strPhotoDbFile, FileMode.Open)
 
-                photoDB_ByteStream = New BinaryReader(photoDbFile, System.Text.Encoding.UTF8)
+                    photoDB_ByteStream = New BinaryReader(photoDbFile, System.Text.Encoding.UTF8)
 
-                Dim numOfChildren As Integer = readMHFD() 'Should be 3 MHSD sections
+                    Dim numOfChildren As Integer = readMHFD() 'Should be 3 MHSD sections
 
-                'Read numOfChildren of mhsd headers
-                For x As Integer = 1 To numOfChildren
+                    'Read numOfChildren of mhsd headers
+                    For x As Integer = 1 To numOfChildren
 
-                    Select Case readMHSD()
+                        Select Case readMHSD()
 
-                        'Read MHLI, MHLA, MHLF section types
-                        Case 1
-                            readMHLI()
-                        Case 2
-                            readMHLA(thisPod)
-                        Case 3
-                            readMHLF()
+                            'Read MHLI, MHLA, MHLF section types
+                            Case 1
+                                readMHLI()
+                            Case 2
+                                readMHLA(thisPod)
+                            Case 3
+                                readMHLF()
 
-                    End Select
-                Next
+                        End Select
+                    Next
 
-                'store album art on to thisPod
-                thisPod.podArtwork = podImageInfo
+                    'store album art on to thisPod
+                    thisPod.podArtwork = podImageInfo
+                End Using
 
             End If
 
@@ -602,10 +607,11 @@ Public Class ArtworkMethods
             End If
 
             'get image
-            Dim fileReader As BinaryReader = New BinaryReader(New IO.FileStream(thumbDataPath, FileMode.Open, FileAccess.Read))
-            fileReader.BaseStream.Seek(thisSubData.iThumbOffset, SeekOrigin.Begin)
-            inByte = fileReader.ReadBytes(thisSubData.imageSize)
-            fileReader.Close()
+            Using fileReader As BinaryReader = New BinaryReader(New IO.FileStream(thumbDataPath, FileMode.Open, FileAccess.Read))
+                fileReader.BaseStream.Seek(thisSubData.iThumbOffset, SeekOrigin.Begin)
+                inByte = fileReader.ReadBytes(thisSubData.imageSize)
+                fileReader.Close()
+            End Using
 
         End If
 
@@ -643,12 +649,11 @@ Public Class ArtworkMethods
             If mai.format_id = 268500717 Then
 
                 'png
+                ' The stream is left open: a Bitmap built from a stream needs it for as long as
+                ' the Bitmap lives.
                 Dim pngStream As New System.IO.MemoryStream(thumbData)
                 Dim pngStreamReader As New System.IO.StreamReader(pngStream)
                 Dim pngBitmap As Bitmap = New Bitmap(pngStreamReader.BaseStream)
-                pngStreamReader.ReadToEnd()
-                pngStreamReader.Close()
-                pngStream.Close()
                 Return pngBitmap
 
             Else
