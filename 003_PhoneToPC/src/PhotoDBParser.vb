@@ -315,9 +315,8 @@ Public Class PhotoDBParser
 		Dim unknown As Integer = CInt(photoDB_ByteStream.ReadUInt32)
 		Dim numberChildMHODs As Integer = checkedCount(CInt(photoDB_ByteStream.ReadUInt32))
 		numberImageTracks = checkedCount(CInt(photoDB_ByteStream.ReadUInt32))
-		' As with the image list, this gives numberImageTracks + 1 slots. Only 0 to
-		' numberImageTracks - 1 are filled below, so the last keeps its default value.
-		ReDim thisAlbum.trackIDs(numberImageTracks)
+		' One slot per image ID, 0 to numberImageTracks - 1, all filled below.
+		ReDim thisAlbum.trackIDs(numberImageTracks - 1)
 		Dim unknown1 As Integer = CInt(photoDB_ByteStream.ReadUInt32)
 		Dim unknown2 As Integer = CInt(photoDB_ByteStream.ReadUInt32)
 		Dim unknown3 As Integer = photoDB_ByteStream.ReadUInt16
@@ -413,12 +412,13 @@ Public Class PhotoDBParser
 	'This procedure parses the original photo database if you specify a valid file path in the parameter passed to the method
 	Public Sub parseOriginalPhotosDatabase(ByVal photoDBPath As String)
 		If photoDBPath Is Nothing Then Exit Sub
+		Dim photoDBfilestream As System.IO.FileStream = Nothing
 		Try
 			databaseItems = New ParsedPhotoDatabase
 
 			'Extract and parse various chunks of data from Photo Database file
 			'parse the main header for photo DB file
-			Dim photoDBfilestream As New System.IO.FileStream(photoDBPath, IO.FileMode.Open)
+			photoDBfilestream = New System.IO.FileStream(photoDBPath, IO.FileMode.Open)
 			photoDB_ByteStream = New System.IO.BinaryReader(photoDBfilestream, System.Text.Encoding.UTF8)
 
 			Dim childElements As Integer = readMHFD()
@@ -449,6 +449,8 @@ Public Class PhotoDBParser
 			' Failures are only logged. databaseItems keeps whatever was parsed, but the device is
 			' not updated unless the parse completed.
 			LogViewer.LogEvent(LoggingLevel.Normal, ex.ToString)
+		Finally
+			If photoDBfilestream IsNot Nothing Then photoDBfilestream.Close()
 		End Try
 	End Sub
 

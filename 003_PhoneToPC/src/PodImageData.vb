@@ -152,7 +152,9 @@ Public Class PodImageData
                 Continue For
             End If
 
-            If smallestSoFar Is Nothing Then
+            ' A first candidate with correlation ID 4032 is kept only until another candidate
+            ' comes.
+            If smallestSoFar Is Nothing OrElse smallestSoFar.correlationID = 4032 Then
                 smallestSoFar = imgSubData
             Else
 
@@ -219,7 +221,7 @@ Public Class PodImageData
         Dim imgHeight As Integer = imgSubData.imageHeight
         Dim imgWidth As Integer = imgSubData.imageWidth
         Dim imgPadH As Integer = imgSubData.horizontalPadding + imgSubData.horizontalPaddingForCorrelationID
-        Dim imgPadV As Integer = imgSubData.verticalPadding + imgSubData.horizontalPaddingForCorrelationID
+        Dim imgPadV As Integer = imgSubData.verticalPadding + imgSubData.verticalPaddingForCorrelationID
 
         Dim totalHeight As Integer = imgHeight + imgPadV
         Dim totalWidth As Integer = imgWidth + imgPadH
@@ -240,21 +242,22 @@ Public Class PodImageData
             ' The leading separator is cut after ':' becomes '\'. A path starting with '\'
             ' would make Path.Combine discard the Photos folder.
             Dim imgFilePath As String = IO.Path.Combine(photosFolderOnPodPath, imgSubData.dataString.Replace(":", "\").Substring(1))
-            Dim binRead As IO.BinaryReader = New IO.BinaryReader(New IO.FileStream(imgFilePath, IO.FileMode.Open, IO.FileAccess.Read))
+            Using binRead As IO.BinaryReader = New IO.BinaryReader(New IO.FileStream(imgFilePath, IO.FileMode.Open, IO.FileAccess.Read))
 
 
-            ' iThumbOffset is where this image's bytes start within the file.
-            binRead.BaseStream.Seek(imgSubData.iThumbOffset, IO.SeekOrigin.Begin)
+                ' iThumbOffset is where this image's bytes start within the file.
+                binRead.BaseStream.Seek(imgSubData.iThumbOffset, IO.SeekOrigin.Begin)
 
-            ' ReadBytes silently returns fewer bytes at end of file, so a short file is
-            ' rejected up front.
-            If binRead.BaseStream.Length - imgSubData.iThumbOffset < iThumbImgLength Then
+                ' ReadBytes silently returns fewer bytes at end of file, so a short file is
+                ' rejected up front.
+                If binRead.BaseStream.Length - imgSubData.iThumbOffset < iThumbImgLength Then
+                    binRead.Close()
+                    Return Nothing
+                End If
+
+                iThumbData = binRead.ReadBytes(iThumbImgLength)
                 binRead.Close()
-                Return Nothing
-            End If
-
-            iThumbData = binRead.ReadBytes(iThumbImgLength)
-            binRead.Close()
+            End Using
         Else
             Dim imgFilePath As String = "Photos/" & imgSubData.dataString.Replace(":", "/")
             ' The iPhone branch reads the same byte range through the device connection
