@@ -83,8 +83,8 @@ Public Class YUVImageConverter
                 For i = 0 To width - 1
                     Try
                         yVal = YArrays(i, j)
-                        half_width = CInt(i / 2)
-                        half_height = CInt(j / 2)
+                        half_width = i \ 2
+                        half_height = j \ 2
                         uVal = UArrays(half_width, half_height)
                         vVal = VArrays(half_width, half_height)
 
