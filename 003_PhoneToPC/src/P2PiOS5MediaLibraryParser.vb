@@ -365,33 +365,36 @@ Public Class P2PiOS5MediaLibraryParser
         Dim sqlConnect As System.Data.SQLite.SQLiteConnection = Nothing
         Dim sqlReader As SQLiteDataReader = loadSQLiteReader(iPhoneDatabasePath, "item", sqlConnect)
         Dim returnDict As New Dictionary(Of Long, PodMusicTrack)
-        While sqlReader.Read
+        Try
+            While sqlReader.Read
 
-            Dim itemOption As New PodMusicTrack(thisIPod, P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite)
-            Dim item_pid As Long = polishRawSQLLong(sqlReader("item_pid"))
-            ' A Long compared to Nothing is a test for 0, so rows with a null, zero or unparseable
-            ' item_pid are skipped.
-            If item_pid = Nothing Then
-                Continue While
-            Else
-                itemOption.TrackIDNum = item_pid
-                safelySet(polishRawSQLLong(sqlReader("item_artist_pid")), itemOption.item_artist_pid)
-                safelySet(polishRawSQLLong(sqlReader("album_pid")), itemOption.album_pid)
-                safelySet(polishRawSQLLong(sqlReader("composer_pid")), itemOption.composer_pid)
-                safelySet(polishRawSQLLong(sqlReader("base_location_id")), itemOption.base_location_id)
-                safelySet(polishRawSQLLong(sqlReader("location_kind_id")), itemOption.location_kind_id)
-                safelySet(polishRawSQLObj(sqlReader("media_type")), itemOption.media_type)
-                safelySet(polishRawSQLLong(sqlReader("category_id")), itemOption.category_id)
-                safelySet(polishRawSQLObj(sqlReader("track_number")), itemOption.TrackNumberInAlbum)
-                safelySet(polishRawSQLObj(sqlReader("disc_number")), itemOption.disc_number)
-                safelySet(polishRawSQLObj(sqlReader("genre_id")), itemOption.genre_id)
-                ' A repeated item_pid makes Add throw. The caller then logs the error and
-                ' continues with an empty dictionary.
-                returnDict.Add(itemOption.TrackIDNum, itemOption)
-            End If
-        End While
-
-        sqlConnect.Close()
+                Dim itemOption As New PodMusicTrack(thisIPod, P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite)
+                Dim item_pid As Long = polishRawSQLLong(sqlReader("item_pid"))
+                ' A Long compared to Nothing is a test for 0, so rows with a null, zero or unparseable
+                ' item_pid are skipped.
+                If item_pid = Nothing Then
+                    Continue While
+                Else
+                    itemOption.TrackIDNum = item_pid
+                    safelySet(polishRawSQLLong(sqlReader("item_artist_pid")), itemOption.item_artist_pid)
+                    safelySet(polishRawSQLLong(sqlReader("album_pid")), itemOption.album_pid)
+                    safelySet(polishRawSQLLong(sqlReader("composer_pid")), itemOption.composer_pid)
+                    safelySet(polishRawSQLLong(sqlReader("base_location_id")), itemOption.base_location_id)
+                    safelySet(polishRawSQLLong(sqlReader("location_kind_id")), itemOption.location_kind_id)
+                    safelySet(polishRawSQLObj(sqlReader("media_type")), itemOption.media_type)
+                    safelySet(polishRawSQLLong(sqlReader("category_id")), itemOption.category_id)
+                    safelySet(polishRawSQLObj(sqlReader("track_number")), itemOption.TrackNumberInAlbum)
+                    safelySet(polishRawSQLObj(sqlReader("disc_number")), itemOption.disc_number)
+                    safelySet(polishRawSQLObj(sqlReader("genre_id")), itemOption.genre_id)
+                    ' A repeated item_pid makes Add throw. The caller then logs the error and
+                    ' continues with an empty dictionary.
+                    returnDict.Add(itemOption.TrackIDNum, itemOption)
+                End If
+            End While
+        Finally
+            sqlReader.Close()
+            sqlConnect.Close()
+        End Try
         Return returnDict
 
 
@@ -426,6 +429,7 @@ Public Class P2PiOS5MediaLibraryParser
                 End If
             End If
         End While
+        charEncodingReader.Close()
         sqlCommand.Dispose()
         sqlConnect.Close()
 
@@ -470,6 +474,7 @@ Public Class P2PiOS5MediaLibraryParser
                 End If
             End If
         End While
+        charEncodingReader.Close()
         sqlCommand.Dispose()
         sqlConnect.Close()
 
@@ -514,6 +519,7 @@ Public Class P2PiOS5MediaLibraryParser
                 End If
             End If
         End While
+        charEncodingReader.Close()
         sqlCommand.Dispose()
         sqlConnect.Close()
 
@@ -557,6 +563,7 @@ Public Class P2PiOS5MediaLibraryParser
                 End If
             End If
         End While
+        charEncodingReader.Close()
         sqlCommand.Dispose()
         sqlConnect.Close()
 
@@ -601,6 +608,7 @@ Public Class P2PiOS5MediaLibraryParser
                 End If
             End If
         End While
+        sqlReader.Close()
         sqlCommand.Dispose()
         sqlConnect.Close()
 
@@ -640,6 +648,7 @@ Public Class P2PiOS5MediaLibraryParser
                 trackDict(thisItemPID).lyrics = lyrics
             End If
         End While
+        ipodLyricReader.Close()
         sqlCommand.Dispose()
         sqlConnect.Close()
 
@@ -672,6 +681,7 @@ Public Class P2PiOS5MediaLibraryParser
                 End If
             End If
         End While
+        sqlReader.Close()
         sqlCommand.Dispose()
         sqlConnect.Close()
 
@@ -693,9 +703,10 @@ Public Class P2PiOS5MediaLibraryParser
     Private Function getItemStats(ByVal iPhoneDatabasePath As String, ByRef trackDict As Dictionary(Of Long, PodMusicTrack)) As Boolean
         ' Unlike the other lookups, any error here, including a missing table, is caught and
         ' reported only by returning False.
+        Dim sqlConnect As New System.Data.SQLite.SQLiteConnection
+        Dim sqlReader As SQLiteDataReader = Nothing
         Try
 
-            Dim sqlConnect As New System.Data.SQLite.SQLiteConnection
             With sqlConnect
                 .ConnectionString = "Data Source=" & iPhoneDatabasePath & ";"
                 .Open()
@@ -706,7 +717,8 @@ Public Class P2PiOS5MediaLibraryParser
 
             'add item_artist_pid to dict... current database format does not contain pid.
             Dim baseDictionary As New Dictionary(Of Long, String)
-            Dim sqlReader = sqlCommand.ExecuteReader
+            sqlReader = sqlCommand.ExecuteReader
+            sqlCommand.Dispose()
             While sqlReader.Read
                 Dim thisItemPID As Long = CLng(sqlReader("item_pid"))
                 ' Stats rows for unknown item pids are skipped. Tracks with no stats row keep
@@ -723,6 +735,9 @@ Public Class P2PiOS5MediaLibraryParser
             Return True
         Catch ex As Exception
             Return False
+        Finally
+            If sqlReader IsNot Nothing Then sqlReader.Close()
+            sqlConnect.Close()
         End Try
     End Function
 
@@ -765,6 +780,9 @@ Public Class P2PiOS5MediaLibraryParser
             thisInfoObj.sub_rect_origin_y = CUInt(polishRawSQLObj(sqlReader("sub_rect_origin_y")))
             artworkDict.Add(this_cache_id, thisInfoObj)
         End While
+        sqlReader.Close()
+        sqlCommand.Dispose()
+        sqlConnect.Close()
 
         Return artworkDict
     End Function
@@ -869,6 +887,7 @@ Public Class P2PiOS5MediaLibraryParser
 
         End While
 
+        ipodtrackReader.Close()
         sqlCommand.Dispose()
         sqlConnect.Close()
 
@@ -954,6 +973,7 @@ Public Class P2PiOS5MediaLibraryParser
             containerDict.Add(thisContainerObj.containerPID, thisContainerObj)
 
         End While
+        containerReader.Close()
         sqlCommand.Dispose()
 
         sqlCommand = sqlConnect.CreateCommand
@@ -975,6 +995,7 @@ Public Class P2PiOS5MediaLibraryParser
             End If
 
         End While
+        containerReader.Close()
         sqlCommand.Dispose()
         sqlCommand = sqlConnect.CreateCommand
         sqlCommand.CommandText = "SELECT * FROM db_info"
@@ -994,6 +1015,7 @@ Public Class P2PiOS5MediaLibraryParser
 
             End If
         End While
+        containerReader.Close()
         sqlCommand.Dispose()
         sqlConnect.Close()
         Dim playlistList As New List(Of PodPlaylist)

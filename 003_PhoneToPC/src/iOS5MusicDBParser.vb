@@ -106,19 +106,24 @@ Partial Public Class iOS5PhotoDBParser
       'iterate through the rows collecting information. Let's also assign an arraylist to hold the
       'photo objects. Once done, we can use the joins to place the assets into their correct
       'playlist arraylist that is now held by the i5PhotoAlbum object.
-      While reader.Read
-         Dim thisAlbum As New i5PhotoAlbum
-         thisAlbum.id = polishSQLLong(reader("Z_PK"))
-         thisAlbum.Z_ENT = polishSQLInt(reader("Z_ENT"))
-         thisAlbum.ZKIND = polishSQLInt(reader("ZKIND"))
-         thisAlbum.title = convSqlToStr(reader("ZTITLE"))
-         'make a sensible name for the DCIM folder.
-         If thisAlbum.ZKIND = 1000 Then thisAlbum.title = "DCIM"
-         thisAlbum.ZKEYASSET = polishSQLInt(reader("ZKEYASSET"))
-         thisAlbum.Z11_KEYASSET = polishSQLInt(reader("Z11_KEYASSET"))
-         ' Add throws on a repeated Z_PK, which ends the parse through parseI5DB's catch.
-         foundAlbums.Add(thisAlbum.id, thisAlbum)
-      End While
+      Try
+         While reader.Read
+            Dim thisAlbum As New i5PhotoAlbum
+            thisAlbum.id = polishSQLLong(reader("Z_PK"))
+            thisAlbum.Z_ENT = polishSQLInt(reader("Z_ENT"))
+            thisAlbum.ZKIND = polishSQLInt(reader("ZKIND"))
+            thisAlbum.title = convSqlToStr(reader("ZTITLE"))
+            'make a sensible name for the DCIM folder.
+            If thisAlbum.ZKIND = 1000 Then thisAlbum.title = "DCIM"
+            thisAlbum.ZKEYASSET = polishSQLInt(reader("ZKEYASSET"))
+            thisAlbum.Z11_KEYASSET = polishSQLInt(reader("Z11_KEYASSET"))
+            ' Add throws on a repeated Z_PK, which ends the parse through parseI5DB's catch.
+            foundAlbums.Add(thisAlbum.id, thisAlbum)
+         End While
+      Finally
+         reader.Close()
+         sqlConnect.Close()
+      End Try
       Return foundAlbums
    End Function
    ''' <summary>
@@ -150,6 +155,8 @@ Partial Public Class iOS5PhotoDBParser
             LogEvent(LogLevel.ERROR_LOG, ex.ToString)
          End Try
       End While
+      reader.Close()
+      sqlConnect.Close()
    End Sub
    ''' <summary>
    ''' Loads the photo thumbnails into an image list that the phone can use to display the thumbnails in views
@@ -221,6 +228,8 @@ Partial Public Class iOS5PhotoDBParser
          ' Add throws on a repeated Z_ENT.
          primKeyNames.Add(z_ent, name)
       End While
+      reader.Close()
+      sqlConnect.Close()
 
       'append the computed entity type to the name of the album
       For Each thisAlbum As i5PhotoAlbum In albums.Values

@@ -22,6 +22,7 @@ Partial Public Class iOS5PhotoDBParser
          thisPhoto.iDevice = iDevice
          foundAssets.Add(thisPhoto.id, thisPhoto)
       End While
+      reader.Close()
       sqlConnect.Close()
       Return foundAssets
    End Function
