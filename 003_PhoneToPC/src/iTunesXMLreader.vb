@@ -98,8 +98,7 @@ Public Class iTunesXMLreader
     ''' </summary>
     Private Shared Function getURLDecodeOfString(ByVal str As String) As String
         If str Is Nothing Then Return Nothing
-        Dim processingString As String = HttpUtility.UrlDecode(str)
-        Dim thisUri As New Uri(processingString, UriKind.Absolute)
+        Dim thisUri As New Uri(str, UriKind.Absolute)
 
         If (thisUri.LocalPath.StartsWith("\\localhost\")) Then
             Return thisUri.LocalPath.Replace("\\localhost\", "")
@@ -109,6 +108,7 @@ Public Class iTunesXMLreader
 
     Public Shared Function parseXMLFile(ByVal xmlFilePath As String) As Dictionary(Of String, Object)
         If xmlFilePath Is Nothing Then Return Nothing
+        Dim objBrowse As Xml.XmlTextReader = Nothing
         Try
 
             ' Each pass sleeps 100 ms, so this waits about one second in all for the file to
@@ -127,7 +127,7 @@ Public Class iTunesXMLreader
 
             ' With no resolver and DTD processing ignored, the DOCTYPE in the plist header is
             ' neither fetched nor applied.
-            Dim objBrowse As New Xml.XmlTextReader(xmlFilePath)
+            objBrowse = New Xml.XmlTextReader(xmlFilePath)
             objBrowse.XmlResolver = Nothing
             Dim textRead As Xml.XmlReaderSettings = New Xml.XmlReaderSettings()
             textRead.DtdProcessing = Xml.DtdProcessing.Ignore
@@ -152,6 +152,8 @@ Public Class iTunesXMLreader
             LogViewer.LogEvent(1, errStr)
             MsgBox(errStr)
             Return Nothing
+        Finally
+            If objBrowse IsNot Nothing Then objBrowse.Close()
         End Try
     End Function
 
