@@ -273,7 +273,7 @@ Public Class DBScanner
          tempLibraryPL(playlistInc).NumberOfTracks = numOfMhips
          'setup array for this amount of tracks
          If numOfMhips > remainingBytes() Then Throw New EndOfStreamException()
-         tempLibraryPL(playlistInc).trackIDs = New Long(numOfMhips) {}
+         tempLibraryPL(playlistInc).trackIDs = New Long(numOfMhips - 1) {}
          For i = 0 To numOfMhods - 1
             Dim metadataHeader As String = New String(iTunesDBfile.ReadChars(4))
             Dim metadataLenOfHeader As UInt32 = iTunesDBfile.ReadUInt32
@@ -343,6 +343,7 @@ Public Class DBScanner
    ''' </summary>
    ''' <remarks>Allows the function to be used in an ASync manner</remarks>
    Private Sub parseITunesDBThreadStart()
+      Dim dbFileStream As FileStream = Nothing
       Try
          Dim thisGuid As Guid = Guid.NewGuid()
          ' A new GUID is assigned on every parse, so the value changes each time the database is
@@ -357,7 +358,7 @@ Public Class DBScanner
 
          ' FileMode.Open throws if the database file is missing (on an iPhone the path is then
          ' Nothing); the catch below reports it as a parse error.
-         Dim dbFileStream As New FileStream(iTunesDBstr, FileMode.Open)
+         dbFileStream = New FileStream(iTunesDBstr, FileMode.Open)
          ' The tags are four ASCII letters, each one byte in UTF-8, so ReadChars(4) consumes
          ' exactly four bytes; ReadUInt32 reads little-endian.
          iTunesDBfile = New BinaryReader(dbFileStream, System.Text.Encoding.UTF8)
@@ -409,11 +410,12 @@ Public Class DBScanner
                   skipBytes(sectionLenOfEntry - sectionLenOfHeader)
             End Select
          Next
-         dbFileStream.Close()
       Catch ex As Exception
          'change language since we are on another thread
          JaJPLocalizer.EnableSelectedLanguage()
          MsgBox(My.Resources.LocalizedResources.txtDBScannerErrorParsingMessage)
+      Finally
+         If dbFileStream IsNot Nothing Then dbFileStream.Close()
       End Try
 
 

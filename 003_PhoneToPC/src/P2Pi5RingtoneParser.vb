@@ -46,21 +46,26 @@ Public Class P2Pi5RingtoneParser
                                 Continue For
                             End If
                             'OK, we've got a file that exists.. now fill in the details from the xml:
-                            Dim itItem As dict = DirectCast(thisDictionary.Items(i), dict) 'the item for the key
-                            rTone.Artist = valueForKeyInDict("Artist", itItem)
-                            rTone.Album = valueForKeyInDict("Album", itItem)
-                            rTone.FileType = valueForKeyInDict("Media Kind", itItem)
-                            ' The PID is parsed unsigned and its bits reused as signed, so
-                            ' 18446744073709551615 becomes -1.
-                            rTone.TrackIDNum = BitConverter.ToInt64(BitConverter.GetBytes(UInt64.Parse(valueForKeyInDict("PID", itItem))), 0)
-                            ' Any non-empty value counts as set.
-                            rTone.isProtected = (Not (valueForKeyInDict("Protected Content", itItem) = ""))
-                            rTone.isPurchased = (Not (valueForKeyInDict("Purchased", itItem) = ""))
-                            rTone.timeInMillis = CLng(valueForKeyInDict("Total Time", itItem))
-                            rTone.Name = valueForKeyInDict("Name", itItem)
-                            rTone.Genre = valueForKeyInDict("Genre", itItem)
-                            rTone.fileNameOnDevice = fileNameOnDevice
-                            ringtoneList.Add(rTone)
+                            Try
+                                Dim itItem As dict = DirectCast(thisDictionary.Items(i), dict) 'the item for the key
+                                rTone.Artist = valueForKeyInDict("Artist", itItem)
+                                rTone.Album = valueForKeyInDict("Album", itItem)
+                                rTone.FileType = valueForKeyInDict("Media Kind", itItem)
+                                ' The PID is parsed unsigned and its bits reused as signed, so
+                                ' 18446744073709551615 becomes -1.
+                                rTone.TrackIDNum = BitConverter.ToInt64(BitConverter.GetBytes(UInt64.Parse(valueForKeyInDict("PID", itItem))), 0)
+                                ' Any non-empty value counts as set.
+                                rTone.isProtected = (Not (valueForKeyInDict("Protected Content", itItem) = ""))
+                                rTone.isPurchased = (Not (valueForKeyInDict("Purchased", itItem) = ""))
+                                rTone.timeInMillis = CLng(valueForKeyInDict("Total Time", itItem))
+                                rTone.Name = valueForKeyInDict("Name", itItem)
+                                rTone.Genre = valueForKeyInDict("Genre", itItem)
+                                rTone.fileNameOnDevice = fileNameOnDevice
+                                ringtoneList.Add(rTone)
+                            Catch ex As Exception
+                                ' An entry whose values do not parse, such as a missing PID or Total Time, is
+                                ' skipped; the others are still read.
+                            End Try
                         Next
                     End If
                     Exit For
@@ -69,8 +74,8 @@ Public Class P2Pi5RingtoneParser
         Catch e As Exception
             'do nothing..
         End Try
-        ' Errors are swallowed, so the list may hold only the ringtones read before a failure,
-        ' such as a missing PID or Total Time.
+        ' Errors reading the plist or the device are swallowed, so the list may hold only the
+        ' ringtones read before them.
         Return ringtoneList
     End Function
 End Class
