@@ -1,10 +1,13 @@
 Imports System.Data.SQLite
+Imports System.Drawing
+Imports System.Runtime.InteropServices
 Imports System.Threading
 Imports System.Windows.Forms
 
 ''' <summary>
-''' The device's Library.itdb and Photos.sqlite, served by the device stand-in, and a backed-up
-''' address book, each built here as a small SQLite file.
+''' The device's Library.itdb, MediaLibrary.sqlitedb, Photos.sqlite and Photo Database and a track's
+''' artwork file, served by the device stand-in, the iTunes library XML, and a backed-up address
+''' book, each built here as a small file.
 ''' </summary>
 <Collection("Backups")>
 Public Class SQLiteReaderTests
@@ -48,13 +51,80 @@ Public Class SQLiteReaderTests
             "INSERT INTO Z_6ASSETS VALUES (1, 9)")
         Dim phone As New PodObject With {.isIPhone = True, .iphoneObject = ConnectedDevice(), .MediaDatabaseType = P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite}
 
-        Assert.True(New iOS5PhotoDBParser().parseI5DB(phone))
+        Assert.Empty(LeftOpen(Sub() Assert.True(New iOS5PhotoDBParser().parseI5DB(phone))))
         Dim album As i5PhotoAlbum = phone.i5PhotoAlbums.Single()
         Assert.Equal("Holiday (Album)", album.title)
         Dim photo As i5PhotoInfo = album.photos.Single()
         Assert.Equal("IMG_0002 /DCIM/100APPLE/IMG_0002.JPG 4 " & New Date(2019, 6, 1, 11, 0, 0).ToString("s"),
                      photo.title & " " & photo.pathOnDevice & " " & photo.thumbIndex & " " & photo.dateCreated.ToString("s"))
         Assert.Same(phone, photo.iDevice)
+    End Sub
+
+    <Fact>
+    Public Sub MediaLibraryParseLeavesNoFileOpen()
+        Using library As New TestDevice(P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite)
+            File.Copy(Path.Combine(library.Folder, "iTunes_Control/iTunes/MediaLibrary.sqlitedb"), DevicePath("iTunes_Control/iTunes/MediaLibrary.sqlitedb"))
+        End Using
+        MakeDb(DevicePath("iTunes_Control/iTunes/MediaLibrary.sqlitedb"), "CREATE TABLE item_stats (item_pid INTEGER, play_count_user INTEGER, user_rating INTEGER)", "INSERT INTO item_stats VALUES (1001, 3, 80)")
+        Dim phone As New PodObject With {.isIPhone = True, .iphoneObject = ConnectedDevice(), .MediaDatabaseType = P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite}
+        Dim parser As New P2PiOS5MediaLibraryParser
+        Dim done As New ManualResetEvent(False)
+        AddHandler parser.iOS5MediaLibParseComplete, Sub() done.Set()
+        Assert.Empty(LeftOpen(Sub()
+                                  parser.initSQLite3Parser(phone)
+                                  Assert.True(done.WaitOne(10000))
+                              End Sub))
+        Assert.Equal({"Song 1 3", "Song 2 0"}, phone.musicLib.Select(Function(t) t.Name & " " & t.playCount).OrderBy(Function(n) n))
+        Assert.Equal(1, phone.mediaArtworkInfoDict.Count)
+    End Sub
+
+    <Fact>
+    Public Sub PhotoDatabaseThumbnailSkipsFormat4032AndLeavesNoFileOpen()
+        ' One photo whose first thumbnail is a 32x32 of format 4032, its second a 64x64 of format 4031.
+        Dim thumb = Function(id As Integer, side As Integer)
+                        Dim name As Byte() = System.Text.Encoding.Unicode.GetBytes(":Thumbs:F" & id & "_1.ithmb")
+                        Return Chunk("mhod", 24, {Nothing, 2S}, Chunk("mhni", 76, {Nothing, 1, id, 0, side * side * 2, 0S, 0S, CShort(side), CShort(side), 0, side * side * 2},
+                                                                     Chunk("mhod", 24, {Nothing, 3S}, name.Length, 2, 0, name)))
+                    End Function
+        File.WriteAllBytes(DevicePath("Photos/Photo Database"), Chunk("mhfd", 132, {Nothing, 0, 2, 3},
+            Chunk("mhsd", 96, {Nothing, 1}, Chunk("mhli", 92, {1}, Chunk("mhii", 152, {Nothing, 2, 100, 0L, 0, 0, 0, 0, 0, 0}, thumb(4032, 32), thumb(4031, 64)))),
+            Chunk("mhsd", 96, {Nothing, 2}, Chunk("mhla", 92, {0})),
+            Chunk("mhsd", 96, {Nothing, 3}, Chunk("mhlf", 92, {2}, Chunk("mhif", 124, {Nothing, 0, 4032, 2048}), Chunk("mhif", 124, {Nothing, 0, 4031, 8192})))))
+        Dim phone As New PodObject With {.isIPhone = True, .iphoneObject = ConnectedDevice(), .MediaDatabaseType = P2PDATABASETYPE.P2PDATABASETYPE_iTunesDB}
+        Dim parser As New PhotoDBParser
+        Dim done As New ManualResetEvent(False)
+        AddHandler parser.parseComplete, Sub() done.Set()
+        Assert.Empty(LeftOpen(Sub()
+                                  parser.parseAndLoadPhotoDB(phone)
+                                  Assert.True(done.WaitOne(10000))
+                              End Sub))
+        Assert.Equal(4031, phone.photoDB.imageFormat.largeCorrelationID)
+        Assert.Equal(4031, phone.photoDB.imageFormat.smallCorrelationID)
+    End Sub
+
+    <Fact>
+    Public Sub TrackArtworkFileFillsThePreviewThumbnail()
+        Using art As New Bitmap(8, 8), stream As New FileStream(DevicePath("Purchases/Art.jpg"), FileMode.Create)
+            art.Save(stream, Imaging.ImageFormat.Jpeg)
+        End Using
+        Dim phone As New PodObject With {.isIPhone = True, .iphoneObject = ConnectedDevice()}
+        Dim track As New PodMusicTrack(phone, P2PDATABASETYPE.P2PDATABASETYPE_PurchasesFolder) With {.artworkFilePath = "/Purchases/Art.jpg"}
+        AlbumArtManager.thumbImage = Nothing
+        Dim image As Image = AlbumArtManager.getAlbumArtForTrack(track, phone, True)
+        Assert.Equal(New Size(8, 8), image.Size)
+        Assert.Same(image, AlbumArtManager.thumbImage)
+        ' A device that is gone by the time the thumbnail thread runs gives no artwork.
+        Assert.Null(AlbumArtManager.getAlbumArtForTrack(track, Nothing, True))
+    End Sub
+
+    <Fact>
+    Public Sub LibraryLocationsKeepPlusSignsAndHashes()
+        Dim xml As String = Path.Combine(NewFolder(), "iTunes Music Library.xml")
+        Call <plist version="1.0"><dict><key>Music Folder</key><string>file://localhost/music/</string><key>Tracks</key><dict><key>7</key><dict>
+                 <key>Track ID</key><integer>7</integer><key>Name</key><string>Track #1</string>
+                 <key>Location</key><string>file://localhost/music/AC+DC/Track%20%231.mp3</string>
+             </dict></dict></dict></plist>.Save(xml)
+        Assert.Equal("/music/AC+DC/Track #1.mp3", iTunesXMLreader.loadITunesMusicLibrary(xml)("Tracks")("7")("Location"))
     End Sub
 
     ''' <summary>Anna Smith (a mobile number, an address, a note, a birthday; in group Friends) and Bob Jones of Acme.</summary>
@@ -146,6 +216,41 @@ Public Class SQLiteReaderTests
 
     Private Shared Function NewFolder() As String
         Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+    End Function
+
+    ''' <summary>
+    ''' A record of the device's binary databases: its tag, header length and fields (Nothing stands for
+    ''' the record's total length), zeros up to the header length, then the children.
+    ''' </summary>
+    Private Shared Function Chunk(tag As String, headerLength As Integer, fields As Object(), ParamArray children As Object()) As Byte()
+        Using body As New MemoryStream(), header As New MemoryStream(), writer As New BinaryWriter(body), headerWriter As New BinaryWriter(header)
+            For Each child In children : writer.Write(child) : Next
+            headerWriter.Write(System.Text.Encoding.ASCII.GetBytes(tag))
+            headerWriter.Write(headerLength)
+            For Each field In fields : headerWriter.Write(If(field, headerLength + CInt(body.Length))) : Next
+            headerWriter.Write(New Byte(headerLength - CInt(header.Length) - 1) {})
+            Return header.ToArray().Concat(body.ToArray()).ToArray()
+        End Using
+    End Function
+
+    <DllImport("libc")>
+    Private Shared Function readlink(path As String, buffer As Byte(), size As IntPtr) As IntPtr
+    End Function
+
+    ''' <summary>Runs the action and returns the files under the temp folder that it left open in this process.</summary>
+    Friend Shared Function LeftOpen(action As Action) As String()
+        Dim openFiles = Function() Directory.GetFileSystemEntries("/proc/self/fd").Select(Function(fd)
+                                                                                             Dim target(4095) As Byte
+                                                                                             Dim length As Integer = readlink(fd, target, New IntPtr(target.Length)).ToInt32()
+                                                                                             Return If(length > 0, System.Text.Encoding.UTF8.GetString(target, 0, length), "")
+                                                                                         End Function).Where(Function(f) f.StartsWith(Path.GetTempPath())).ToArray()
+        ' A collection closes leaked files through their finalizers: one is run first, so that the
+        ' action is less likely to need one before its leaks are seen.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+        Dim before As String() = openFiles()
+        action()
+        Return openFiles().Except(before).ToArray()
     End Function
 
     Friend Shared Sub MakeDb(file As String, ParamArray statements As String())
