@@ -103,6 +103,32 @@ Public Class SQLiteReaderTests
     End Sub
 
     <Fact>
+    Public Sub ArtworkDBGivesAnITunesDBTrackItsArtworkByDbidAndIsClosed()
+        Using ipod As New TestDevice(P2PDATABASETYPE.P2PDATABASETYPE_iTunesDB, 1)
+            File.Copy(Path.Combine(ipod.Folder, "iTunes_Control/iTunes/iTunesDB"), DevicePath("iTunes_Control/iTunes/iTunesDB"))
+        End Using
+        ' The artwork of Song 1 (dbid 7001): an 8x8 image of format 1055, all blue, in F1055_1.ithmb.
+        Dim name As Byte() = System.Text.Encoding.Unicode.GetBytes(":F1055_1.ithmb")
+        File.WriteAllBytes(DevicePath("iTunes_Control/Artwork/ArtworkDB"), Chunk("mhfd", 132, {Nothing, 0, 2, 3},
+            Chunk("mhsd", 96, {Nothing, 1}, Chunk("mhli", 92, {1}, Chunk("mhii", 152, {Nothing, 1, 100, 7001L, 0, 0, 0, 0, 0, 0},
+                Chunk("mhod", 24, {Nothing, 2S}, Chunk("mhni", 76, {Nothing, 1, 1055, 0, 128, 0S, 0S, 8S, 8S, 0, 128}, Chunk("mhod", 24, {Nothing, 3S}, name.Length, 2, 0, name)))))),
+            Chunk("mhsd", 96, {Nothing, 2}, Chunk("mhla", 92, {0})),
+            Chunk("mhsd", 96, {Nothing, 3}, Chunk("mhlf", 92, {1}, Chunk("mhif", 124, {Nothing, 0, 1055, 128})))))
+        File.WriteAllBytes(DevicePath("iTunes_Control/Artwork/F1055_1.ithmb"), Enumerable.Repeat(New Byte() {&H1F, &H80}, 64).SelectMany(Function(b) b).ToArray())
+        Dim phone As New PodObject With {.isIPhone = True, .iphoneObject = ConnectedDevice(), .MediaDatabaseType = P2PDATABASETYPE.P2PDATABASETYPE_iTunesDB}
+        Dim scanner As New DBScanner, artwork As New ArtworkDBParser, done As New AutoResetEvent(False)
+        AddHandler scanner.iTunesDBPraseComplete, Sub() done.Set()
+        AddHandler artwork.artworkDBScanComplete, Sub() done.Set()
+        scanner.parseITunesDB(phone)
+        Assert.True(done.WaitOne(10000))
+        Assert.Empty(LeftOpen(Sub()
+                                  artwork.parseAlbumArtDatabase(phone)
+                                  Assert.True(done.WaitOne(10000))
+                              End Sub))
+        Assert.Equal(Color.FromArgb(255, 0, 0, 255), CType(ArtworkMethods.getAlbumArtImage(phone.musicLib.Single(), phone), Bitmap).GetPixel(7, 7))
+    End Sub
+
+    <Fact>
     Public Sub TrackArtworkFileFillsThePreviewThumbnail()
         Using art As New Bitmap(8, 8), stream As New FileStream(DevicePath("Purchases/Art.jpg"), FileMode.Create)
             art.Save(stream, Imaging.ImageFormat.Jpeg)

@@ -136,7 +136,7 @@ Friend Class TestDevice
         End Using
     End Function
 
-    ' iTunesDB: mhbd > mhsd 1 > mhlt > mhit (+ string mhods) per track; mhsd 2 > mhlp > master mhyp (+ name mhod) > mhip per track.
+    ' iTunesDB: mhbd > mhsd 1 > mhlt > mhit (+ string mhods; dbid 7000 + n) per track; mhsd 2 > mhlp > master mhyp (+ name mhod) > mhip per track.
     Private Shared Function ITunesDB(ids As Integer()) As Byte()
         Dim db As New List(Of Byte)
         db.AddRange(Record("mhbd", 104, 4, 104, &HC, 1, &H10, &H19, &H14, 2))
@@ -146,7 +146,7 @@ Friend Class TestDevice
             Dim mhods As Byte() = {Text(1, "Song " & i), Text(2, ":iTunes_Control:Music:F00:S" & i & ".mp3"), Text(3, "Test Album"), Text(4, "Test Artist"),
                                    Text(5, If(i Mod 2 = 1, "Rock", "Jazz")), Text(6, "MPEG audio file")}.SelectMany(Function(b) b).ToArray()
             db.AddRange(Record("mhit", &H184, 4, &H184, 8, &H184 + mhods.Length, &HC, 6, &H10, 1000 + i, &H24, 1000 * i, &H28, Millis(i),
-                               &H2C, i, &H34, 2011, &H68, 3600000000L, &HD0, 1))
+                               &H2C, i, &H34, 2011, &H68, 3600000000L, &H70, 7000 + i, &HD0, 1))
             db.AddRange(mhods)
         Next
         db.AddRange(Record("mhsd", 96, 4, 96, &HC, 2))

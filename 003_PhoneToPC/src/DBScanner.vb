@@ -166,8 +166,12 @@ Public Class DBScanner
          Dim startDateTime1 As New DateTime(1904, 1, 1, 0, 0, 0, 0)
          ' Seconds after the base DateTime built above; 86400 gives the day after it.
          newTrack.dateAdded = startDateTime1.AddSeconds(iTunesDBfile.ReadUInt32)
+         '0x6c - 0x6f   bookmark time
+         iTunesDBfile.ReadBytes(4)
+         '0x70 - 0x77   dbid, the ID by which the ArtworkDB refers to this track
+         newTrack.dbid = iTunesDBfile.ReadInt64
          '? almost always =0 (but sometimes it is not)
-         iTunesDBfile.ReadBytes(68)
+         iTunesDBfile.ReadBytes(56)
          'flags
          Dim trackFlags As UInt32 = iTunesDBfile.ReadByte
          'always 1

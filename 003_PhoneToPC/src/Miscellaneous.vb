@@ -695,15 +695,17 @@ Public Class ArtworkMethods
                 Dim trackFoundInPodArtwork As Boolean = False
                 If Not IsNothing(thisPod.podArtwork) Then
 
+                    ' The ArtworkDB names an iTunesDB track by its dbid, and any other track by its ID.
+                    Dim artworkSongID As Int64 = If(thisPodTrack.databaseOrigin = P2PDATABASETYPE.P2PDATABASETYPE_iTunesDB, thisPodTrack.dbid, thisPodTrack.TrackIDNum)
                     Dim thisPodArtwork As PodArtwork = thisPod.podArtwork(0)
-                    If thisPodArtwork.songID <> thisPodTrack.TrackIDNum Then
+                    If thisPodArtwork.songID <> artworkSongID Then
 
                         'if image must have track id then we need to search for it
                         'Search the other items. Starts from 1 because index 0 was already checked
                         'ends one before array ends because the last slot of the array is left empty
                         For podImageCount As Integer = 1 To thisPod.podArtwork.Length - 2
                             thisPodArtwork = thisPod.podArtwork(podImageCount)
-                            If thisPodArtwork.songID = thisPodTrack.TrackIDNum Then
+                            If thisPodArtwork.songID = artworkSongID Then
                                 trackFoundInPodArtwork = True
                                 Exit For
                             End If

@@ -8,6 +8,8 @@ Public Class PodMusicTrack
     Public parentDevice As PodObject
     Public databaseOrigin As P2PDATABASETYPE
     Public TrackIDNum As Long = 0
+    ''' <summary>The iTunesDB's 64-bit ID of the track, by which its ArtworkDB names it.</summary>
+    Public dbid As Long = 0
     Public MasterListIDNum As String
     Private _name As String = ""
     Private _artist As String = ""
