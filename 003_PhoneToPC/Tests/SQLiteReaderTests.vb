@@ -5,9 +5,9 @@ Imports System.Threading
 Imports System.Windows.Forms
 
 ''' <summary>
-''' The device's Library.itdb, MediaLibrary.sqlitedb, Photos.sqlite and Photo Database and a track's
-''' artwork file, served by the device stand-in, the iTunes library XML, and a backed-up address
-''' book, each built here as a small file.
+''' The device's Library.itdb, MediaLibrary.sqlitedb, iTunesDB, ArtworkDB, Photos.sqlite and Photo
+''' Database and a track's artwork file, served by the device stand-in, the iTunes library XML, and a
+''' backed-up address book, each built here as a small file.
 ''' </summary>
 <Collection("Backups")>
 Public Class SQLiteReaderTests
@@ -264,7 +264,7 @@ Public Class SQLiteReaderTests
     End Function
 
     ''' <summary>Runs the action and returns the files under the temp folder that it left open in this process.</summary>
-    Friend Shared Function LeftOpen(action As Action) As String()
+    Private Shared Function LeftOpen(action As Action) As String()
         Dim openFiles = Function() Directory.GetFileSystemEntries("/proc/self/fd").Select(Function(fd)
                                                                                              Dim target(4095) As Byte
                                                                                              Dim length As Integer = readlink(fd, target, New IntPtr(target.Length)).ToInt32()
