@@ -160,12 +160,11 @@ Public Class PodMusicTrack
         End Get
     End Property
     ''' <summary>
-    ''' TvShow is in neither this set nor hasAudioOnly, so it takes the last branch in
-    ''' imageIndexForListItem.
+    ''' TV shows count as video, so imageIndexForListItem gives them the video icons.
     ''' </summary>
     ReadOnly Property hasVideo As Boolean
         Get
-            Return MediaType = P2PMEDIATYPE.P2PMEDIATYPE_HomeVideo Or MediaType = P2PMEDIATYPE.P2PMEDIATYPE_MusicVideo Or MediaType = P2PMEDIATYPE.P2PMEDIATYPE_Movie
+            Return MediaType = P2PMEDIATYPE.P2PMEDIATYPE_HomeVideo Or MediaType = P2PMEDIATYPE.P2PMEDIATYPE_MusicVideo Or MediaType = P2PMEDIATYPE.P2PMEDIATYPE_Movie Or MediaType = P2PMEDIATYPE.P2PMEDIATYPE_TvShow
         End Get
     End Property
     ReadOnly Property hasAudioOnly As Boolean
@@ -333,16 +332,18 @@ Public Class PodMusicTrack
     ''' <summary>
     ''' If a preview temp file already exists it is copied instead of reading the device again.
     ''' Otherwise the file is pulled over the AFC service. Any existing target file is overwritten.
+    ''' True once the file is copied.
     ''' </summary>
     Public Function copyFileToPath(ByVal targetPath As String) As Boolean
         If parentDevice.isIPhone Then
             If _cachedLocalFilePath Is Nothing Then
-                parentDevice.iphoneObject.CopyFromDeviceToComputer(FileSource, targetPath, "com.apple.afc")
+                Return parentDevice.iphoneObject.CopyFromDeviceToComputer(FileSource, targetPath, "com.apple.afc")
             Else
                 IO.File.Copy(_cachedLocalFilePath, targetPath, True)
             End If
         Else
             IO.File.Copy(IO.Path.Combine(parentDevice.driveInfo.RootDirectory.ToString, FileSource.Replace("/", "\")), targetPath, True)
         End If
+        Return True
     End Function
 End Class
