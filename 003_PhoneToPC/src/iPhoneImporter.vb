@@ -39,8 +39,8 @@ Public Class iPhoneImporter
                 Return Nothing
             End If
 
-            ' Keeps the unique temp name but the source file's extension.
-            Dim fileCopyLocationTemp As String = Path.Combine(Path.GetTempPath(), Path.GetFileNameWithoutExtension(Path.GetTempFileName()) & Path.GetExtension(sourceOnPhone))
+            ' A random temp name with the source file's extension. GetRandomFileName creates no file.
+            Dim fileCopyLocationTemp As String = Path.Combine(Path.GetTempPath(), Path.GetFileNameWithoutExtension(Path.GetRandomFileName()) & Path.GetExtension(sourceOnPhone))
 
             If iphoneDevice.CopyFromDeviceToComputer(sourceOnPhone, fileCopyLocationTemp, "com.apple.afc") Then
                 Return fileCopyLocationTemp
