@@ -20,8 +20,9 @@ Public Class TransferButtonHandler
             MsgBox(My.Resources.LocalizedResources.txtTransferButtonErrorNoCheckedTracks, 0, Nothing)
             Exit Sub
         End If
-        ' A playlist name is required only while adding to a playlist is switched on.
-        If My.Settings.shouldAddTracksToPlaylistsInItunes And tbox_playlistDestinationName.Text = "" Then
+        ' A playlist name is required only while importing and adding to a playlist are both
+        ' switched on, as only then is the name box shown.
+        If My.Settings.shouldImportTracksToItunes And My.Settings.shouldAddTracksToPlaylistsInItunes And tbox_playlistDestinationName.Text = "" Then
             MsgBox((My.Resources.LocalizedResources.txtTransferButtonErrorNoPlaylistName), 0, Nothing)
             Exit Sub
         End If
