@@ -166,18 +166,19 @@ Public Class TransferSongs
 
         Dim trackSourcePathFilename As String
 
-        SyncLock Me
-            If Not Directory.Exists(destinationFolder) Then
-                If Not Directory.Exists(Directory.GetParent(destinationFolder).ToString) Then
-                    Directory.CreateDirectory(Directory.GetParent(destinationFolder).ToString)
-                End If
-                Directory.CreateDirectory(destinationFolder)
-            End If
-        End SyncLock
-
-
-        ' Copy the file form the PodObject to the PC.
+        ' A destination folder that cannot be made fails the track like a failed copy.
         Try
+            SyncLock Me
+                If Not Directory.Exists(destinationFolder) Then
+                    If Not Directory.Exists(Directory.GetParent(destinationFolder).ToString) Then
+                        Directory.CreateDirectory(Directory.GetParent(destinationFolder).ToString)
+                    End If
+                    Directory.CreateDirectory(destinationFolder)
+                End If
+            End SyncLock
+
+
+            ' Copy the file form the PodObject to the PC.
             If ipodSourceDevice.isIPhone Then
                 LogEvent(4, "copying from iPhone@: " & currentTrack.FileSource.Replace(":", "/") & " ::: to: " & destinationPathFileName)
                 ' A failed device copy returns False and counts in failedTransfers.
@@ -437,12 +438,14 @@ Public Class TransferSongs
 
         ' Add the podArt to the PC track
         If thisPodTrack.iiTrack.Artwork.Count = 0 Then
-            Dim albumArtImage As System.Drawing.Image = ArtworkMethods.getAlbumArtImage(thisPodTrack, thisDevice)
-            If albumArtImage IsNot Nothing Then
-                Dim tempImagePathFileName As String = My.Computer.FileSystem.GetTempFileName() & ".jpg"
-                albumArtImage.Save(tempImagePathFileName, System.Drawing.Imaging.ImageFormat.Jpeg)
-                thisIITtrack.AddArtworkFromFile(tempImagePathFileName)
-            End If
+            Using albumArtImage As System.Drawing.Image = ArtworkMethods.getAlbumArtImage(thisPodTrack, thisDevice)
+                If albumArtImage IsNot Nothing Then
+                    Dim tempImagePathFileName As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()) & ".jpg"
+                    albumArtImage.Save(tempImagePathFileName, System.Drawing.Imaging.ImageFormat.Jpeg)
+                    thisIITtrack.AddArtworkFromFile(tempImagePathFileName)
+                    File.Delete(tempImagePathFileName)
+                End If
+            End Using
         End If
     End Sub
 
@@ -467,15 +470,15 @@ Public Class TransferSongs
 
         ' Loop through the local checked tracks.
         For Each podTrack As PodMusicTrack In checkTrackList
-            podTrack.IsActiveTransfer = True
-            nowTransferingCount += 1
-
             ' Cancel is seen only between tracks; a track that has started finishes copy, import
             ' and playlist steps.
             If DLG_TransferStatus.trnasferIsCancelled Then
                 LogEvent(4, "Transferring cancelled")
                 Exit For
             End If
+
+            podTrack.IsActiveTransfer = True
+            nowTransferingCount += 1
 
             currentTrackText = String.Format("{0} - {1}" & vbCrLf & "{2}", podTrack.Artist, podTrack.Name, My.Resources.LocalizedResources.txtBusyStatusCopyingToComputer)
 
@@ -531,6 +534,7 @@ Public Class TransferSongs
             My.Forms.DLG_RegisterNow.showWithTimer()
         End If
         enablePlaylistListview()
+        GlobalVars.globalSummaryTabHandler.updateHardDiskCapacityInfo()
         GlobalVars.globalTransferButtonHandler.enableBtnTransfer()
         GlobalVars.globalTransferButtonHandler.enableBtnAutoTransfer()
     End Sub
