@@ -54,6 +54,7 @@ Public Class FileSystemWatcher
                 End If
             Next
         Catch ex As Exception
+            MsgBox(My.Resources.LocalizedResources.txtFileSystemWatcherErrorSavingImage & vbNewLine & vbNewLine & ex.ToString)
         End Try
         SHChangeNotify(&H8000000, 0, 0, 0)
     End Sub
@@ -87,6 +88,9 @@ Public Class FileSystemWatcher
                 Do
                     Try
                         podToPCCommands = IO.File.ReadAllLines(e.FullPath)
+                        ' The Created event can come before the list is written, so an empty file
+                        ' is read again like a failed read.
+                        If podToPCCommands.Length = 0 Then Throw New IO.IOException("The file is still empty.")
                     Catch ex As Exception
                         If readAttempts < 20 Then
                             readAttempts += 1
@@ -143,9 +147,9 @@ Public Class FileSystemWatcher
             If IO.File.Exists(Path) = True Then
                 IO.File.Delete(Path)
             End If
-            Dim tmpStream As New IO.FileStream(Path, IO.FileMode.CreateNew, IO.FileAccess.Write, IO.FileShare.None)
-            tmpStream.Write(Data, 0, Data.Length)
-            tmpStream.Close()
+            Using tmpStream As New IO.FileStream(Path, IO.FileMode.CreateNew, IO.FileAccess.Write, IO.FileShare.None)
+                tmpStream.Write(Data, 0, Data.Length)
+            End Using
         Catch ex As Exception
             Throw New Exception("Unable to write file.")
         End Try
@@ -164,7 +168,7 @@ Public Class FileSystemWatcher
 
     'WARNING: This class only works with STRINGS not BYTES! To get what you would expect in a record set, use Asc()
     Function getBytesFromRealString(ByRef Input As String) As Byte()
-        If Input.Length = 0 Then Return Nothing
+        If Input.Length = 0 Then Return New Byte() {}
         Dim Output(Input.Length - 1) As Byte, myChars() As Char = Input.ToCharArray
         For myCharIndex = 0 To myChars.Length - 1
             Output(myCharIndex) = Asc(myChars(myCharIndex))
@@ -277,7 +281,9 @@ Public Class AutoTransferMethods
                 fileCountToCopy += 1
             End If
         Next
-        DLG_TransferStatus.maxTransferValue = fileCountToCopy * 2 + 1
+        ' Each track to copy counts once when copied, and every track with a PC location once
+        ' more when imported.
+        DLG_TransferStatus.maxTransferValue = fileCountToCopy + ipodSourceDevice.musicLib.Length + 1
 
         Dim ToCopy As New TransferSongs
         For Each curTrack As PodMusicTrack In ipodSourceDevice.musicLib
