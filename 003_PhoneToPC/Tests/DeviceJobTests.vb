@@ -325,6 +325,79 @@ Public Class DeviceJobTests
     End Sub
 
     <Fact>
+    Public Sub ATrackCopiedOffThePhoneReportsItsResultAndLeavesNoEmptyTempFile()
+        Using device As New TestDevice(MediaLibrary)
+            Dim phone As PodObject = window.Connect(device)
+            Dim song As PodMusicTrack = phone.musicLib(0)
+            Dim copy As String = Path.Combine(TestDevice.NewFolder(), "copy.mp3")
+            Assert.True(song.copyFileToPath(copy))
+            Dim preview As String = song.getLocalFilePath()
+            Assert.False(File.Exists(Path.ChangeExtension(preview, ".tmp")))
+            Assert.True(song.copyFileToPath(copy))
+            Assert.Equal(1, File.ReadAllBytes(copy)(10))
+            ' A destination folder that cannot be made: a file stands where it would go.
+            Dim before As String = TransferSongs.targetMusicFolder
+            TransferSongs.targetMusicFolder = Path.Combine(copy, "Music")
+            Try
+                TransferSongs.failedTransfers = 0
+                Assert.False(New TransferSongs().CopySong(song, phone))
+                Assert.Equal(1, TransferSongs.failedTransfers)
+            Finally
+                TransferSongs.targetMusicFolder = before
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WithoutImportATransferNeedsNoPlaylistNameAndCopiesTheTracks()
+        Using device As New TestDevice(MediaLibrary)
+            window.Connect(device)
+            Dim before As String = TransferSongs.targetMusicFolder
+            TransferSongs.targetMusicFolder = TestDevice.NewFolder()
+            Try
+                window.Act(Sub()
+                               media.chkbx_importTransfersToItunes.Checked = False
+                               media.tbox_playlistDestinationName.Text = ""
+                               media.selectAll.PerformClick()
+                               media.checkSelected.PerformClick()
+                           End Sub)
+                window.Form.BeginInvoke(New Action(AddressOf media.btn_Transfer.PerformClick))
+                Dim complete As DLG_TransferComplete = window.Dialog(Of DLG_TransferComplete)()
+                Assert.Equal("1 0 0", window.Read(Function() complete.successes & " " & complete.playlistAdds & " " & complete.fails))
+                window.Act(Sub() complete.OK_Button.PerformClick())
+                Dim nag As DLG_RegisterNow = window.Dialog(Of DLG_RegisterNow)()
+                window.Until(Function() nag.btn_Close.Enabled)
+                window.Act(Sub() nag.btn_Close.PerformClick())
+                Assert.Equal(1, File.ReadAllBytes(Path.Combine(TransferSongs.targetMusicFolder, "Test Artist\Test Album\01 Song 1.mp3"))(10))
+            Finally
+                TransferSongs.targetMusicFolder = before
+                window.Act(Sub() media.chkbx_importTransfersToItunes.Checked = True)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AMarkerFileSeenBeforeItsListIsWrittenIsReadOnceTheListIsThere()
+        Dim marker As String = Path.Combine(TestDevice.NewFolder(), "tmp1.tmp.podtopc_file")
+        File.WriteAllText(marker, "")
+        Dim before As DeviceBackups = DeviceBackups.commonInstance
+        window.Act(Sub() DeviceBackups.commonInstance = New DeviceBackups())
+        Try
+            Dim watcher As Object = GlobalVars.globalFileSystemWatcher
+            Dim hit As Task = Task.Run(Sub() watcher.GetType().GetMethod("handleFSMHit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(watcher, {watcher, New FileSystemEventArgs(WatcherChangeTypes.Created, Path.GetDirectoryName(marker), Path.GetFileName(marker))}))
+            Assert.False(hit.Wait(300))
+            File.WriteAllText(marker, "IPHONE BACKUP FILE COPY LIST" & vbCrLf, System.Text.Encoding.Unicode)
+            ' Unregistered, the backup list is answered with the registration dialog.
+            Dim nag As DLG_RegisterNow = window.Dialog(Of DLG_RegisterNow)()
+            window.Act(Sub() nag.btn_Close.PerformClick())
+            Assert.True(hit.Wait(10000))
+            Assert.False(File.Exists(marker))
+        Finally
+            DeviceBackups.commonInstance = before
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub VideoTabListsPreviewsAndExportsTheCameraRollVideo()
         Using device As New TestDevice(MediaLibrary)
             window.Connect(device)
