@@ -318,7 +318,8 @@ Public Class PodMusicTrack
     ''' <summary>
     ''' On an iPhone the file is pulled to a temp file once, limited by maxPreviewFileSizeInMB, and
     ''' that path is reused. Other devices read straight from the mounted drive, with device "/"
-    ''' turned into "\".
+    ''' turned into "\" and the leading "\" trimmed, as Path.Combine would drop the drive root if
+    ''' the second part were rooted.
     ''' </summary>
     Public Function getLocalFilePath() As String
         If parentDevice.isIPhone Then
@@ -327,7 +328,7 @@ Public Class PodMusicTrack
             End If
             Return _cachedLocalFilePath
         End If
-        Return IO.Path.Combine(parentDevice.driveInfo.RootDirectory.ToString, FileSource.Replace("/", "\"))
+        Return IO.Path.Combine(parentDevice.driveInfo.RootDirectory.ToString, FileSource.Replace("/", "\").TrimStart("\"))
     End Function
     ''' <summary>
     ''' If a preview temp file already exists it is copied instead of reading the device again.
@@ -342,7 +343,7 @@ Public Class PodMusicTrack
                 IO.File.Copy(_cachedLocalFilePath, targetPath, True)
             End If
         Else
-            IO.File.Copy(IO.Path.Combine(parentDevice.driveInfo.RootDirectory.ToString, FileSource.Replace("/", "\")), targetPath, True)
+            IO.File.Copy(IO.Path.Combine(parentDevice.driveInfo.RootDirectory.ToString, FileSource.Replace("/", "\").TrimStart("\")), targetPath, True)
         End If
         Return True
     End Function
