@@ -281,8 +281,8 @@ Public Class AutoTransferMethods
                 fileCountToCopy += 1
             End If
         Next
-        ' Each track to copy counts once when copied, and every track with a PC location once
-        ' more when imported.
+        ' Each track to copy counts once in the copy pass, and every track with a PC location
+        ' once more in the import pass.
         DLG_TransferStatus.maxTransferValue = fileCountToCopy + ipodSourceDevice.musicLib.Length + 1
 
         Dim ToCopy As New TransferSongs
