@@ -9,7 +9,7 @@ Imports System.Windows.Forms
 ''' Database and a track's artwork file, served by the device stand-in, the iTunes library XML, and a
 ''' backed-up address book, each built here as a small file.
 ''' </summary>
-<Collection("Backups")>
+<Collection("Device")>
 Public Class SQLiteReaderTests
 
     <Fact>
