@@ -381,6 +381,31 @@ Public Class DeviceJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub APlaylistPickedOrABoxToggledKeepsTheOtherBoxesAndTheSearch()
+        Using device As New TestDevice(MediaLibrary)
+            window.Connect(device)
+            ' Song 2 is in iTunes already, so without that box the playlist lists Song 1 alone.
+            window.Act(Sub()
+                           media.checkBox_inItunes.Checked = False
+                           media.lv_Playlists.Items(6).Selected = True
+                       End Sub)
+            Assert.Equal({"Song 1"}, Shown())
+            window.Act(Sub()
+                           media.checkBox_inItunes.Checked = True
+                           window.Form.tbox_Search.Text = "SONG 2"
+                           media.checkBox_Transfered.Checked = False
+                       End Sub)
+            Assert.Equal({"Song 2"}, Shown())
+            window.Act(Sub() media.lv_Playlists.Items(0).Selected = True)
+            Assert.Equal({"Song 2"}, Shown())
+            window.Act(Sub()
+                           media.checkBox_Transfered.Checked = True
+                           window.Form.tbox_Search.Text = ""
+                       End Sub)
+        End Using
+    End Sub
+
     <Theory>
     <InlineData(P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite)>
     <InlineData(P2PDATABASETYPE.P2PDATABASETYPE_iTunesLibraryItlp)>

@@ -36,8 +36,11 @@ Public Class P2PMediaView
 
         Dim selPl = selectedPlaylist()
         If selPl IsNot Nothing Then
-            ' An empty playlist leaves the grid as it was.
-            If selPl.TrackList.Count > 0 Then
+            ' Search text in the box keeps narrowing the list.
+            If tbox_search.Text <> "" Then
+                searchTextEntered()
+                ' An empty playlist leaves the grid as it was.
+            ElseIf selPl.TrackList.Count > 0 Then
                 Me.filterListViewItems(selPl.TrackList)
             End If
         End If
@@ -136,11 +139,12 @@ Public Class P2PMediaView
 
             selPl.updateListViewItemIndexes()
 
-            trackList.Clear()
-
-            For Each track As PodMusicTrack In selPl.TrackList
-                trackList.Add(track)
-            Next ' track
+            ' The playlist is shown through the boxes and any search text, as they show it.
+            If tbox_search.Text <> "" Then
+                searchTextEntered()
+            Else
+                Me.filterListViewItems(selPl.TrackList)
+            End If
         End If
 
     End Sub
