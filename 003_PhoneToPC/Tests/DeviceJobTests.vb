@@ -406,6 +406,21 @@ Public Class DeviceJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ExportFromTheVideoMenuLeftOpenOverAnUnpluggedPhoneDoesNothing()
+        Dim video As P2PVideoView = window.Form.P2PVideoView1
+        Using device As New TestDevice(MediaLibrary)
+            window.Connect(device)
+            window.Act(Sub() Raise(video.DataGridView1, "OnCellMouseClick", New DataGridViewCellMouseEventArgs(0, 0, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))))
+        End Using
+        window.Until(Function() video.DataGridView1.Rows.Count = 0)
+        window.Act(Sub()
+                       video.ExportFileToToolStripMenuItem.PerformClick()
+                       video.ContextMenuStrip1.Close()
+                   End Sub)
+        Assert.Equal(0, window.CloseDialogs())
+    End Sub
+
     <Theory>
     <InlineData(P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite)>
     <InlineData(P2PDATABASETYPE.P2PDATABASETYPE_iTunesLibraryItlp)>

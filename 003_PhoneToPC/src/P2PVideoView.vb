@@ -55,7 +55,10 @@ Public Class P2PVideoView
     End Sub
 
     Private Sub ExportFileToToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ExportFileToToolStripMenuItem.Click
-        exportItemTo(DataGridView1.SelectedRows(0).DataBoundItem)
+        ' The menu can outlive its row, e.g. when the device is unplugged while it is open.
+        If DataGridView1.SelectedRows.Count = 1 Then
+            exportItemTo(DataGridView1.SelectedRows(0).DataBoundItem)
+        End If
     End Sub
 
     Sub ShowMoviePreview(ByRef vpi As P2PVideoPreviewItem)
