@@ -421,6 +421,16 @@ Public Class DeviceJobTests
         Assert.Equal(0, window.CloseDialogs())
     End Sub
 
+    <Fact>
+    Public Sub AParseThatEndsAfterItsPhoneIsUnpluggedEndsQuietly()
+        Dim phone As PodObject
+        Using device As New TestDevice(MediaLibrary)
+            phone = window.Connect(device)
+        End Using
+        window.Until(Function() GlobalVars.connectedDevices.Count = 0)
+        Call New ParseAndLoadDevice With {.thisDevice = phone}.startParseThread()
+    End Sub
+
     <Theory>
     <InlineData(P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite)>
     <InlineData(P2PDATABASETYPE.P2PDATABASETYPE_iTunesLibraryItlp)>

@@ -47,7 +47,7 @@ Public Class ParseAndLoadDevice
             finishedLoadingEvents()
         End If
 
-        If (GlobalVars.connectedDevices.Count = 0) Then
+        If (GlobalVars.connectedDevices.Count > 0) Then
             ConnectedDeviceHandler.SharedInstance.setSelectedDevice(GlobalVars.connectedDevices(0))
         End If
     End Sub

@@ -36,16 +36,16 @@ Public Class iPhoneManager
     End Sub
 
     ''' <summary>
-    ''' Only the currently selected device is removed; other disconnecting phones stay in
-    ''' connectedDevices.
+    ''' The disconnecting phone is removed from connectedDevices; the track list is cleared only
+    ''' when it is the currently selected device.
     ''' </summary>
     Private Sub iPhoneDisconnectedHandler(sender As Object, args As IDeviceLibrary.ConnectEventArgs)
         Dim iPhoneObjectF As PodObject = Nothing
         For Each thissocket As PodObject In connectedDevices
             If thissocket.isIPhone Then
-                If thissocket.iphoneObject.eventArgsContainDeviceHandle(args) = True And ConnectedDeviceHandler.SharedInstance.SelectedDevice IsNot Nothing Then
-                    If thissocket.Equals(ConnectedDeviceHandler.SharedInstance.SelectedDevice) Then
-                        iPhoneObjectF = thissocket
+                If thissocket.iphoneObject.eventArgsContainDeviceHandle(args) = True Then
+                    iPhoneObjectF = thissocket
+                    If ConnectedDeviceHandler.SharedInstance.SelectedDevice IsNot Nothing AndAlso thissocket.Equals(ConnectedDeviceHandler.SharedInstance.SelectedDevice) Then
                         Try
                             ' Errors clearing the view are ignored so removal still proceeds.
                             P2PMediaView.SharedInstance.clearSongTracks()
