@@ -431,6 +431,37 @@ Public Class DeviceJobTests
         Call New ParseAndLoadDevice With {.thisDevice = phone}.startParseThread()
     End Sub
 
+    ''' <summary>
+    ''' A second phone is plugged in beside one whose camera roll of 300 photos is shown. Going back to the first
+    ''' reloads its albums twice (at once, then when its photos are parsed again); its thumbnails are listed once
+    ''' each. The second phone, no longer shown, leaves the device list when it is unplugged.
+    ''' </summary>
+    <Fact>
+    Public Sub TwoPhonesShowTheirPhotosInTurnAndTheOneUnpluggedLeavesTheList()
+        Dim photos As P2PPhotoView = window.Form.P2PPhotoView1
+        Dim devices As ComboBox = window.Form.cmbxConnectedDevices
+        Using first As New TestDevice(MediaLibrary)
+            Dim roll As String = Path.Combine(first.Folder, "DCIM/100APPLE/")
+            For i = 4 To 300 : File.Copy(roll & "IMG_0001.JPG", roll & "IMG_" & i.ToString("0000") & ".JPG") : Next
+            Dim phone As PodObject = window.Connect(first)
+            Dim allThumbnails As Func(Of Boolean) = Function() photos.lvThumbnails.Items.Count = 299 AndAlso
+                                                        photos.lvThumbnails.Items.Cast(Of ListViewItem).All(Function(i) i.Text Like "IMG_####.JPG" AndAlso photos.lvThumbnails.LargeImageList.Images.ContainsKey(i.ImageKey)) AndAlso
+                                                        photos.lvThumbnails.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).Distinct().Count() = 299
+            window.Act(Sub() window.Form.tabCtrl_MainTabControl.SelectedTab = window.Form.tab_PictureViewer)
+            window.Until(allThumbnails)
+            Using second As New TestDevice(MediaLibrary)
+                Environment.SetEnvironmentVariable("PHONETOPC_DEVICE_DIR", second.Folder)
+                Call New iPhoneManager().Initialize()
+                window.Until(Function() devices.Items.Count = 2 AndAlso ConnectedDeviceHandler.SharedInstance.SelectedDevice IsNot phone AndAlso photos.lv_PhotoAlbums.Enabled)
+                window.Act(Sub() devices.SelectedIndex = 0)
+                window.Until(Function() photos.lv_PhotoAlbums.Enabled AndAlso allThumbnails())
+            End Using
+            window.Until(Function() devices.Items.Count = 1)
+            Assert.Same(phone, ConnectedDeviceHandler.SharedInstance.SelectedDevice)
+            window.Act(Sub() window.Form.tabCtrl_MainTabControl.SelectedTab = window.Form.tab_Songs)
+        End Using
+    End Sub
+
     <Theory>
     <InlineData(P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite)>
     <InlineData(P2PDATABASETYPE.P2PDATABASETYPE_iTunesLibraryItlp)>

@@ -270,6 +270,8 @@ Public Class P2PPhotoView
             End Try
             Exit Sub
         End If
+        ' The items of an album loaded before this one are replaced, not kept beside these.
+        lvThumbnails.Items.Clear()
         lvThumbnails.LargeImageList = newImageList
         lvThumbnails.Items.AddRange(newThumbnailListViewItems.ToArray)
         enableOrDiableUI(True)
@@ -317,6 +319,7 @@ Public Class P2PPhotoView
     End Sub
 
     Private albumToLoad As PodImageAlbum
+    Private thumbsLoading As New Object
     Private Sub loadImageListForAlbumIfNeeded(ByRef thisAlbum As PodImageAlbum)
         ' The image list is built once and kept on the album. DCIM albums already have one from
         ' loadDCIMImages. Track IDs with no matching image data are dropped.
@@ -332,32 +335,35 @@ Public Class P2PPhotoView
 
     Public Sub loadImageThumbsThread()
         Dim thisAlbum As PodImageAlbum = albumToLoad
-        Me.newImageList = New System.Windows.Forms.ImageList
-        Me.newImageList.ColorDepth = ColorDepth.Depth32Bit
-        Me.newImageList.ImageSize = New Size(48, 48)
-        Me.newThumbnailListViewItems = New List(Of ListViewItem)
+        ' A load started while another runs waits for it, so only one thread fills the shared fields.
+        SyncLock thumbsLoading
+            Me.newImageList = New System.Windows.Forms.ImageList
+            Me.newImageList.ColorDepth = ColorDepth.Depth32Bit
+            Me.newImageList.ImageSize = New Size(48, 48)
+            Me.newThumbnailListViewItems = New List(Of ListViewItem)
 
-        BusyStatusIconHandler.startBusyStatusIndicatorWithText(My.Resources.LocalizedResources.txtBusyStatusLoadingImages)
-        loadImageListForAlbumIfNeeded(thisAlbum)
-        Dim idx As Integer = 0
-        For Each imgData As PodImageData In thisAlbum.imageList
-            ' willExit stops the loop early, but the items loaded so far are still handed to the
-            ' list view below.
-            If willExit Then Exit For
-            idx += 1
-            Dim statusString As String = My.Resources.LocalizedResources.txtBusyStatusLoadingImagesXofX
-            Dim statusText As String = String.Format(statusString, idx.ToString, thisAlbum.imageList.Count.ToString)
-            BusyStatusIconHandler.raiseUpdateLoadingStatusEvent(statusText)
-            Try
-                addImgDatToNewThumbnailCollection(imgData)
-            Catch ex As Exception
-                ' One thumbnail that fails is logged and skipped; the rest of the album still
-                ' loads.
-                LogEvent(enReportType.Warning, "Unable to load thumbnail!  Error: " & ex.ToString)
-            End Try
-        Next
-        BusyStatusIconHandler.raiseLoadingStatusCompleteEvent()
-        finishLoadingDCIMImages()  'called after all thumbnails are loaded
+            BusyStatusIconHandler.startBusyStatusIndicatorWithText(My.Resources.LocalizedResources.txtBusyStatusLoadingImages)
+            loadImageListForAlbumIfNeeded(thisAlbum)
+            Dim idx As Integer = 0
+            For Each imgData As PodImageData In thisAlbum.imageList
+                ' willExit stops the loop early, but the items loaded so far are still handed to the
+                ' list view below.
+                If willExit Then Exit For
+                idx += 1
+                Dim statusString As String = My.Resources.LocalizedResources.txtBusyStatusLoadingImagesXofX
+                Dim statusText As String = String.Format(statusString, idx.ToString, thisAlbum.imageList.Count.ToString)
+                BusyStatusIconHandler.raiseUpdateLoadingStatusEvent(statusText)
+                Try
+                    addImgDatToNewThumbnailCollection(imgData)
+                Catch ex As Exception
+                    ' One thumbnail that fails is logged and skipped; the rest of the album still
+                    ' loads.
+                    LogEvent(enReportType.Warning, "Unable to load thumbnail!  Error: " & ex.ToString)
+                End Try
+            Next
+            BusyStatusIconHandler.raiseLoadingStatusCompleteEvent()
+            finishLoadingDCIMImages()  'called after all thumbnails are loaded
+        End SyncLock
     End Sub
 
     Private Sub enableOrDiableUI(ByVal enableUI As Boolean)
@@ -371,8 +377,8 @@ Public Class P2PPhotoView
         Try
             LogEvent(enReportType.Warning, "Populating image thumbnails from album")
             Me.lvThumbnails.Items.Clear()
-            ' The UI stays disabled until finishLoadingDCIMImages turns it back on, so no other
-            ' album can start loading while the thread fills the shared fields.
+            ' The UI stays disabled until finishLoadingDCIMImages turns it back on, so the user
+            ' picks no other album meanwhile; a programmatic reselect starts a thread that waits.
             enableOrDiableUI(False)
 
             Dim LoadThumbsThread As New System.Threading.Thread(AddressOf loadImageThumbsThread)
