@@ -495,14 +495,18 @@ Public Class P2PPhotoView
                 Exit Sub
             End If
 
-            ' The thread reads the current album and target folder fields while it runs, not
-            ' copies taken at start.
+            ' The thread takes copies of the current album and target folder fields when it
+            ' starts.
             Dim saveImagesThread As New System.Threading.Thread(AddressOf saveImagesInAlbumThread)
             saveImagesThread.Start()
         End If
     End Sub
 
     Private Sub saveImagesInAlbumThread()
+        ' The album, folder and device are taken once, so another export or album picked
+        ' meanwhile does not change what this thread saves or where.
+        Dim currentAlbum As PodImageAlbum = Me.currentAlbum, currentI5Album As i5PhotoAlbum = Me.currentI5Album
+        Dim saveDirectoryForPhotoImports As String = Me.saveDirectoryForPhotoImports, _currentDevice As PodObject = Me._currentDevice
         Dim idx As Integer = 0
         BusyStatusIconHandler.startBusyStatusIndicatorWithText("Saving Images...")
         If _currentDevice.isI5Photos Then
@@ -511,7 +515,8 @@ Public Class P2PPhotoView
                     idx += 1
                     BusyStatusIconHandler.statusTextString = String.Format(My.Resources.LocalizedResources.txtBusyStatusSavingImagesXofX, idx.ToString, currentI5Album.photos.Count.ToString)
                     BusyStatusIconHandler.raiseUpdateLoadingStatusEvent()
-                    Dim filePath As String = IO.Path.Combine(saveDirectoryForPhotoImports, IO.Path.GetFileName(photo.pathOnDevice))
+                    ' A photo of the same name from another folder or an earlier export is kept.
+                    Dim filePath As String = Utilities.incrementIfPathExists(IO.Path.Combine(saveDirectoryForPhotoImports, IO.Path.GetFileName(photo.pathOnDevice)))
                     photo.iDevice.iphoneObject.CopyFromDeviceToComputer(photo.pathOnDevice, filePath, "com.apple.afc")
                     IO.File.SetCreationTimeUtc(filePath, photo.dateCreated)
                 Catch ex As Exception
