@@ -175,6 +175,7 @@ Public Class P2PPhotoView
 
     Private Sub selectedThumbChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvThumbnails.SelectedIndexChanged
         If lvThumbnails.SelectedItems.Count = 0 Then Exit Sub
+        Dim previousImage As Image = picBx_LargePicture.Image
 
         If _currentDevice.isI5Photos Then
             Dim photoInfo As i5PhotoInfo = lvThumbnails.SelectedItems(0).Tag
@@ -190,15 +191,18 @@ Public Class P2PPhotoView
             picBx_LargePicture.Image = thisPodData.getImageForImageData(True)
             Me.lbl_pictureName.Text = thisLVIitem.Text
         End If
+        ' The replaced preview is released at once rather than left to the finalizer.
+        If previousImage IsNot Nothing AndAlso previousImage IsNot picBx_LargePicture.Image Then previousImage.Dispose()
     End Sub
 
     Private Sub populateAlbumsDelegate()
         If Me.lv_PhotoAlbums.InvokeRequired Then
             Try
                 ' Invoke marshals the call to the UI thread. If it throws, the exception is
-                ' swallowed and the list is left unchanged.
+                ' logged and the list is left as far as it got.
                 Me.lv_PhotoAlbums.Invoke(New thisDelSub(AddressOf populateAlbumsDelegate))
             Catch ex As Exception
+                LogEvent(enReportType.Critical, ex.ToString)
             End Try
             Exit Sub
         End If

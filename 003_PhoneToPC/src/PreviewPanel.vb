@@ -305,6 +305,7 @@ Public Class PreviewPanel
     Dim r As New Rectangle(1, 1, Me.Width - 4, Me.Height - 4)
     Dim b1 As New SolidBrush(Color.FromArgb(255, 210, 222, 234)) ' fill color
     DataGridViewImageAndTextCell.FillRoundedRectangle(e.Graphics, r, 10, b1)
+    b1.Dispose()
     Dim p1 As Pen = Pens.DarkGray 'outline color
     DataGridViewImageAndTextCell.DrawRoundedRectangle(e.Graphics, r, 10, p1)
   End Sub

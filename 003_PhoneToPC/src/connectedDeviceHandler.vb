@@ -180,7 +180,7 @@ Public Class ConnectedDeviceHandler
 
         LogViewer.LogEvent(0, "iPodHasBeenDisconnected")
 
-        If connectedDeviceCount = 0 Then
+        If connectedDevices.Count = 0 Then
             P2PMainView.commonInstance.P2PSummaryView1.btn_AutoTransfer.Enabled = False
             P2PMainView.commonInstance.P2PMediaView1.btn_Transfer.Enabled = False
         End If
