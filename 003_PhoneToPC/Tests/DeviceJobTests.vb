@@ -433,8 +433,8 @@ Public Class DeviceJobTests
 
     ''' <summary>
     ''' A second phone is plugged in beside one whose camera roll of 300 photos is shown. Going back to the first
-    ''' reloads its albums twice (at once, then when its photos are parsed again); its thumbnails are listed once
-    ''' each. The second phone, no longer shown, leaves the device list when it is unplugged.
+    ''' reloads its albums twice (at once, then when its photos are parsed again); its camera roll and its thumbnails
+    ''' are listed once each. The second phone, no longer shown, leaves the device list when it is unplugged.
     ''' </summary>
     <Fact>
     Public Sub TwoPhonesShowTheirPhotosInTurnAndTheOneUnpluggedLeavesTheList()
@@ -455,6 +455,7 @@ Public Class DeviceJobTests
                 window.Until(Function() devices.Items.Count = 2 AndAlso ConnectedDeviceHandler.SharedInstance.SelectedDevice IsNot phone AndAlso photos.lv_PhotoAlbums.Enabled)
                 window.Act(Sub() devices.SelectedIndex = 0)
                 window.Until(Function() photos.lv_PhotoAlbums.Enabled AndAlso allThumbnails())
+                Assert.Equal({"Camera Roll"}, window.Read(Function() photos.lv_PhotoAlbums.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()))
             End Using
             window.Until(Function() devices.Items.Count = 1)
             Assert.Same(phone, ConnectedDeviceHandler.SharedInstance.SelectedDevice)

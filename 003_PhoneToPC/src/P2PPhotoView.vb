@@ -82,8 +82,8 @@ Public Class P2PPhotoView
     'this gets called when photoDB loads
     Public Sub photoDBParseComplete() Handles photoDBParser.parseComplete
         If _currentDevice IsNot Nothing Then
-            ' The DCIM album is added only for iPhones, and it is appended to photoDB.albums each
-            ' time the parse completes.
+            ' The DCIM album is added only for iPhones, and each time the parse completes it
+            ' replaces the one of an earlier parse in photoDB.albums.
             If _currentDevice.isIPhone Then loadDCIMImages()
         End If
         populateAlbumsDelegate()
@@ -127,6 +127,7 @@ Public Class P2PPhotoView
                 _currentDevice.photoDB = New ParsedPhotoDatabase
                 _currentDevice.photoDB.albums = New List(Of PodImageAlbum)
             End If
+            _currentDevice.photoDB.albums.RemoveAll(Function(album) album.isDCIMAlbum)
             _currentDevice.photoDB.albums.Add(dcimAlbum)
         Catch ex As Exception
             MsgBox(My.Resources.LocalizedResources.txtPhotosErrorUnableToLoadSomePhotos & vbCrLf & vbCrLf & ex.ToString)
