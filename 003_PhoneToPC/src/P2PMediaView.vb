@@ -76,7 +76,9 @@ Public Class P2PMediaView
     Private Sub searchTextEntered()
 
 
-        P2PMainView.tabCtrl_MainTabControl.SelectTab("tab_Songs")
+        ' Only typing in the box brings up the songs tab; a playlist reloaded with a device keeps
+        ' the tab that is shown.
+        If tbox_search.Focused Then P2PMainView.tabCtrl_MainTabControl.SelectTab("tab_Songs")
 
         trackList.Clear()
 
