@@ -297,7 +297,8 @@ Public Class P2PMediaView
     End Property
 
     Private Sub PodMusicTrackDataGridView_DoubleClick(sender As Object, e As EventArgs) Handles PodMusicTrackDataGridView.DoubleClick
-        PreviewPanel.SharedInstance.beginPreviewOfSelectedTrack()
+        ' As with the play button, a grid with no tracks has none to start from.
+        If CurrentListOfTracksDisplayed.Count > 0 Then PreviewPanel.SharedInstance.beginPreviewOfSelectedTrack()
     End Sub
 
 
