@@ -413,6 +413,7 @@ Public Class DeviceJobTests
             window.Connect(device)
             window.Act(Sub() Raise(video.DataGridView1, "OnCellMouseClick", New DataGridViewCellMouseEventArgs(0, 0, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))))
         End Using
+        ' The menu opened on the video's row stays open while the phone is unplugged and its rows go.
         window.Until(Function() video.DataGridView1.Rows.Count = 0)
         window.Act(Sub()
                        video.ExportFileToToolStripMenuItem.PerformClick()
@@ -427,6 +428,7 @@ Public Class DeviceJobTests
         Using device As New TestDevice(MediaLibrary)
             phone = window.Connect(device)
         End Using
+        ' The phone's parse reaches its end once the phone has left the connected devices.
         window.Until(Function() GlobalVars.connectedDevices.Count = 0)
         Call New ParseAndLoadDevice With {.thisDevice = phone}.startParseThread()
     End Sub
