@@ -454,6 +454,90 @@ Public Class DeviceJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub APlaylistPickedOrABoxToggledKeepsTheOtherBoxesAndTheSearch()
+        Using device As New TestDevice(MediaLibrary)
+            window.Connect(device)
+            ' Song 2 is in iTunes already, so without that box the playlist lists Song 1 alone.
+            window.Act(Sub()
+                           media.checkBox_inItunes.Checked = False
+                           media.lv_Playlists.Items(6).Selected = True
+                       End Sub)
+            Assert.Equal({"Song 1"}, Shown())
+            window.Act(Sub()
+                           media.checkBox_inItunes.Checked = True
+                           window.Form.tbox_Search.Text = "SONG 2"
+                           media.checkBox_Transfered.Checked = False
+                       End Sub)
+            Assert.Equal({"Song 2"}, Shown())
+            window.Act(Sub() media.lv_Playlists.Items(0).Selected = True)
+            Assert.Equal({"Song 2"}, Shown())
+            window.Act(Sub()
+                           media.checkBox_Transfered.Checked = True
+                           window.Form.tbox_Search.Text = ""
+                       End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExportFromTheVideoMenuLeftOpenOverAnUnpluggedPhoneDoesNothing()
+        Dim video As P2PVideoView = window.Form.P2PVideoView1
+        Using device As New TestDevice(MediaLibrary)
+            window.Connect(device)
+            window.Act(Sub() Raise(video.DataGridView1, "OnCellMouseClick", New DataGridViewCellMouseEventArgs(0, 0, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))))
+        End Using
+        ' The menu opened on the video's row stays open while the phone is unplugged and its rows go.
+        window.Until(Function() video.DataGridView1.Rows.Count = 0)
+        window.Act(Sub()
+                       video.ExportFileToToolStripMenuItem.PerformClick()
+                       video.ContextMenuStrip1.Close()
+                   End Sub)
+        Assert.Equal(0, window.CloseDialogs())
+    End Sub
+
+    <Fact>
+    Public Sub AParseThatEndsAfterItsPhoneIsUnpluggedEndsQuietly()
+        Dim phone As PodObject
+        Using device As New TestDevice(MediaLibrary)
+            phone = window.Connect(device)
+        End Using
+        ' The phone's parse reaches its end once the phone has left the connected devices.
+        window.Until(Function() GlobalVars.connectedDevices.Count = 0)
+        Call New ParseAndLoadDevice With {.thisDevice = phone}.startParseThread()
+    End Sub
+
+    ''' <summary>
+    ''' A second phone is plugged in beside one whose camera roll of 300 photos is shown. Going back to the first
+    ''' reloads its albums twice (at once, then when its photos are parsed again); its camera roll and its thumbnails
+    ''' are listed once each. The second phone, no longer shown, leaves the device list when it is unplugged.
+    ''' </summary>
+    <Fact>
+    Public Sub TwoPhonesShowTheirPhotosInTurnAndTheOneUnpluggedLeavesTheList()
+        Dim photos As P2PPhotoView = window.Form.P2PPhotoView1
+        Dim devices As ComboBox = window.Form.cmbxConnectedDevices
+        Using first As New TestDevice(MediaLibrary)
+            Dim roll As String = Path.Combine(first.Folder, "DCIM/100APPLE/")
+            For i = 4 To 300 : File.Copy(roll & "IMG_0001.JPG", roll & "IMG_" & i.ToString("0000") & ".JPG") : Next
+            Dim phone As PodObject = window.Connect(first)
+            Dim allThumbnails As Func(Of Boolean) = Function() photos.lvThumbnails.Items.Count = 299 AndAlso
+                                                        photos.lvThumbnails.Items.Cast(Of ListViewItem).All(Function(i) i.Text Like "IMG_####.JPG" AndAlso photos.lvThumbnails.LargeImageList.Images.ContainsKey(i.ImageKey)) AndAlso
+                                                        photos.lvThumbnails.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).Distinct().Count() = 299
+            window.Act(Sub() window.Form.tabCtrl_MainTabControl.SelectedTab = window.Form.tab_PictureViewer)
+            window.Until(allThumbnails)
+            Using second As New TestDevice(MediaLibrary)
+                Environment.SetEnvironmentVariable("PHONETOPC_DEVICE_DIR", second.Folder)
+                Call New iPhoneManager().Initialize()
+                window.Until(Function() devices.Items.Count = 2 AndAlso ConnectedDeviceHandler.SharedInstance.SelectedDevice IsNot phone AndAlso photos.lv_PhotoAlbums.Enabled)
+                window.Act(Sub() devices.SelectedIndex = 0)
+                window.Until(Function() photos.lv_PhotoAlbums.Enabled AndAlso allThumbnails())
+                Assert.Equal({"Camera Roll"}, window.Read(Function() photos.lv_PhotoAlbums.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()))
+            End Using
+            window.Until(Function() devices.Items.Count = 1)
+            Assert.Same(phone, ConnectedDeviceHandler.SharedInstance.SelectedDevice)
+            window.Act(Sub() window.Form.tabCtrl_MainTabControl.SelectedTab = window.Form.tab_Songs)
+        End Using
+    End Sub
+
     <Theory>
     <InlineData(P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite)>
     <InlineData(P2PDATABASETYPE.P2PDATABASETYPE_iTunesLibraryItlp)>

@@ -36,8 +36,11 @@ Public Class P2PMediaView
 
         Dim selPl = selectedPlaylist()
         If selPl IsNot Nothing Then
-            ' An empty playlist leaves the grid as it was.
-            If selPl.TrackList.Count > 0 Then
+            ' Search text in the box keeps narrowing the list.
+            If tbox_search.Text <> "" Then
+                searchTextEntered()
+                ' An empty playlist leaves the grid as it was.
+            ElseIf selPl.TrackList.Count > 0 Then
                 Me.filterListViewItems(selPl.TrackList)
             End If
         End If
@@ -73,7 +76,9 @@ Public Class P2PMediaView
     Private Sub searchTextEntered()
 
 
-        P2PMainView.tabCtrl_MainTabControl.SelectTab("tab_Songs")
+        ' Only typing in the box brings up the songs tab; a playlist reloaded with a device keeps
+        ' the tab that is shown.
+        If tbox_search.Focused Then P2PMainView.tabCtrl_MainTabControl.SelectTab("tab_Songs")
 
         trackList.Clear()
 
@@ -136,11 +141,12 @@ Public Class P2PMediaView
 
             selPl.updateListViewItemIndexes()
 
-            trackList.Clear()
-
-            For Each track As PodMusicTrack In selPl.TrackList
-                trackList.Add(track)
-            Next ' track
+            ' The playlist is shown through the boxes and any search text, as they show it.
+            If tbox_search.Text <> "" Then
+                searchTextEntered()
+            Else
+                Me.filterListViewItems(selPl.TrackList)
+            End If
         End If
 
     End Sub
@@ -291,7 +297,8 @@ Public Class P2PMediaView
     End Property
 
     Private Sub PodMusicTrackDataGridView_DoubleClick(sender As Object, e As EventArgs) Handles PodMusicTrackDataGridView.DoubleClick
-        PreviewPanel.SharedInstance.beginPreviewOfSelectedTrack()
+        ' As with the play button, a grid with no tracks has none to start from.
+        If CurrentListOfTracksDisplayed.Count > 0 Then PreviewPanel.SharedInstance.beginPreviewOfSelectedTrack()
     End Sub
 
 

@@ -82,8 +82,8 @@ Public Class P2PPhotoView
     'this gets called when photoDB loads
     Public Sub photoDBParseComplete() Handles photoDBParser.parseComplete
         If _currentDevice IsNot Nothing Then
-            ' The DCIM album is added only for iPhones, and it is appended to photoDB.albums each
-            ' time the parse completes.
+            ' The DCIM album is added only for iPhones, and each time the parse completes it
+            ' replaces the one of an earlier parse in photoDB.albums.
             If _currentDevice.isIPhone Then loadDCIMImages()
         End If
         populateAlbumsDelegate()
@@ -127,6 +127,7 @@ Public Class P2PPhotoView
                 _currentDevice.photoDB = New ParsedPhotoDatabase
                 _currentDevice.photoDB.albums = New List(Of PodImageAlbum)
             End If
+            _currentDevice.photoDB.albums.RemoveAll(Function(album) album.isDCIMAlbum)
             _currentDevice.photoDB.albums.Add(dcimAlbum)
         Catch ex As Exception
             MsgBox(My.Resources.LocalizedResources.txtPhotosErrorUnableToLoadSomePhotos & vbCrLf & vbCrLf & ex.ToString)
@@ -175,6 +176,7 @@ Public Class P2PPhotoView
 
     Private Sub selectedThumbChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvThumbnails.SelectedIndexChanged
         If lvThumbnails.SelectedItems.Count = 0 Then Exit Sub
+        Dim previousImage As Image = picBx_LargePicture.Image
 
         If _currentDevice.isI5Photos Then
             Dim photoInfo As i5PhotoInfo = lvThumbnails.SelectedItems(0).Tag
@@ -190,15 +192,18 @@ Public Class P2PPhotoView
             picBx_LargePicture.Image = thisPodData.getImageForImageData(True)
             Me.lbl_pictureName.Text = thisLVIitem.Text
         End If
+        ' The replaced preview is released at once rather than left to the finalizer.
+        If previousImage IsNot Nothing AndAlso previousImage IsNot picBx_LargePicture.Image Then previousImage.Dispose()
     End Sub
 
     Private Sub populateAlbumsDelegate()
         If Me.lv_PhotoAlbums.InvokeRequired Then
             Try
                 ' Invoke marshals the call to the UI thread. If it throws, the exception is
-                ' swallowed and the list is left unchanged.
+                ' logged and the list is left as far as it got.
                 Me.lv_PhotoAlbums.Invoke(New thisDelSub(AddressOf populateAlbumsDelegate))
             Catch ex As Exception
+                LogEvent(enReportType.Critical, ex.ToString)
             End Try
             Exit Sub
         End If
@@ -270,6 +275,8 @@ Public Class P2PPhotoView
             End Try
             Exit Sub
         End If
+        ' The items of an album loaded before this one are replaced, not kept beside these.
+        lvThumbnails.Items.Clear()
         lvThumbnails.LargeImageList = newImageList
         lvThumbnails.Items.AddRange(newThumbnailListViewItems.ToArray)
         enableOrDiableUI(True)
@@ -317,6 +324,7 @@ Public Class P2PPhotoView
     End Sub
 
     Private albumToLoad As PodImageAlbum
+    Private thumbsLoading As New Object
     Private Sub loadImageListForAlbumIfNeeded(ByRef thisAlbum As PodImageAlbum)
         ' The image list is built once and kept on the album. DCIM albums already have one from
         ' loadDCIMImages. Track IDs with no matching image data are dropped.
@@ -332,32 +340,35 @@ Public Class P2PPhotoView
 
     Public Sub loadImageThumbsThread()
         Dim thisAlbum As PodImageAlbum = albumToLoad
-        Me.newImageList = New System.Windows.Forms.ImageList
-        Me.newImageList.ColorDepth = ColorDepth.Depth32Bit
-        Me.newImageList.ImageSize = New Size(48, 48)
-        Me.newThumbnailListViewItems = New List(Of ListViewItem)
+        ' A load started while another runs waits for it, so only one thread fills the shared fields.
+        SyncLock thumbsLoading
+            Me.newImageList = New System.Windows.Forms.ImageList
+            Me.newImageList.ColorDepth = ColorDepth.Depth32Bit
+            Me.newImageList.ImageSize = New Size(48, 48)
+            Me.newThumbnailListViewItems = New List(Of ListViewItem)
 
-        BusyStatusIconHandler.startBusyStatusIndicatorWithText(My.Resources.LocalizedResources.txtBusyStatusLoadingImages)
-        loadImageListForAlbumIfNeeded(thisAlbum)
-        Dim idx As Integer = 0
-        For Each imgData As PodImageData In thisAlbum.imageList
-            ' willExit stops the loop early, but the items loaded so far are still handed to the
-            ' list view below.
-            If willExit Then Exit For
-            idx += 1
-            Dim statusString As String = My.Resources.LocalizedResources.txtBusyStatusLoadingImagesXofX
-            Dim statusText As String = String.Format(statusString, idx.ToString, thisAlbum.imageList.Count.ToString)
-            BusyStatusIconHandler.raiseUpdateLoadingStatusEvent(statusText)
-            Try
-                addImgDatToNewThumbnailCollection(imgData)
-            Catch ex As Exception
-                ' One thumbnail that fails is logged and skipped; the rest of the album still
-                ' loads.
-                LogEvent(enReportType.Warning, "Unable to load thumbnail!  Error: " & ex.ToString)
-            End Try
-        Next
-        BusyStatusIconHandler.raiseLoadingStatusCompleteEvent()
-        finishLoadingDCIMImages()  'called after all thumbnails are loaded
+            BusyStatusIconHandler.startBusyStatusIndicatorWithText(My.Resources.LocalizedResources.txtBusyStatusLoadingImages)
+            loadImageListForAlbumIfNeeded(thisAlbum)
+            Dim idx As Integer = 0
+            For Each imgData As PodImageData In thisAlbum.imageList
+                ' willExit stops the loop early, but the items loaded so far are still handed to the
+                ' list view below.
+                If willExit Then Exit For
+                idx += 1
+                Dim statusString As String = My.Resources.LocalizedResources.txtBusyStatusLoadingImagesXofX
+                Dim statusText As String = String.Format(statusString, idx.ToString, thisAlbum.imageList.Count.ToString)
+                BusyStatusIconHandler.raiseUpdateLoadingStatusEvent(statusText)
+                Try
+                    addImgDatToNewThumbnailCollection(imgData)
+                Catch ex As Exception
+                    ' One thumbnail that fails is logged and skipped; the rest of the album still
+                    ' loads.
+                    LogEvent(enReportType.Warning, "Unable to load thumbnail!  Error: " & ex.ToString)
+                End Try
+            Next
+            BusyStatusIconHandler.raiseLoadingStatusCompleteEvent()
+            finishLoadingDCIMImages()  'called after all thumbnails are loaded
+        End SyncLock
     End Sub
 
     Private Sub enableOrDiableUI(ByVal enableUI As Boolean)
@@ -371,8 +382,8 @@ Public Class P2PPhotoView
         Try
             LogEvent(enReportType.Warning, "Populating image thumbnails from album")
             Me.lvThumbnails.Items.Clear()
-            ' The UI stays disabled until finishLoadingDCIMImages turns it back on, so no other
-            ' album can start loading while the thread fills the shared fields.
+            ' The UI stays disabled until finishLoadingDCIMImages turns it back on, so the user
+            ' picks no other album meanwhile; a programmatic reselect starts a thread that waits.
             enableOrDiableUI(False)
 
             Dim LoadThumbsThread As New System.Threading.Thread(AddressOf loadImageThumbsThread)
@@ -489,14 +500,18 @@ Public Class P2PPhotoView
                 Exit Sub
             End If
 
-            ' The thread reads the current album and target folder fields while it runs, not
-            ' copies taken at start.
+            ' The thread takes copies of the current album and target folder fields when it
+            ' starts.
             Dim saveImagesThread As New System.Threading.Thread(AddressOf saveImagesInAlbumThread)
             saveImagesThread.Start()
         End If
     End Sub
 
     Private Sub saveImagesInAlbumThread()
+        ' The album, folder and device are taken once, so another export or album picked
+        ' meanwhile does not change what this thread saves or where.
+        Dim currentAlbum As PodImageAlbum = Me.currentAlbum, currentI5Album As i5PhotoAlbum = Me.currentI5Album
+        Dim saveDirectoryForPhotoImports As String = Me.saveDirectoryForPhotoImports, _currentDevice As PodObject = Me._currentDevice
         Dim idx As Integer = 0
         BusyStatusIconHandler.startBusyStatusIndicatorWithText("Saving Images...")
         If _currentDevice.isI5Photos Then
@@ -505,7 +520,8 @@ Public Class P2PPhotoView
                     idx += 1
                     BusyStatusIconHandler.statusTextString = String.Format(My.Resources.LocalizedResources.txtBusyStatusSavingImagesXofX, idx.ToString, currentI5Album.photos.Count.ToString)
                     BusyStatusIconHandler.raiseUpdateLoadingStatusEvent()
-                    Dim filePath As String = IO.Path.Combine(saveDirectoryForPhotoImports, IO.Path.GetFileName(photo.pathOnDevice))
+                    ' A photo of the same name from another folder or an earlier export is kept.
+                    Dim filePath As String = Utilities.incrementIfPathExists(IO.Path.Combine(saveDirectoryForPhotoImports, IO.Path.GetFileName(photo.pathOnDevice)))
                     photo.iDevice.iphoneObject.CopyFromDeviceToComputer(photo.pathOnDevice, filePath, "com.apple.afc")
                     IO.File.SetCreationTimeUtc(filePath, photo.dateCreated)
                 Catch ex As Exception
