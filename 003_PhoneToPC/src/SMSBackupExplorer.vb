@@ -162,10 +162,11 @@ Public Class SMSBackupExplorer
 
     Private Function parseMadridAttachment(ByVal smsDBPath As String) As List(Of SMSMadridAttachmentItem)
         Dim attachments As New List(Of SMSMadridAttachmentItem)
+        Dim conn As SQLiteConnection = Nothing
+        Dim reader As SQLiteDataReader = Nothing
         Try
             LogViewer.LogEvent("Parsing Madrid Attachments")
-            Dim conn As SQLiteConnection = Nothing
-            Dim reader As SQLiteDataReader = sqliteDBParser.loadSQLiteReader(smsDBPath, "madrid_attachment", conn)
+            reader = sqliteDBParser.loadSQLiteReader(smsDBPath, "madrid_attachment", conn)
             While reader.Read()
                 Dim attachment As New SMSMadridAttachmentItem()
                 attachment.attachmentGUID = sqliteDBParser.polishSQLStr(reader("attachment_guid"))
@@ -174,20 +175,23 @@ Public Class SMSBackupExplorer
                 attachment.mimeType = sqliteDBParser.polishSQLStr(reader("mime_type"))
                 attachments.Add(attachment)
             End While
-            conn.Close()
             LogViewer.LogEvent("done")
         Catch ex As Exception
             LogViewer.LogEvent("Error parsing madrid attachments: " + ex.ToString())
+        Finally
+            If reader IsNot Nothing Then reader.Close()
+            If conn IsNot Nothing Then conn.Close()
         End Try
         Return attachments
     End Function
 
     Private Function parseMadridChat(ByVal smsDBPath As String) As List(Of SMSMadridChatItem)
         Dim chats As New List(Of SMSMadridChatItem)
+        Dim conn As SQLiteConnection = Nothing
+        Dim reader As SQLiteDataReader = Nothing
         Try
             LogViewer.LogEvent("parsing madrid chats")
-            Dim conn As SQLiteConnection = Nothing
-            Dim reader As SQLiteDataReader = sqliteDBParser.loadSQLiteReader(smsDBPath, "madrid_chat", conn)
+            reader = sqliteDBParser.loadSQLiteReader(smsDBPath, "madrid_chat", conn)
             While reader.Read()
                 Dim chat As New SMSMadridChatItem()
                 chat.chatIdentifier = sqliteDBParser.polishSQLStr(reader("chat_identifier"))
@@ -196,9 +200,11 @@ Public Class SMSBackupExplorer
                 chats.Add(chat)
                 LogViewer.LogEvent("done.")
             End While
-            conn.Close()
         Catch ex As Exception
             LogViewer.LogEvent("Error parsing madrid chats: " + ex.ToString())
+        Finally
+            If reader IsNot Nothing Then reader.Close()
+            If conn IsNot Nothing Then conn.Close()
         End Try
         Return chats
     End Function
@@ -220,6 +226,7 @@ Public Class SMSBackupExplorer
             memberGroup._contactAddress = CStr(reader("address"))
             _groupList.Add(memberGroup)
         End While
+        reader.Close()
         conn.Close()
 
         For Each chat As SMSMadridChatItem In _madridChatList
