@@ -178,6 +178,7 @@ Public Class AddressBookBackupExplorer
             grp._name = sqliteDBParser.polishSQLStr(sqlReader("Name"))
             tmpList.Add(grp.ID, grp)
         End While
+        sqlReader.Close()
         dbc.Close()
 
         'Lets find all the group members, and put them together as they are not the members in entity
@@ -192,6 +193,7 @@ Public Class AddressBookBackupExplorer
                 tmpList(group_id).members.Add(abPersonList(member_id))
             End If
         End While
+        sqlReader.Close()
         dbc.Close()
 
         Dim lstOfGrps As New List(Of ABGroup)
@@ -245,6 +247,7 @@ Public Class AddressBookBackupExplorer
                 abPersonList(fellowUID)._multiValue.Add(newMV)
             End If
         End While
+        sqlReader.Close()
         dbc.Close()
     End Sub
     Private Function parseMultiValueEntries(ByVal addressBookDBPath As String, ByRef abPersonList As Dictionary(Of UInteger, ABPerson)) As List(Of ABMultiValueEntry)
@@ -262,6 +265,7 @@ Public Class AddressBookBackupExplorer
             MVEList.Add(ABMVE)
 
         End While
+        sqlReader.Close()
         dbc.Close()
 
         Return MVEList
@@ -282,6 +286,7 @@ Public Class AddressBookBackupExplorer
             returnDic.Add(mvLabel, thisValue)
         End While
 
+        sqlReader.Close()
         dbc.Close()
 
         Return returnDic
@@ -302,6 +307,7 @@ Public Class AddressBookBackupExplorer
             returnDic.Add(mvLabel, thisValue)
         End While
 
+        sqlReader.Close()
         dbc.Close()
 
         Return returnDic
@@ -318,6 +324,8 @@ Public Class AddressBookBackupExplorer
         While sqlReader.Read()
 
         End While
+        sqlReader.Close()
+        dbc.Close()
         Return thisPerson
     End Function
     Private Function parseTableABPerson(ByVal addressBookDBPath As String) As Dictionary(Of UInteger, ABPerson)
@@ -365,6 +373,7 @@ Public Class AddressBookBackupExplorer
                 personList.Add(person.ID, person)
             End If
         End While
+        sqlReader.Close()
         dbc.Close()
 
         Return personList

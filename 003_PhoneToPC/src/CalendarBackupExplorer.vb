@@ -102,6 +102,7 @@ Public Class CalendarBackupExplorer
                 calendarReader = sqliteDBParser.loadSQLiteReader(calendarDBPath, "Event", calendarsConnection)
             Catch ex As Exception
                 MPCrashReporter.LogViewer.LogEvent(1, "Event table not found, using CalendarItem instead.")
+                If calendarsConnection IsNot Nothing Then calendarsConnection.Close()
                 Try
                     calendarReader = sqliteDBParser.loadSQLiteReader(calendarDBPath, "CalendarItem", calendarsConnection)
                 Catch exx As Exception
