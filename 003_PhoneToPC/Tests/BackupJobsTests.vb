@@ -95,11 +95,7 @@ Public Class BackupJobsTests
             Dim notes As DataGridView = Find(Of DataGridView)(explorer, "dg_Documents")
             Assert.Equal({"Shopping", "Todo"}, Column(notes, "Title"))
             SelectRow(notes, 1)
-            Dim exported As String = Path.Combine(w.Config, "todo.html")
-            Using AnswerFileDialog(exported)
-                Find(Of Button)(explorer, "btn_ExportTxt").PerformClick()
-            End Using
-            Assert.Equal("<html><body><p>Call <b>Bob</b></p></html></body>", File.ReadAllText(exported))
+            Assert.Equal("<html><body><p>Call <b>Bob</b></p></html></body>", ExportedNote(w, explorer))
         End Using
     End Sub
 
@@ -183,11 +179,7 @@ Public Class BackupJobsTests
             w.Backups.cmbxBackupSelector.SelectedIndex = 1
             Assert.Equal({"Anna Smith"}, Column(Find(Of DataGridView)(contacts, "dg_Persons"), "Description"))
             Assert.Equal({"Todo"}, Column(Find(Of DataGridView)(notes, "dg_Documents"), "Title"))
-            Dim exported As String = Path.Combine(w.Config, "todo.html")
-            Using AnswerFileDialog(exported)
-                Find(Of Button)(notes, "btn_ExportTxt").PerformClick()
-            End Using
-            Assert.Equal("<html><body><p>Call <b>Bob</b></p></html></body>", File.ReadAllText(exported))
+            Assert.Equal("<html><body><p>Call <b>Bob</b></p></html></body>", ExportedNote(w, notes))
         End Using
     End Sub
 
@@ -255,6 +247,15 @@ Public Class BackupJobsTests
                                 d.ActiveControl.Text = fileName
                                 d.AcceptButton.PerformClick()
                             End Sub)
+    End Function
+
+    ''' <summary>The shown note, exported through the Export button to a file of the backups window, as read back.</summary>
+    Private Shared Function ExportedNote(w As BackupsWindow, notes As NotesBackupExplorer) As String
+        Dim exported As String = Path.Combine(w.Config, "todo.html")
+        Using AnswerFileDialog(exported)
+            Find(Of Button)(notes, "btn_ExportTxt").PerformClick()
+        End Using
+        Return File.ReadAllText(exported)
     End Function
 
     ''' <summary>The lines of the event log.</summary>

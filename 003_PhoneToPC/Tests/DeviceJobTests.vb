@@ -116,6 +116,20 @@ Public Class MainWindow
         Return found
     End Function
 
+    ''' <summary>
+    ''' The copied, added-to-playlist and failed counts of the transfer's completion dialog, once it opens; its OK
+    ''' and then the registration dialog's Close, once enabled, are clicked.
+    ''' </summary>
+    Public Function TransferCounts() As String
+        Dim complete As DLG_TransferComplete = Dialog(Of DLG_TransferComplete)()
+        Dim counts As String = Read(Function() complete.successes & " " & complete.playlistAdds & " " & complete.fails)
+        Act(Sub() complete.OK_Button.PerformClick())
+        Dim nag As DLG_RegisterNow = Dialog(Of DLG_RegisterNow)()
+        Until(Function() nag.btn_Close.Enabled)
+        Act(Sub() nag.btn_Close.PerformClick())
+        Return counts
+    End Function
+
     ''' <summary>Closes, each on its own thread, the modal dialogs and message boxes that are open, and tells how many there were.</summary>
     Public Function CloseDialogs() As Integer
         Dim open As Form() = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible).ToArray()
@@ -288,12 +302,7 @@ Public Class DeviceJobTests
                            media.tbox_playlistDestinationName.Text = "From Phone"
                            media.btn_Transfer.PerformClick()
                        End Sub)
-            Dim complete As DLG_TransferComplete = window.Dialog(Of DLG_TransferComplete)()
-            Assert.Equal("9 10 1", window.Read(Function() complete.successes & " " & complete.playlistAdds & " " & complete.fails))
-            window.Act(Sub() complete.OK_Button.PerformClick())
-            Dim nag As DLG_RegisterNow = window.Dialog(Of DLG_RegisterNow)()
-            window.Until(Function() nag.btn_Close.Enabled)
-            window.Act(Sub() nag.btn_Close.PerformClick())
+            Assert.Equal("9 10 1", window.TransferCounts())
 
             ' Song 2 is in iTunes already, so it is only added to the playlist; Song 3's file is missing on the
             ' device, so it fails; Song 12 is past the unregistered limit.
@@ -362,12 +371,7 @@ Public Class DeviceJobTests
                                media.checkSelected.PerformClick()
                            End Sub)
                 window.Form.BeginInvoke(New Action(AddressOf media.btn_Transfer.PerformClick))
-                Dim complete As DLG_TransferComplete = window.Dialog(Of DLG_TransferComplete)()
-                Assert.Equal("1 0 0", window.Read(Function() complete.successes & " " & complete.playlistAdds & " " & complete.fails))
-                window.Act(Sub() complete.OK_Button.PerformClick())
-                Dim nag As DLG_RegisterNow = window.Dialog(Of DLG_RegisterNow)()
-                window.Until(Function() nag.btn_Close.Enabled)
-                window.Act(Sub() nag.btn_Close.PerformClick())
+                Assert.Equal("1 0 0", window.TransferCounts())
                 Assert.Equal(1, File.ReadAllBytes(Path.Combine(TransferSongs.targetMusicFolder, "Test Artist\Test Album\01 Song 1.mp3"))(10))
             Finally
                 TransferSongs.targetMusicFolder = before
