@@ -8,8 +8,8 @@ namespace MPCrashReporter
 {
 	public class LogViewer
 	{
-		public enum P2PSEVERITY { P2PSEVERITY_Info = 0, P2PSEVERITY_Debug = 1, P2PSEVERITY_Warning = 2, P2PSEVERITY_Sigh = 2, P2PSEVERITY_Error = 3, P2PSEVERITY_Zomg = 4 }
-		public enum warningType { medium = 2, high = 3 }
+		// The level of an event, shown in its log line; Critical is for exceptions.
+		public enum P2PSEVERITY { P2PSEVERITY_Info = 0, P2PSEVERITY_Debug = 1, P2PSEVERITY_Warning = 2, P2PSEVERITY_Error = 3, P2PSEVERITY_Critical = 4 }
 
 		private static readonly List<LogEventItem> items = new List<LogEventItem>();
 		private static Window window;

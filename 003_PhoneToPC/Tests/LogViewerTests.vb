@@ -5,7 +5,7 @@ Public Class LogViewerTests
 
     <Fact>
     Public Sub EventLogWindowListsEachEventWithItsCaller()
-        LogViewer.LogEvent(LogLevel.ERROR_LOG, "disk is full")
+        LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Error, "disk is full")
         LogViewer.LogEvent("plain note")
         Dim window As Form = LogViewer.SharedInstance
         Dim handle As IntPtr = window.Handle

@@ -46,7 +46,7 @@ Public Class AddressBookBackupExplorer
             parseAddressbook(addressBookDBPath, addressBookImagesDBPath)
 
         Catch ex As Exception
-            MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.erLevel.info, "Address Book loading error: " & " " & ex.ToString)
+            MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Address Book loading error: " & " " & ex.ToString)
 
         End Try
     End Sub

@@ -169,7 +169,7 @@ Public Class AutoTransfer
                 End If
             End If
         Catch ex As Exception
-            LogViewer.LogEvent(CrashErrorParams.LVLerror, "An Exception has occurred: " & ex.ToString())
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Error, "An Exception has occurred: " & ex.ToString())
         End Try
 
     End Sub

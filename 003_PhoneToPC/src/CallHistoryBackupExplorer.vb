@@ -36,7 +36,7 @@ Public Class CallHistoryBackupExplorer
 
         Catch ex As Exception
 
-            LogViewer.LogEvent(LogLevel.WARNING, ex.ToString)
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Warning, ex.ToString)
 
         End Try
 
@@ -157,7 +157,7 @@ Public Class CallHistoryBackupExplorer
             End If
 
         Catch ex As Exception
-            LogViewer.LogEvent(LogLevel.NORMAL, "Error: " & ex.ToString & vbCr & ex.StackTrace.ToString)
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Error: " & ex.ToString & vbCr & ex.StackTrace.ToString)
         End Try
 
     End Sub

@@ -72,7 +72,7 @@ Public Class FileSystemWatcher
                         addToArray(FSMonitors, fsMonitor)
                     End If
                 Catch ex As Exception
-                    LogEvent(LogLevels.errors, ex.ToString)
+                    LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Error, ex.ToString)
                 End Try
             End If
         Next

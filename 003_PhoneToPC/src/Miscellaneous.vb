@@ -666,7 +666,7 @@ Public Class ArtworkMethods
         Catch ex As Exception
 
             'log the exception
-            LogViewer.LogEvent(LogType.LOGTYPE_Error, ex.ToString)
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Error, ex.ToString)
 
         End Try
 
@@ -726,7 +726,7 @@ Public Class ArtworkMethods
             End If
 
         Catch ex As Exception
-            LogViewer.LogEvent(LogType.LOGTYPE_Warning, "Exception in getAlbumArtImage()" & ex.ToString)
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Warning, "Exception in getAlbumArtImage()" & ex.ToString)
         End Try
 
         'no artwork

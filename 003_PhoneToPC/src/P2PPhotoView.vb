@@ -44,7 +44,7 @@ Public Class P2PPhotoView
         Catch ex As Exception
             ' Failures are logged and reported as False rather than thrown, so an album save goes
             ' on past bad images.
-            LogEvent(MPCrashReporter.enReportType.Warning, ex.ToString)
+            LogEvent(MPCrashReporter.LogViewer.P2PSEVERITY.P2PSEVERITY_Warning, ex.ToString)
             Return False
         End Try
     End Function
@@ -72,7 +72,7 @@ Public Class P2PPhotoView
                 photoDBParser = New PhotoDBParser
                 photoDBParser.parseAndLoadPhotoDB(thisDevice)
             Catch ex As Exception
-                LogEvent(enReportType.Critical, ex.ToString)
+                LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, ex.ToString)
             End Try
         End If
 
@@ -131,7 +131,7 @@ Public Class P2PPhotoView
             _currentDevice.photoDB.albums.Add(dcimAlbum)
         Catch ex As Exception
             MsgBox(My.Resources.LocalizedResources.txtPhotosErrorUnableToLoadSomePhotos & vbCrLf & vbCrLf & ex.ToString)
-            LogEvent(enReportType.Critical, ex.ToString)
+            LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, ex.ToString)
         End Try
 
     End Sub
@@ -203,7 +203,7 @@ Public Class P2PPhotoView
                 ' logged and the list is left as far as it got.
                 Me.lv_PhotoAlbums.Invoke(New thisDelSub(AddressOf populateAlbumsDelegate))
             Catch ex As Exception
-                LogEvent(enReportType.Critical, ex.ToString)
+                LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, ex.ToString)
             End Try
             Exit Sub
         End If
@@ -363,7 +363,7 @@ Public Class P2PPhotoView
                 Catch ex As Exception
                     ' One thumbnail that fails is logged and skipped; the rest of the album still
                     ' loads.
-                    LogEvent(enReportType.Warning, "Unable to load thumbnail!  Error: " & ex.ToString)
+                    LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Warning, "Unable to load thumbnail!  Error: " & ex.ToString)
                 End Try
             Next
             BusyStatusIconHandler.raiseLoadingStatusCompleteEvent()
@@ -380,7 +380,7 @@ Public Class P2PPhotoView
 
     Private Sub populateThumbnailsWithImagesInAlbum(ByRef thisAlbum As PodImageAlbum)
         Try
-            LogEvent(enReportType.Warning, "Populating image thumbnails from album")
+            LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Warning, "Populating image thumbnails from album")
             Me.lvThumbnails.Items.Clear()
             ' The UI stays disabled until finishLoadingDCIMImages turns it back on, so the user
             ' picks no other album meanwhile; a programmatic reselect starts a thread that waits.
@@ -394,7 +394,7 @@ Public Class P2PPhotoView
 
 
         Catch ex As Exception
-            LogEvent(enReportType.Warning, "Error creating thumbnails from album: " & ex.ToString)
+            LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Warning, "Error creating thumbnails from album: " & ex.ToString)
         End Try
     End Sub
 
@@ -422,7 +422,7 @@ Public Class P2PPhotoView
         'get the file name for saving to computer
         Dim newFilePath As String = IO.Path.Combine(targetDirectory, thisImageData.fileSaveName)
         newFilePath = Utilities.incrementIfPathExists(newFilePath)
-        LogEvent(enReportType.Info, "file name is: " & newFilePath)
+        LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "file name is: " & newFilePath)
         Return newFilePath
     End Function
 
@@ -462,7 +462,7 @@ Public Class P2PPhotoView
                     pathsToCopy.Add(newPath)
                 End If
             Catch ex As Exception
-                LogEvent(enReportType.Debug, ex.ToString)
+                LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, ex.ToString)
             End Try
 
         Next
@@ -526,7 +526,7 @@ Public Class P2PPhotoView
                     IO.File.SetCreationTimeUtc(filePath, photo.dateCreated)
                 Catch ex As Exception
                     ' Each failed copy is logged and the loop moves on to the next photo.
-                    LogEvent(enReportType.Debug, String.Format("Error copying i5 file: {0}", photo.pathOnDevice))
+                    LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, String.Format("Error copying i5 file: {0}", photo.pathOnDevice))
                 End Try
             Next
         ElseIf currentAlbum.isDCIMAlbum Then

@@ -140,7 +140,7 @@ Public Class P2PPurchasesFolderParser
                 Catch ex As Exception
                     ' One unreadable plist is logged and skipped so the remaining purchases are
                     ' still returned.
-                    LogEvent(EventSeverity.Warning, ex.ToString)
+                    LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Warning, ex.ToString)
                     Continue For
                 End Try
             Next

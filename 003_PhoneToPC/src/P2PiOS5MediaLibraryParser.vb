@@ -355,7 +355,7 @@ Public Class P2PiOS5MediaLibraryParser
                 Return True
             End If
         Catch ex As Exception
-            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Zomg, ex.ToString)
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, ex.ToString)
         End Try
         Return False
     End Function
@@ -882,7 +882,7 @@ Public Class P2PiOS5MediaLibraryParser
                 trySQLToTarget("year", thisTrackObj.Year, ipodtrackReader)
                 trySQLToTarget("audio_format", thisTrackObj.audio_format, ipodtrackReader)
             Catch ex As Exception
-                LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Sigh, "Error with extras: " & ex.ToString)
+                LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Warning, "Error with extras: " & ex.ToString)
             End Try
 
         End While

@@ -448,7 +448,7 @@ Public Class PhotoDBParser
 		Catch ex As Exception
 			' Failures are only logged. databaseItems keeps whatever was parsed, but the device is
 			' not updated unless the parse completed.
-			LogViewer.LogEvent(LoggingLevel.Normal, ex.ToString)
+			LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, ex.ToString)
 		Finally
 			If photoDBfilestream IsNot Nothing Then photoDBfilestream.Close()
 		End Try
@@ -458,7 +458,7 @@ Public Class PhotoDBParser
 	'we find the Photo Database file and parse it by calling
 	'the routine above as appropriate.
 	Public Sub parsePhotoDBThread()
-		LogViewer.LogEvent(LoggingLevel.Normal, "***Started Photo DB Parse******")
+		LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "***Started Photo DB Parse******")
 		'locate the photo database on the device
 		If iOS5PhotoDBParser.containsIOS5PhotoDB(thisDevice) Then
 			Dim i5Parser As New iOS5PhotoDBParser
@@ -477,9 +477,9 @@ Public Class PhotoDBParser
 					End If
 				End If
 			Catch ex As Exception
-				LogViewer.LogEvent(LoggingLevel.Normal, "Error parsing photo DB: " & ex.ToString)
+				LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Error parsing photo DB: " & ex.ToString)
 			End Try
-			LogViewer.LogEvent(LoggingLevel.Normal, "***Finished Photo DB Parse******")
+			LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "***Finished Photo DB Parse******")
 		End If
 
 		' This is raised after success and after logged failures alike, so listeners cannot tell

@@ -49,7 +49,7 @@ Public Class PodSearch
             PodSearch.setDiskUse_Enabled(idev)
         End If
 
-        MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.eventType.MSG_INFO, "Non-iPhone iPod has been found!")
+        MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Non-iPhone iPod has been found!")
         Return idev
     End Function
 
@@ -110,7 +110,7 @@ Public Class PodSearch
     ''' Any failure, including a prefs file shorter than 32 bytes, is only logged.
     ''' </summary>
     Public Shared Sub setDiskUse_Enabled(ByRef thisIPod As PodObject)
-        MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.eventType.MSG_INFO, "Enabling Disk Use on iPod")
+        MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Enabling Disk Use on iPod")
         Try
             Dim inStream As New System.IO.FileStream(Path.Combine(thisIPod.driveInfo.RootDirectory.ToString(), "iPod_Control\iTunes\iTunesPrefs"), System.IO.FileMode.Open, IO.FileAccess.Read)
             Dim binStream As New System.IO.BinaryReader(inStream, System.Text.Encoding.UTF8)
@@ -143,10 +143,10 @@ Public Class PodSearch
                 binwriter.Close()
                 outsteram.Close()
 
-                MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.eventType.MSG_INFO, "Set disk use succeeded!")
+                MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Set disk use succeeded!")
             End If
         Catch ex As Exception
-            MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.eventType.MSG_INFO, "iTunesPref Error! " & ex.ToString)
+            MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "iTunesPref Error! " & ex.ToString)
         End Try
     End Sub
 

@@ -36,7 +36,7 @@ Public Class PreviewPanel
     Catch ex As Exception
 
       MsgBox(String.Format(My.Resources.LocalizedResources.txtPreviewPanelErrorUnableToLoadQuickTime, ex.ToString))
-      LogViewer.LogEvent(LogType.Critical, ex.ToString)
+      LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, ex.ToString)
       Application.Exit()
 
     End Try

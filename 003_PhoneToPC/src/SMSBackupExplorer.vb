@@ -46,7 +46,7 @@ Public Class SMSBackupExplorer
         Try
             parseSMSDatabase(smsDBPath)
         Catch ex As Exception
-            LogViewer.LogEvent(EventSeverity.errorEvent, ex.ToString)
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Error, ex.ToString)
         End Try
     End Sub
 

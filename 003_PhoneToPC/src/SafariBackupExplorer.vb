@@ -27,7 +27,7 @@ Public Class SafariBackupExplorer
         Try
             parseBookmarksAndHistory(bookmarksDBPath, historyDBPath)
         Catch ex As Exception
-            LogViewer.LogEvent(MPCrashReporter.LogViewer.warningType.high, ex.ToString)
+            LogViewer.LogEvent(MPCrashReporter.LogViewer.P2PSEVERITY.P2PSEVERITY_Error, ex.ToString)
         End Try
     End Sub
 
@@ -109,7 +109,7 @@ Public Class SafariBackupExplorer
                 ElseIf urlStrIndex >= 0 Then
                     newHistory.url = dictItem.Items(urlStrIndex)
                 Else
-                    LogViewer.LogEvent(MPCrashReporter.LogViewer.warningType.medium, "**No URL found**")
+                    LogViewer.LogEvent(MPCrashReporter.LogViewer.P2PSEVERITY.P2PSEVERITY_Warning, "**No URL found**")
                     Continue For
                 End If
 

@@ -152,7 +152,7 @@ Partial Public Class iOS5PhotoDBParser
                albums(thisZ_6ALBUMS).photos.Add(photos(id_11assets))
             End If
          Catch ex As Exception
-            LogEvent(LogLevel.ERROR_LOG, ex.ToString)
+            LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Error, ex.ToString)
          End Try
       End While
       reader.Close()
@@ -268,7 +268,7 @@ Partial Public Class iOS5PhotoDBParser
             End If
          End If
       Catch ex As Exception
-         LogEvent(LogLevel.EXCEPTION_LOG, ex.ToString)
+         LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, ex.ToString)
       End Try
       Return False
    End Function
