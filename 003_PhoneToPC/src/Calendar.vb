@@ -1,5 +1,3 @@
-Imports PhoneToPC.Backuplib
-
 Class CalendarEventItem
     Public _dateStart As Date
     Public _dateFinish As Date

@@ -1,1 +1,0 @@
-Namespace Backuplib : Friend Module BackuplibModule : End Module : End Namespace
