@@ -297,7 +297,7 @@ Public Class CalendarBackupExplorer
             Exit Sub
         End If
 
-        Dim selectedGroup As CalendarGroup = DirectCast(allCalGroups(dg_CalGroup.SelectedRows(0).Index), CalendarGroup)
+        Dim selectedGroup As CalendarGroup = allCalGroups(dg_CalGroup.SelectedRows(0).Index)
 
         Dim selectedCalGroups As New List(Of CalendarGroup)
 
@@ -325,13 +325,12 @@ Public Class CalendarBackupExplorer
                         selectedEventDateList.Add(fromDate)
                     End If
 
-                    Dim difference As TimeSpan = New TimeSpan(toDate.Ticks)
-                    Dim end_ As TimeSpan = difference
+                    Dim finish As TimeSpan = New TimeSpan(toDate.Ticks)
                     Dim start = New TimeSpan(fromDate.Ticks)
-                    Dim timeSpan1 = end_.Subtract(start)
+                    Dim span = finish.Subtract(start)
                     ' Start 3 March, end 5 March gives 2, so two more days are marked after the
                     ' start day.
-                    Dim diffDays As Integer = CInt(timeSpan1.TotalDays)
+                    Dim diffDays As Integer = CInt(span.TotalDays)
                     For i = 1 To diffDays
                         Dim newDate As DateTime = event_I._dateStart.AddDays(i)
                         If Not selectedEventDateList.Contains(newDate) Then
@@ -385,7 +384,7 @@ Public Class CalendarBackupExplorer
             Exit Sub
         End If
 
-        Dim selectedCal As CalendarGroup = DirectCast(allCalGroups(dg_CalGroup.SelectedRows(0).Index), CalendarGroup)
+        Dim selectedCal As CalendarGroup = allCalGroups(dg_CalGroup.SelectedRows(0).Index)
 
         If mc_BackupCalendar.SelectedDates.Count = 0 Then
             dg_CalEvents.DataSource = selectedCal._children
