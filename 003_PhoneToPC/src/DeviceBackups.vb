@@ -686,7 +686,7 @@ Public Class DeviceBackups
                     Continue For
                 End If
 
-                Dim allVirtualFilaContent As List(Of iPhoneBackupVirtualFileFolder) = getVirtualFileContents(thisVirtualFile)
+                Dim allVirtualFileContent As List(Of iPhoneBackupVirtualFileFolder) = getVirtualFileContents(thisVirtualFile)
 
                 ' The directory part of FullPath is cut from every contained file to form its
                 ' relative name. With more than one selected entry the cut moves one level up, so
@@ -696,7 +696,7 @@ Public Class DeviceBackups
                     parentDirectory = IO.Path.GetDirectoryName(parentDirectory)
                 End If
 
-                For Each requestedFile As iPhoneBackupVirtualFileFolder In allVirtualFilaContent
+                For Each requestedFile As iPhoneBackupVirtualFileFolder In allVirtualFileContent
                     ' The file is always resolved against the active backup. If the plain key file
                     ' is missing, the ".mddata" variant is used when present. Otherwise the plain
                     ' path is kept.

@@ -369,9 +369,9 @@ Public Class SMSBackupExplorer
                 e.Graphics.DrawString(CStr(e.Value), e.CellStyle.Font, Brushes.Black, rect, fmt)
 
                 'date string
-                Dim dataStr As String = drv._date.ToShortDateString() + " - " + drv._date.ToShortTimeString()
+                Dim dateStr As String = drv._date.ToShortDateString() + " - " + drv._date.ToShortTimeString()
                 Using smallFont As New Font(e.CellStyle.Font, FontStyle.Italic)
-                    e.Graphics.DrawString(dataStr, smallFont, Brushes.Gray, dateStringRectangle, fmt)
+                    e.Graphics.DrawString(dateStr, smallFont, Brushes.Gray, dateStringRectangle, fmt)
                 End Using
 
                 e.Handled = True

@@ -80,23 +80,23 @@ Public Class SafariBackupExplorer
                         lastVisitedIndex As Integer = -1,
                         visitCountIndex As Integer = -1,
                         redirectURLsIndex As Integer = -1,
-                        visitCounter As Integer = 0
+                        keyPosition As Integer = 0
 
                 ' Positions found here index dictItem.Items, so keys and items must stay in the
                 ' same order. The URL string is stored under the empty key.
                 For Each key As String In dictItem.key
                     If key = "title" Then
-                        titleIndex = visitCounter
+                        titleIndex = keyPosition
                     ElseIf key = "lastVisitedDate" Then
-                        lastVisitedIndex = visitCounter
+                        lastVisitedIndex = keyPosition
                     ElseIf key = "visitCount" Then
-                        visitCountIndex = visitCounter
+                        visitCountIndex = keyPosition
                     ElseIf key = "redirectURLs" Then
-                        redirectURLsIndex = visitCounter
+                        redirectURLsIndex = keyPosition
                     ElseIf key = "" Then
-                        urlStrIndex = visitCounter
+                        urlStrIndex = keyPosition
                     End If
-                    visitCounter += 1
+                    keyPosition += 1
                 Next
 
                 Dim newHistory As New SafariHistoryObject
@@ -104,8 +104,8 @@ Public Class SafariBackupExplorer
                 ' A redirect list takes precedence and its first entry is used as the URL. An
                 ' entry with neither a redirect nor a URL is logged and skipped.
                 If redirectURLsIndex >= 0 Then
-                    Dim redirecits As array = CType(dictItem.Items(redirectURLsIndex), array)
-                    newHistory.url = redirecits.Items(0).ToString
+                    Dim redirects As array = CType(dictItem.Items(redirectURLsIndex), array)
+                    newHistory.url = redirects.Items(0).ToString
                 ElseIf urlStrIndex >= 0 Then
                     newHistory.url = dictItem.Items(urlStrIndex)
                 Else
@@ -309,9 +309,9 @@ Public Class SafariBackupExplorer
     Private Sub dg_WebHistory_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles dg_WebHistory.DoubleClick
         If dg_WebHistory.SelectedRows.Count <= 0 Then Exit Sub
 
-        Dim booksmarkSource As List(Of BookmarkObject) = CType(dg_WebHistory.DataSource, List(Of BookmarkObject))
+        Dim bookmarkSource As List(Of BookmarkObject) = CType(dg_WebHistory.DataSource, List(Of BookmarkObject))
         ' The row index is used directly on the bound list, so grid rows must stay in list order.
-        Dim selectedBookmarkObj As BookmarkObject = booksmarkSource(dg_WebHistory.SelectedRows(0).Index)
+        Dim selectedBookmarkObj As BookmarkObject = bookmarkSource(dg_WebHistory.SelectedRows(0).Index)
         Utilities.openWebpageURL(selectedBookmarkObj.URL)
     End Sub
 

@@ -99,10 +99,10 @@ Public Class VoicemailItem
     ''' 5551234567 becomes (555) 123-4567, 15551234567 becomes 1 (555) 123-4567, and 123456789
     ''' becomes 12-345-6789.
     ''' </summary>
-    Public Shared Function formatPhoneNumber(ByVal unformatedPhoneNum As String)
-        If unformatedPhoneNum Is Nothing Then Return Nothing
-        If CObj(unformatedPhoneNum) Is DBNull.Value Then Return Nothing
-        Dim formattedNumber As String = AddressBookBackupExplorer.removeSpecialCharsFromPhoneNumber(unformatedPhoneNum)
+    Public Shared Function formatPhoneNumber(ByVal unformattedPhoneNum As String)
+        If unformattedPhoneNum Is Nothing Then Return Nothing
+        If CObj(unformattedPhoneNum) Is DBNull.Value Then Return Nothing
+        Dim formattedNumber As String = AddressBookBackupExplorer.removeSpecialCharsFromPhoneNumber(unformattedPhoneNum)
         ' Fewer than seven characters come back without any separators.
         If formattedNumber.Length < 7 Then Return formattedNumber
 

@@ -47,16 +47,16 @@ Public Class iPhoneBackupVirtualFileFolder
     ''' </summary>
     Public ReadOnly Property FullPath() As String
         Get
-            Dim abc As String
-            abc = name
+            Dim path As String
+            path = name
             Dim tempParent As iPhoneBackupVirtualFileFolder
             tempParent = Me
             ' The walk stops at the node whose parent is Nothing, which is taken as the root.
             Do While tempParent.parent IsNot Nothing
-                abc = tempParent.parent.name & "/" & abc
+                path = tempParent.parent.name & "/" & path
                 tempParent = tempParent.parent
             Loop
-            Return abc
+            Return path
         End Get
     End Property
 End Class
