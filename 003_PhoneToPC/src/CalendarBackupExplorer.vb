@@ -43,7 +43,7 @@ Public Class CalendarBackupExplorer
         Try
             parseCalendarBackup(calendarDB)
         Catch ex As Exception
-            MPCrashReporter.LogViewer.LogEvent(1, "Error parsing calendar backup: " & ex.ToString)
+            MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "Error parsing calendar backup: " & ex.ToString)
 
         End Try
     End Sub
@@ -101,12 +101,12 @@ Public Class CalendarBackupExplorer
             Try
                 calendarReader = sqliteDBParser.loadSQLiteReader(calendarDBPath, "Event", calendarsConnection)
             Catch ex As Exception
-                MPCrashReporter.LogViewer.LogEvent(1, "Event table not found, using CalendarItem instead.")
+                MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "Event table not found, using CalendarItem instead.")
                 If calendarsConnection IsNot Nothing Then calendarsConnection.Close()
                 Try
                     calendarReader = sqliteDBParser.loadSQLiteReader(calendarDBPath, "CalendarItem", calendarsConnection)
                 Catch exx As Exception
-                    MPCrashReporter.LogViewer.LogEvent(1, "Couldn't load CalendarItem database" & vbNewLine & exx.ToString)
+                    MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "Couldn't load CalendarItem database" & vbNewLine & exx.ToString)
                 End Try
             End Try
 
@@ -165,7 +165,7 @@ Public Class CalendarBackupExplorer
                 loadCalGroups(calendarDBPath)
             End If
         Catch ex As Exception
-            MPCrashReporter.LogViewer.LogEvent(1, "Error parsing calendar events database.  " & ex.ToString)
+            MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "Error parsing calendar events database.  " & ex.ToString)
         Finally
             If calendarReader IsNot Nothing Then calendarReader.Close()
             If calendarsConnection IsNot Nothing Then calendarsConnection.Close()

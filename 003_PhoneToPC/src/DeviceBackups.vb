@@ -431,7 +431,7 @@ Public Class DeviceBackups
             Dim shinfo As New SHFILEINFO()
 
             ' These buffers match the SizeConst lengths of the two marshalled fields.
-            shinfo.szDisplayName = New String(ChrW(0), 260)
+            shinfo.szDisplayName = New String(ChrW(0), MAX_PATH)
             shinfo.szTypeName = New String(ChrW(0), 80)
 
             Dim lSuccess As IntPtr = SHGetFileInfo(tempFilePath, 0, shinfo, Runtime.InteropServices.Marshal.SizeOf(shinfo), SHGFI_ICON + SHGFI_SMALLICON)
@@ -450,7 +450,7 @@ Public Class DeviceBackups
                     ' A failed delete is only logged, because the icon is already stored.
                     IO.File.Delete(tempFilePath)
                 Catch ex As Exception
-                    MPCrashReporter.LogViewer.LogEvent(3, "error deleting icon temp file: " & ex.ToString)
+                    MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.LogViewer.P2PSEVERITY.P2PSEVERITY_Error, "error deleting icon temp file: " & ex.ToString)
                 End Try
             End If
 
@@ -501,7 +501,7 @@ Public Class DeviceBackups
                 Dim strExplorerArg As String = "/select, " & Chr(34) & backupFilePath & Chr(34)
 
 
-                MPCrashReporter.LogViewer.LogEvent(3, "explore " & strExplorerArg)
+                MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.LogViewer.P2PSEVERITY.P2PSEVERITY_Error, "explore " & strExplorerArg)
 
                 Process.Start("explorer.exe", strExplorerArg)
             End If
@@ -651,7 +651,7 @@ Public Class DeviceBackups
         Dim theseFiles As New List(Of String)
         ' The header text is the same as DragDropFileHeader. Each file then adds two CrLf-ended
         ' lines, source first and relative name second, matching ReadDragDropFile's i and i + 1.
-        Dim copyFileLines As String = "IPHONE BACKUP FILE COPY LIST" & ControlChars.CrLf
+        Dim copyFileLines As String = DragDropFileHeader & ControlChars.CrLf
 
 
         For Each thisLVI As ListViewItem In ListView1.SelectedItems

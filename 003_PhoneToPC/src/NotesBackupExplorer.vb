@@ -45,7 +45,7 @@ Public Class NotesBackupExplorer
 				parseOldNotesDB(notesDBPath)
 			End If
 		Catch ex As Exception
-			LogViewer.LogEvent(1, ex.ToString)
+			LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, ex.ToString)
 		End Try
 	End Sub
 

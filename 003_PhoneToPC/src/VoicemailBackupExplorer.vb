@@ -20,7 +20,7 @@ Public Class VoicemailBackupExplorer
         Try
             parseVoiceMailBackup(voicemailDBRealSystemPath)
         Catch ex As Exception
-            MPCrashReporter.LogViewer.LogEvent(0, ex.ToString)
+            MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.LogViewer.P2PSEVERITY.P2PSEVERITY_Info, ex.ToString)
         End Try
     End Sub
     Private Sub selectedBackupChanged() Handles deviceBackupsInstance.selectedBackupChanged
