@@ -123,7 +123,7 @@ Public Class P2PSummaryView
             lbl_podOnlyMusic.Text = thisPVT.musicNotInItunes & " (" & Math.Round(thisPVT.musicNotInItunesSize / 1000, 1) & " MB)"
             lbl_podOnlyVideo.Text = thisPVT.videoNotInItunes & " (" & Math.Round(thisPVT.videoNotInItunesSize / 1000, 1) & " MB)"
             lbl_podAndTunesMusic.Text = thisPVT.musicAlreadyInItunes & " (" & Math.Round(thisPVT.musicAlreadyInItunesSize / 1000, 1) & " MB)"
-            lbl_podAndTunesVideos.Text = thisPVT.videoAlreadyInItunes & " (" & Math.Round(thisPVT.videoAlaredyInItunesSize / 1000, 1) & " MB)"
+            lbl_podAndTunesVideos.Text = thisPVT.videoAlreadyInItunes & " (" & Math.Round(thisPVT.videoAlreadyInItunesSize / 1000, 1) & " MB)"
         End If
 
     End Sub

@@ -25,14 +25,14 @@ Public Class PodPlaylist
     ''' <summary>
     ''' The constructor used sets this flag, and the flag decides how TrackList is filled.
     ''' </summary>
-    Public isCategoyPlaylistType As Boolean = False
+    Public isCategoryPlaylistType As Boolean = False
 
     Sub New(ByRef device As PodObject)
-        isCategoyPlaylistType = False
+        isCategoryPlaylistType = False
         parentDevice = device
     End Sub
     Sub New(ByVal categoryType As P2PMEDIATYPE, ByRef device As PodObject)
-        isCategoyPlaylistType = True
+        isCategoryPlaylistType = True
         categoryPlaylistType = categoryType
         parentDevice = device
     End Sub
@@ -68,7 +68,7 @@ Public Class PodPlaylist
         Get
             If _cachedTrackList Is Nothing Then
                 _cachedTrackList = New List(Of PodMusicTrack)
-                If isCategoyPlaylistType Then
+                If isCategoryPlaylistType Then
                     Dim track As PodMusicTrack
                     For Each track In parentDevice.musicLib
                         If categoryPlaylistType = track.MediaType Then

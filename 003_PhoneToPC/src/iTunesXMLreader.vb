@@ -251,7 +251,7 @@ Public Class iTunesXMLreader
                             localValsStruc.musicAlreadyInItunesSize += thisTrackInfoDict.Size()
                         ElseIf (thisTrackInfoDict.hasVideo = True) Then
                             localValsStruc.videoAlreadyInItunes += 1
-                            localValsStruc.videoAlaredyInItunesSize += thisTrackInfoDict.Size()
+                            localValsStruc.videoAlreadyInItunesSize += thisTrackInfoDict.Size()
                         End If
                         Exit For 'no need to keep looking for it!!!!'
                     End If

@@ -6,7 +6,7 @@ Public Class ipodVSitunesValues
     Public musicAlreadyInItunes As Integer = 0
     Public musicAlreadyInItunesSize As Integer = 0
     Public videoAlreadyInItunes As Integer = 0
-    Public videoAlaredyInItunesSize As Integer = 0
+    Public videoAlreadyInItunesSize As Integer = 0
     Public musicNotInItunes As Integer = 0
     Public musicNotInItunesSize As Integer = 0
     Public videoNotInItunes As Integer = 0
