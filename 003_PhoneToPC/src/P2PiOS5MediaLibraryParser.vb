@@ -252,8 +252,7 @@ Public Class P2PiOS5MediaLibraryParser
             Return ""
         Else
             Try
-                Dim thisStr As String = thisObj.ToString
-                Return thisStr
+                Return thisObj.ToString
             Catch ex As Exception
                 Return ""
             End Try
@@ -413,10 +412,10 @@ Public Class P2PiOS5MediaLibraryParser
         ' Keys are item_artist_pid values, and a repeated pid makes Add throw.
         Dim artistDictionary As New Dictionary(Of Long, String)
         'add item_artist_pid to dict... current database format does not contain pid.
-        Dim charEncodingReader = sqlCommand.ExecuteReader
-        While charEncodingReader.Read
-            Dim tmp_item_artist_pid As Object = charEncodingReader("item_artist_pid")
-            Dim tmp_artist_name As Object = charEncodingReader("item_artist")
+        Dim sqlReader = sqlCommand.ExecuteReader
+        While sqlReader.Read
+            Dim tmp_item_artist_pid As Object = sqlReader("item_artist_pid")
+            Dim tmp_artist_name As Object = sqlReader("item_artist")
 
             Dim artistName As String = convSqlToStr(tmp_artist_name)
 
@@ -429,7 +428,7 @@ Public Class P2PiOS5MediaLibraryParser
                 End If
             End If
         End While
-        charEncodingReader.Close()
+        sqlReader.Close()
         sqlCommand.Dispose()
         sqlConnect.Close()
 
@@ -456,33 +455,33 @@ Public Class P2PiOS5MediaLibraryParser
         sqlCommand.CommandText = "SELECT * FROM album"
 
 
-        Dim artistDictionary As New Dictionary(Of Long, String)
+        Dim albumDictionary As New Dictionary(Of Long, String)
         'add item_artist_pid to dict... current database format does not contain pid.
-        Dim charEncodingReader = sqlCommand.ExecuteReader
-        While charEncodingReader.Read
-            Dim tmp_album_pid As Object = charEncodingReader("album_pid")
-            Dim tmp_album_name As Object = charEncodingReader("album")
+        Dim sqlReader = sqlCommand.ExecuteReader
+        While sqlReader.Read
+            Dim tmp_album_pid As Object = sqlReader("album_pid")
+            Dim tmp_album_name As Object = sqlReader("album")
 
             Dim albumName As String = convSqlToStr(tmp_album_name)
 
             If albumName IsNot Nothing Then
                 If albumName.Length > 0 Then
                     If Not tmp_album_pid Is DBNull.Value Then
-                        artistDictionary.Add(CLng(tmp_album_pid), albumName)
+                        albumDictionary.Add(CLng(tmp_album_pid), albumName)
                     End If
 
                 End If
             End If
         End While
-        charEncodingReader.Close()
+        sqlReader.Close()
         sqlCommand.Dispose()
         sqlConnect.Close()
 
         For Each thisTrack In trackDict.Values
             ' A pid of 0 means no album. An unknown pid keeps the old Album and logs a warning.
             If Not thisTrack.album_pid = Nothing Then
-                If artistDictionary.ContainsKey(thisTrack.album_pid) Then
-                    thisTrack.Album = artistDictionary(thisTrack.album_pid)
+                If albumDictionary.ContainsKey(thisTrack.album_pid) Then
+                    thisTrack.Album = albumDictionary(thisTrack.album_pid)
                 Else
                     LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Warning, "Missing album pid: " & thisTrack.album_pid.ToString)
                 End If
@@ -502,31 +501,31 @@ Public Class P2PiOS5MediaLibraryParser
         sqlCommand.CommandText = "SELECT * FROM genre"
 
 
-        Dim artistDictionary As New Dictionary(Of Long, String)
-        Dim charEncodingReader = sqlCommand.ExecuteReader
-        While charEncodingReader.Read
-            Dim tmp_genre_pid As Object = charEncodingReader("genre_id")
-            Dim tmp_genre_name As Object = charEncodingReader("genre")
+        Dim genreDictionary As New Dictionary(Of Long, String)
+        Dim sqlReader = sqlCommand.ExecuteReader
+        While sqlReader.Read
+            Dim tmp_genre_pid As Object = sqlReader("genre_id")
+            Dim tmp_genre_name As Object = sqlReader("genre")
 
             Dim genreName As String = convSqlToStr(tmp_genre_name)
 
             If genreName IsNot Nothing Then
                 If genreName.Length > 0 Then
                     If Not tmp_genre_pid Is DBNull.Value Then
-                        artistDictionary.Add(CLng(tmp_genre_pid), genreName)
+                        genreDictionary.Add(CLng(tmp_genre_pid), genreName)
                     End If
 
                 End If
             End If
         End While
-        charEncodingReader.Close()
+        sqlReader.Close()
         sqlCommand.Dispose()
         sqlConnect.Close()
 
         For Each thisTrack In trackDict.Values
             If Not thisTrack.genre_id = Nothing Then
-                If artistDictionary.ContainsKey(thisTrack.genre_id) Then
-                    thisTrack.Genre = artistDictionary(thisTrack.genre_id)
+                If genreDictionary.ContainsKey(thisTrack.genre_id) Then
+                    thisTrack.Genre = genreDictionary(thisTrack.genre_id)
                 Else
                     LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Warning, "Missing genrelbum pid: " & thisTrack.genre_id.ToString)
                 End If
@@ -547,10 +546,10 @@ Public Class P2PiOS5MediaLibraryParser
 
 
         Dim locationKind As New Dictionary(Of Long, String)
-        Dim charEncodingReader = sqlCommand.ExecuteReader
-        While charEncodingReader.Read
-            Dim tmp_location_kind_pid As Object = charEncodingReader("location_kind_id")
-            Dim tmp_kind_name As Object = charEncodingReader("kind")
+        Dim sqlReader = sqlCommand.ExecuteReader
+        While sqlReader.Read
+            Dim tmp_location_kind_pid As Object = sqlReader("location_kind_id")
+            Dim tmp_kind_name As Object = sqlReader("kind")
 
             Dim kindName As String = convSqlToStr(tmp_kind_name)
 
@@ -563,7 +562,7 @@ Public Class P2PiOS5MediaLibraryParser
                 End If
             End If
         End While
-        charEncodingReader.Close()
+        sqlReader.Close()
         sqlCommand.Dispose()
         sqlConnect.Close()
 
@@ -930,7 +929,7 @@ Public Class P2PiOS5MediaLibraryParser
     ''' </summary>
     Private Function polishSQLBool(ByRef x As Object) As Boolean
         If x Is DBNull.Value Then
-            Return CType(False, Boolean)
+            Return False
         Else
             Return x > 0
         End If
