@@ -17,7 +17,7 @@ Public Class iTunesXMLreader
     ''' </summary>
     Private Shared Function readKeyAsDictionaryEntry(ByVal currentElement As System.Xml.XmlNode)
         Dim retDictionary As Dictionary(Of String, Object)
-        Dim generator As ArrayList
+        Dim retArrayList As ArrayList
         Dim currentIteratorKeyStr As String
         Dim currentIteratorValObj As Object
         Select Case currentElement.Name
@@ -46,13 +46,13 @@ Public Class iTunesXMLreader
 
             Case "array"
                 'add new array list
-                generator = New ArrayList
+                retArrayList = New ArrayList
                 'go through the elements of the array & 'add' them to the list
 
                 For arrayEntryIter As Integer = 0 To currentElement.ChildNodes.Count - 1 'go through the array elements, one by one
-                    generator.Add(readKeyAsDictionaryEntry(currentElement.ChildNodes(arrayEntryIter)))
+                    retArrayList.Add(readKeyAsDictionaryEntry(currentElement.ChildNodes(arrayEntryIter)))
                 Next
-                Return generator
+                Return retArrayList
 
             Case "true", "false"
                 Return currentElement.Name
@@ -129,22 +129,22 @@ Public Class iTunesXMLreader
             ' neither fetched nor applied.
             objBrowse = New Xml.XmlTextReader(xmlFilePath)
             objBrowse.XmlResolver = Nothing
-            Dim textRead As Xml.XmlReaderSettings = New Xml.XmlReaderSettings()
-            textRead.DtdProcessing = Xml.DtdProcessing.Ignore
-            textRead.ValidationType = Xml.ValidationType.None
-            textRead.XmlResolver = Nothing
-            Dim xmlLandReader As Xml.XmlReader = Xml.XmlReader.Create(objBrowse, textRead)
+            Dim readerSettings As Xml.XmlReaderSettings = New Xml.XmlReaderSettings()
+            readerSettings.DtdProcessing = Xml.DtdProcessing.Ignore
+            readerSettings.ValidationType = Xml.ValidationType.None
+            readerSettings.XmlResolver = Nothing
+            Dim xmlReader As Xml.XmlReader = Xml.XmlReader.Create(objBrowse, readerSettings)
             LogViewer.LogEvent(2, "Phone to PC has located the iTunes library file:" & xmlFilePath)
             ' Starting the load at the plist element makes ChildNodes(0) below the plist element
             ' rather than the declaration or DOCTYPE.
-            xmlLandReader.ReadToFollowing("plist")
+            xmlReader.ReadToFollowing("plist")
 
             Dim xmlDoc As New System.Xml.XmlDocument
-            xmlDoc.Load(xmlLandReader)
+            xmlDoc.Load(xmlReader)
 
             Dim libraryDict As Dictionary(Of String, Object) = readKeyAsDictionaryEntry(xmlDoc.ChildNodes(0))
 
-            xmlLandReader.Close()
+            xmlReader.Close()
             Return libraryDict
 
         Catch ex As Exception
@@ -230,45 +230,45 @@ Public Class iTunesXMLreader
         If Not ipodDevice.musicLib Is Nothing Then
             ' Every device track is compared with library tracks until a match, so time grows with
             ' the product of the two counts.
-            For Each thisTrackInfoDict As PodMusicTrack In ipodDevice.musicLib
+            For Each thisTrack As PodMusicTrack In ipodDevice.musicLib
 
                 For Each keyEntry As Dictionary(Of String, Object) In matchingTracks.Values
                     ' Option Compare Text makes these comparisons case-insensitive, and a device
                     ' field that is Nothing equals the "" from getNotNullString. All three lookups
                     ' run because And does not short-circuit. The first matching library entry
                     ' wins.
-                    If thisTrackInfoDict.Name = getNotNullString("Name", keyEntry) And thisTrackInfoDict.Artist = getNotNullString("Artist", keyEntry) _
-                    And thisTrackInfoDict.Album = getNotNullString("Album", keyEntry) Then
+                    If thisTrack.Name = getNotNullString("Name", keyEntry) And thisTrack.Artist = getNotNullString("Artist", keyEntry) _
+                    And thisTrack.Album = getNotNullString("Album", keyEntry) Then
                         'this is the same track, since track name, artist and album are exactly the same
-                        thisTrackInfoDict.iTunesXMLTrackData = keyEntry
-                        thisTrackInfoDict.isAlreadyOnPC = True
-                        thisTrackInfoDict.PCLocation = getNotNullString("Location", keyEntry)
-                        thisTrackInfoDict.itunesTrackID = getNotNullString("Track ID", keyEntry)
+                        thisTrack.iTunesXMLTrackData = keyEntry
+                        thisTrack.isAlreadyOnPC = True
+                        thisTrack.PCLocation = getNotNullString("Location", keyEntry)
+                        thisTrack.itunesTrackID = getNotNullString("Track ID", keyEntry)
                         ' Tracks that are neither audio-only nor video are matched but counted in
                         ' neither total.
-                        If (thisTrackInfoDict.hasAudioOnly = True) Then
+                        If (thisTrack.hasAudioOnly = True) Then
                             localValsStruc.musicAlreadyInItunes += 1
-                            localValsStruc.musicAlreadyInItunesSize += thisTrackInfoDict.Size()
-                        ElseIf (thisTrackInfoDict.hasVideo = True) Then
+                            localValsStruc.musicAlreadyInItunesSize += thisTrack.Size()
+                        ElseIf (thisTrack.hasVideo = True) Then
                             localValsStruc.videoAlreadyInItunes += 1
-                            localValsStruc.videoAlreadyInItunesSize += thisTrackInfoDict.Size()
+                            localValsStruc.videoAlreadyInItunesSize += thisTrack.Size()
                         End If
                         Exit For 'no need to keep looking for it!!!!'
                     End If
                 Next
 
-                If thisTrackInfoDict.isAlreadyOnPC = False Then
+                If thisTrack.isAlreadyOnPC = False Then
                     'we didn't find the track in the iTunes library..
-                    thisTrackInfoDict.iTunesXMLTrackData = Nothing
-                    thisTrackInfoDict.isAlreadyOnPC = False
-                    thisTrackInfoDict.PCLocation = Nothing
-                    thisTrackInfoDict.itunesTrackID = 0
-                    If (thisTrackInfoDict.hasAudioOnly = True) Then
+                    thisTrack.iTunesXMLTrackData = Nothing
+                    thisTrack.isAlreadyOnPC = False
+                    thisTrack.PCLocation = Nothing
+                    thisTrack.itunesTrackID = 0
+                    If (thisTrack.hasAudioOnly = True) Then
                         localValsStruc.musicNotInItunes += 1
-                        localValsStruc.musicNotInItunesSize += thisTrackInfoDict.Size
-                    ElseIf (thisTrackInfoDict.hasVideo = True) Then
+                        localValsStruc.musicNotInItunesSize += thisTrack.Size
+                    ElseIf (thisTrack.hasVideo = True) Then
                         localValsStruc.videoNotInItunes += 1
-                        localValsStruc.videoNotInItunesSize += thisTrackInfoDict.Size
+                        localValsStruc.videoNotInItunesSize += thisTrack.Size
                     End If
                 End If
             Next
