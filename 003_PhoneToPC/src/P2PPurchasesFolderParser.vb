@@ -15,7 +15,7 @@ Public Class P2PPurchasesFolderParser
     ''' </summary>
     Private Shared Function valueForKeyInDict(ByVal key As String, ByRef dict As dict) As String
         ' Stays -1 when the key is absent, so the caller gets an empty string instead of an error.
-        Dim count As Integer = -1
+        Dim keyIndex As Integer = -1
 
         ' key and Items are parallel arrays, so the index found here selects the matching value.
         For i As Integer = 0 To dict.key.Length() - 1 Step 1
@@ -24,13 +24,13 @@ Public Class P2PPurchasesFolderParser
             ' Option Compare Text makes this key match case-insensitive, and the first matching
             ' key wins.
             If key = dict.key(i) Then
-                count = i
+                keyIndex = i
                 Exit For
             End If
         Next
 
-        If count >= 0 Then
-            Return dict.Items(count)
+        If keyIndex >= 0 Then
+            Return dict.Items(keyIndex)
         Else
             Return ""
         End If

@@ -103,9 +103,9 @@ Public Class PodObject
         ' The branch follows whether iphoneObject is set, not isIPhone.
         If Not idevice.iphoneObject Is Nothing Then
             If idevice.iphoneObject.Exists("/DCIM") Then
-                Dim dcimDirectories3 As String() = idevice.iphoneObject.GetContents("/DCIM", "com.apple.afc")
+                Dim dcimEntries As String() = idevice.iphoneObject.GetContents("/DCIM", "com.apple.afc")
                 Dim dcimDirectories As New List(Of String)
-                For Each dcimEntry As String In dcimDirectories3
+                For Each dcimEntry As String In dcimEntries
                     If dcimEntry.EndsWith("APPLE") Then
                         If idevice.iphoneObject.IsDirectory("/DCIM/" & dcimEntry) Then
                             dcimDirectories.Add("/DCIM/" & dcimEntry)

@@ -133,15 +133,15 @@ Public Class PodSearch
             ' Rewrites only when index 31 is not already 1.
             If itunesBytes(31) <> 1 Then
                 itunesBytes(31) = Byte.Parse("1")
-                Dim outsteram As New FileStream(Path.Combine(thisIPod.driveInfo.RootDirectory.ToString(), "iPod_Control\iTunes\iTunesPrefs"), System.IO.FileMode.Create, System.IO.FileAccess.Write)
-                Dim binwriter As New System.IO.BinaryWriter(outsteram, System.Text.Encoding.UTF8)
+                Dim outStream As New FileStream(Path.Combine(thisIPod.driveInfo.RootDirectory.ToString(), "iPod_Control\iTunes\iTunesPrefs"), System.IO.FileMode.Create, System.IO.FileAccess.Write)
+                Dim binwriter As New System.IO.BinaryWriter(outStream, System.Text.Encoding.UTF8)
 
                 For i As Integer = 0 To itunesBytes.Count - 1
                     binwriter.Write(itunesBytes.Item(i))
                 Next
 
                 binwriter.Close()
-                outsteram.Close()
+                outStream.Close()
 
                 MPCrashReporter.LogViewer.LogEvent(MPCrashReporter.LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Set disk use succeeded!")
             End If
