@@ -144,7 +144,7 @@ Public Class PodMusicTrack
         Get
             If _cachedMediaType = P2PMEDIATYPE.P2PMEDIATYPE_Unknown Then
                 Select Case Me.databaseOrigin
-                    Case P2PDATABASETYPE.P2PDATABASETYPE_ITUNESDB
+                    Case P2PDATABASETYPE.P2PDATABASETYPE_iTunesDB
                         _cachedMediaType = MediaTypeForITunesDB()
                     Case P2PDATABASETYPE.P2PDATABASETYPE_PurchasesFolder
                         _cachedMediaType = MediaTypeForPurchasesFolder()
