@@ -12,7 +12,7 @@ Public Class DataGridViewImageAndTextCell
     ''' 15 px above the corner. With r = (0,0,100,40) on the right side, the points are (70,40),
     ''' (115,40) and (100,25).
     ''' </summary>
-    Public Shared Sub DrawSpeachTriangle(ByVal g As Graphics, ByVal r As Rectangle, ByVal d As Integer, ByVal p As Pen, ByVal b As Brush, ByVal isRightSide As Boolean)
+    Public Shared Sub DrawSpeechTriangle(ByVal g As Graphics, ByVal r As Rectangle, ByVal d As Integer, ByVal p As Pen, ByVal b As Brush, ByVal isRightSide As Boolean)
         Dim pline As Point()
         Dim ppg As Point()
 

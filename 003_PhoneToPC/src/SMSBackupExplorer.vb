@@ -357,7 +357,7 @@ Public Class SMSBackupExplorer
 
                 DataGridViewImageAndTextCell.DrawRoundedRectangle(e.Graphics, contentClipRect, 30, messagePrn)
                 DataGridViewImageAndTextCell.FillRoundedRectangle(e.Graphics, contentClipRect, 30, messageBrush)
-                DataGridViewImageAndTextCell.DrawSpeachTriangle(e.Graphics, contentClipRect, 30, messagePrn, messageBrush, Not drv.OutgoingMessage)
+                DataGridViewImageAndTextCell.DrawSpeechTriangle(e.Graphics, contentClipRect, 30, messagePrn, messageBrush, Not drv.OutgoingMessage)
 
                 Dim fmt As StringFormat = StringFormat.GenericDefault
                 If drv.OutgoingMessage Then
