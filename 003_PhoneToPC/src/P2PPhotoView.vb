@@ -93,7 +93,7 @@ Public Class P2PPhotoView
         'Add the DCIM folder as an album and look for images in the DCIM subfolders.
         'file extensions are the easiest way to check for image type.  Any pics that are discovered will be added to the album.
         Try
-            Dim dcimMutliFolders As New List(Of String)
+            Dim dcimImagePaths As New List(Of String)
 
             Dim dcimFolders As String() = _currentDevice.iphoneObject.GetDirectories("/DCIM", False)  'now we have all the parent folders called "10APPLE" or similar
 
@@ -106,7 +106,7 @@ Public Class P2PPhotoView
                         ' Only .JPG and .JPEG files count as photos; other files in the DCIM
                         ' subfolders are ignored. Case does not matter because of ToUpper.
                         If IO.Path.GetExtension(fullFilePath).ToUpper = ".JPG" Or IO.Path.GetExtension(fullFilePath).ToUpper = ".JPEG" Then
-                            dcimMutliFolders.Add(fullFilePath)
+                            dcimImagePaths.Add(fullFilePath)
                         End If
                     Next
                 Next
@@ -116,7 +116,7 @@ Public Class P2PPhotoView
             dcimAlbum.isDCIMAlbum = True
             dcimAlbum.albumName = My.Resources.LocalizedResources.txtDCIMImages
             dcimAlbum.imageList = New List(Of PodImageData)
-            For Each dcimImagePath As String In dcimMutliFolders
+            For Each dcimImagePath As String In dcimImagePaths
                 Dim newPodData As New PodImageData(_currentDevice)
                 newPodData.dcimFilePath = dcimImagePath
                 dcimAlbum.imageList.Add(newPodData)
@@ -262,14 +262,14 @@ Public Class P2PPhotoView
 
     ''' <summary>
     ''' Both fields are built on the thumbnail thread and handed to the list view only in
-    ''' finishLoadingDCIMImages, on the UI thread. This is used for every album, not only DCIM.
+    ''' finishLoadingThumbnails, on the UI thread.
     ''' </summary>
     Private newImageList As ImageList
     Private newThumbnailListViewItems As Generic.List(Of ListViewItem)
-    Private Sub finishLoadingDCIMImages()
+    Private Sub finishLoadingThumbnails()
         If lvThumbnails.InvokeRequired Then
             Try
-                lvThumbnails.Invoke(New thisDelSub(AddressOf finishLoadingDCIMImages))
+                lvThumbnails.Invoke(New thisDelSub(AddressOf finishLoadingThumbnails))
             Catch ex As Exception
 
             End Try
@@ -279,7 +279,7 @@ Public Class P2PPhotoView
         lvThumbnails.Items.Clear()
         lvThumbnails.LargeImageList = newImageList
         lvThumbnails.Items.AddRange(newThumbnailListViewItems.ToArray)
-        enableOrDiableUI(True)
+        enableOrDisableUI(True)
         ' Selecting the first thumbnail raises SelectedIndexChanged, which shows the large
         ' preview.
         If lvThumbnails.Items.Count > 0 Then lvThumbnails.Items(0).Selected = True
@@ -297,7 +297,7 @@ Public Class P2PPhotoView
     ''' result is "IMG_2.jpg", not "IMG_1_1.jpg". Option Compare Text makes the match
     ''' case-insensitive.
     ''' </summary>
-    Private Function increamentListViewNameIfNeeded(ByRef lvItems As List(Of ListViewItem), ByVal nameStr As String) As String
+    Private Function incrementListViewNameIfNeeded(ByRef lvItems As List(Of ListViewItem), ByVal nameStr As String) As String
         Dim returnName As String = nameStr
         Dim idx As Integer = 0
         While listOfListViewItemsContainsName(lvItems, returnName)
@@ -314,7 +314,7 @@ Public Class P2PPhotoView
         ' Images with no thumbnail get no list item at all.
         If thumbImage Is Nothing Then Exit Sub
         Dim newLVItem As ListViewItem = getLVItemForImageData(imgDat)
-        newLVItem.Text = increamentListViewNameIfNeeded(Me.newThumbnailListViewItems, newLVItem.Text)
+        newLVItem.Text = incrementListViewNameIfNeeded(Me.newThumbnailListViewItems, newLVItem.Text)
         ' The key is replaced with the unique display name so each item points at its own image in
         ' newImageList, not at the idNum or DCIM path key.
         newLVItem.ImageKey = newLVItem.Text
@@ -367,11 +367,11 @@ Public Class P2PPhotoView
                 End Try
             Next
             BusyStatusIconHandler.raiseLoadingStatusCompleteEvent()
-            finishLoadingDCIMImages()  'called after all thumbnails are loaded
+            finishLoadingThumbnails()  'called after all thumbnails are loaded
         End SyncLock
     End Sub
 
-    Private Sub enableOrDiableUI(ByVal enableUI As Boolean)
+    Private Sub enableOrDisableUI(ByVal enableUI As Boolean)
         lv_PhotoAlbums.Enabled = enableUI
         lvThumbnails.Enabled = enableUI
         btn_ExportImg.Enabled = enableUI
@@ -382,9 +382,9 @@ Public Class P2PPhotoView
         Try
             LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Warning, "Populating image thumbnails from album")
             Me.lvThumbnails.Items.Clear()
-            ' The UI stays disabled until finishLoadingDCIMImages turns it back on, so the user
+            ' The UI stays disabled until finishLoadingThumbnails turns it back on, so the user
             ' picks no other album meanwhile; a programmatic reselect starts a thread that waits.
-            enableOrDiableUI(False)
+            enableOrDisableUI(False)
 
             Dim LoadThumbsThread As New System.Threading.Thread(AddressOf loadImageThumbsThread)
             ' albumToLoad must be set before Start, because the thread reads it once when it
