@@ -133,13 +133,13 @@ Public Class FilterSelector
     End Function
     Public Sub populateFilterListViewsWithAllItems(po As PodObject)
         _currentDevice = po
-        populateFileterListViewsDel()
+        populateFilterListViewsDel()
     End Sub
-    Private Sub populateFileterListViewsDel()
+    Private Sub populateFilterListViewsDel()
         ' May be reached from any thread through populateFilterListViewsWithAllItems; re-enters on
         ' the UI thread and reads the device stored before the call.
         If lv_Artists.InvokeRequired Then
-            lv_Artists.Invoke(New thisDelSub(AddressOf Me.populateFileterListViewsDel))
+            lv_Artists.Invoke(New thisDelSub(AddressOf Me.populateFilterListViewsDel))
             Return
         End If
 
@@ -265,9 +265,9 @@ Public Class FilterSelector
             If isValidString(track.Artist) Then
                 ' Holds True while the artist is still absent from the result, so each artist is
                 ' added once.
-                Dim alreadyContainsArtist As Boolean = Not artistsWithFilter.Contains(track.Artist)
+                Dim artistNotYetAdded As Boolean = Not artistsWithFilter.Contains(track.Artist)
                 Dim genreInFilterList As Boolean = stringIsContainedWithinArrayList(track.Genre, genreList)
-                If alreadyContainsArtist And genreInFilterList Then
+                If artistNotYetAdded And genreInFilterList Then
                     artistsWithFilter.Add(track.Artist)
                 End If
             End If
@@ -290,9 +290,9 @@ Public Class FilterSelector
             If isValidString(track.Album) Then
                 ' Holds True while the album is still absent from the result, so each album is
                 ' added once.
-                Dim alreadyContainsAlbum As Boolean = Not albumsWithFilter.Contains(track.Album)
+                Dim albumNotYetAdded As Boolean = Not albumsWithFilter.Contains(track.Album)
                 Dim artistInFilterList As Boolean = stringIsContainedWithinArrayList(track.Artist, filteredArtists)
-                If alreadyContainsAlbum And artistInFilterList Then
+                If albumNotYetAdded And artistInFilterList Then
                     albumsWithFilter.Add(track.Album)
                 End If
             End If
