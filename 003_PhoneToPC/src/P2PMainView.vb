@@ -249,7 +249,7 @@ Public Class P2PMainView
 #Region "code to update window title, because no property results in this code responding from thread that doesn't own the form. Sandbox test application freezes if this is not given special treatment."
 
     ''' <summary>
-    ''' Matches the parameterless signature of updatePodToPCTitleForRegisterring so it can be passed
+    ''' Matches the parameterless signature of updatePodToPCTitleForRegistering so it can be passed
     ''' to Invoke.
     ''' </summary>
     Delegate Sub thisDelSub()
@@ -261,11 +261,11 @@ Public Class P2PMainView
     ''' InvokeRequired, the method re-runs itself on the UI thread through Invoke and then takes the
     ''' Else branch there.
     ''' </summary>
-    Private Sub updatePodToPCTitleForRegisterring() Handles Me.RegisterPodToPC
+    Private Sub updatePodToPCTitleForRegistering() Handles Me.RegisterPodToPC
 
         If (Me.InvokeRequired) Then
             'do delegate code here
-            Me.Invoke(New thisDelSub(AddressOf updatePodToPCTitleForRegisterring))
+            Me.Invoke(New thisDelSub(AddressOf updatePodToPCTitleForRegistering))
         Else
             Me.Text = My.Resources.LocalizedResources.txtPhoneToPC
             Me.MenuStrip1.Items.Remove(Me.RegisterPodToPCToolStripMenuItem)
