@@ -273,12 +273,12 @@ Public Class P2PMediaView
     Public ReadOnly Property SelectedTrack As PodMusicTrack
         Get
             ' This returns Nothing when no row is selected.
-            Dim strSelectedCellValue = Nothing
+            Dim selTrack = Nothing
             If Me.PodMusicTrackDataGridView.SelectedRows.Count > 0 Then
                 Dim iRowIndex As Integer = PodMusicTrackDataGridView.SelectedRows.Item(0).Index
-                strSelectedCellValue = trackList.Item(iRowIndex)
+                selTrack = trackList.Item(iRowIndex)
             End If
-            Return strSelectedCellValue
+            Return selTrack
         End Get
 
     End Property

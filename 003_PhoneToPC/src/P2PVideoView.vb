@@ -102,10 +102,10 @@ Public Class P2PVideoView
             _targetPathForExport = browseTo.FileName
             _vpiToExport = vpi
 
-            Dim threadStartArtwork As New Threading.ThreadStart(AddressOf exportItemThreadStart)
+            Dim exportThreadStart As New Threading.ThreadStart(AddressOf exportItemThreadStart)
             ' The copy runs off the UI thread so the form stays responsive.
-            Dim startArtwork As New Threading.Thread(threadStartArtwork)
-            startArtwork.Start()
+            Dim exportThread As New Threading.Thread(exportThreadStart)
+            exportThread.Start()
         End If
     End Sub
 
