@@ -128,9 +128,7 @@ Public Class P2PMediaView
 
         Dim lvi As ListViewItem = lv_Playlists.SelectedItems(0)
         ' The Tag must hold a PodPlaylist or Nothing, or DirectCast throws.
-        Dim playList As PodPlaylist = DirectCast(lvi.Tag, PodPlaylist)
-
-        Return playList
+        Return DirectCast(lvi.Tag, PodPlaylist)
     End Function
 
     Private Sub playlistSelectionChanged(sender As System.Object, e As System.EventArgs) Handles lv_Playlists.SelectedIndexChanged

@@ -1,11 +1,9 @@
 Public Class ShowPlaylists
 
     Public Shared Function getMasterList(ByRef thisDevice As PodObject) As PodPlaylist
-        Dim outputPlaylist As PodPlaylist
         For Each tempPlaylist As PodPlaylist In thisDevice.playlists
             If tempPlaylist.isMasterList Then
-                outputPlaylist = tempPlaylist
-                Return outputPlaylist
+                Return tempPlaylist
             End If
         Next
 
