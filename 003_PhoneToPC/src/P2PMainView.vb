@@ -65,7 +65,7 @@ Public Class P2PMainView
 
             Dim globalUpdater As New MPUpdater.Updater
             If globalUpdater.shouldCheckForUpdatesOnStart = True Then
-                MPCrashReporter.LogViewer.LogEvent(0, "Checking for Newer Version Online")
+                MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Checking for Newer Version Online")
                 SplashScreen1.SplashScreenTextUpdate(My.Resources.LocalizedResources.txtSplashTextCheckingForNewerVersion)
                 globalUpdater.checkUrlForUpdate(URL_UPGRADE_PAGE)
                 ' The updater decides whether the program must close, for example after the user
@@ -91,7 +91,7 @@ Public Class P2PMainView
             MPCrashReporter.LogViewer.SharedInstance.Show()
         End If
 
-        MPCrashReporter.LogViewer.LogEvent(0, "Initializing Program version " + My.Application.Info.Version.ToString())
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Initializing Program version " + My.Application.Info.Version.ToString())
 
         MPCrashReporter.LogViewer.LogEvent("Applying localization settings...")
         LanguageToolStripMenuItem.Visible = JaJPLocalizer.IsJaJPEnabled
@@ -101,12 +101,12 @@ Public Class P2PMainView
 
         Me.lbl_statusText.Text = ""
 
-        MPCrashReporter.LogViewer.LogEvent(0, "Initializing GlobalVars")
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Initializing GlobalVars")
         Utilities.initiateGlobalVars()
 
         SplashScreen1.SplashScreenTextUpdate(My.Resources.LocalizedResources.txtSplashTextCheckingRegistrationInfo)
 
-        MPCrashReporter.LogViewer.LogEvent(0, "Initializing Registration Check")
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Initializing Registration Check")
         RegistrationHandler.RegistrationStatusCheck()
 
         If My.Settings.isRegistered = False Then
@@ -119,16 +119,16 @@ Public Class P2PMainView
 
         GlobalVars.globalSummaryTabHandler.updateHardDiskCapacityInfo()
 
-        MPCrashReporter.LogViewer.LogEvent(0, "Initializing File System Watcher")
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Initializing File System Watcher")
         SplashScreen1.SplashScreenTextUpdate(My.Resources.LocalizedResources.txtSplashTextInitializingFileSystemWatcher)
         GlobalVars.globalFileSystemWatcher = New FileSystemWatcher
 
-        MPCrashReporter.LogViewer.LogEvent(0, "Current Directory: " + System.IO.Directory.GetCurrentDirectory())
-        MPCrashReporter.LogViewer.LogEvent(0, "iTunes Directory: " + My.Settings.iTunesMusicLibraryXMLpath)
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Current Directory: " + System.IO.Directory.GetCurrentDirectory())
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "iTunes Directory: " + My.Settings.iTunesMusicLibraryXMLpath)
 
         ' Reads the destination setting at this point in startup.
         TransferSongs.targetMusicFolder = My.Settings.destinationSavePath
-        MPCrashReporter.LogViewer.LogEvent(0, "targetMusicFolder = " + My.Settings.destinationSavePath)
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "targetMusicFolder = " + My.Settings.destinationSavePath)
 
         Me.BringToFront()
 

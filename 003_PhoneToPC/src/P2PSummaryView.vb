@@ -219,7 +219,7 @@ Public Class P2PSummaryView
                     End If
                 End If
             Catch ex As Exception
-                MPCrashReporter.LogViewer.LogEvent(0, "Error updating labels.  " & ex.ToString)
+                MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Error updating labels.  " & ex.ToString)
             End Try
 
         End If

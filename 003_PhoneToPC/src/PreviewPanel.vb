@@ -238,7 +238,7 @@ Public Class PreviewPanel
         End If
       End If
     Catch ex As Exception
-      LogViewer.LogEvent(1, ex.ToString)
+      LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, ex.ToString)
       setPreviewLabelsWithNothing()
     End Try
     BusyStatusIconHandler.raiseLoadingStatusCompleteEvent()
