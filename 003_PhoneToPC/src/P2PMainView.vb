@@ -65,7 +65,7 @@ Public Class P2PMainView
 
             Dim globalUpdater As New MPUpdater.Updater
             If globalUpdater.shouldCheckForUpdatesOnStart = True Then
-                MPCrashReporter.LogViewer.LogEvent(0, "Checking for Newer Version Online")
+                MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Checking for Newer Version Online")
                 SplashScreen1.SplashScreenTextUpdate(My.Resources.LocalizedResources.txtSplashTextCheckingForNewerVersion)
                 globalUpdater.checkUrlForUpdate(URL_UPGRADE_PAGE)
                 ' The updater decides whether the program must close, for example after the user
@@ -91,7 +91,7 @@ Public Class P2PMainView
             MPCrashReporter.LogViewer.SharedInstance.Show()
         End If
 
-        MPCrashReporter.LogViewer.LogEvent(0, "Initializing Program version " + My.Application.Info.Version.ToString())
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Initializing Program version " + My.Application.Info.Version.ToString())
 
         MPCrashReporter.LogViewer.LogEvent("Applying localization settings...")
         LanguageToolStripMenuItem.Visible = JaJPLocalizer.IsJaJPEnabled
@@ -101,12 +101,12 @@ Public Class P2PMainView
 
         Me.lbl_statusText.Text = ""
 
-        MPCrashReporter.LogViewer.LogEvent(0, "Initializing GlobalVars")
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Initializing GlobalVars")
         Utilities.initiateGlobalVars()
 
         SplashScreen1.SplashScreenTextUpdate(My.Resources.LocalizedResources.txtSplashTextCheckingRegistrationInfo)
 
-        MPCrashReporter.LogViewer.LogEvent(0, "Initializing Registration Check")
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Initializing Registration Check")
         RegistrationHandler.RegistrationStatusCheck()
 
         If My.Settings.isRegistered = False Then
@@ -119,16 +119,16 @@ Public Class P2PMainView
 
         GlobalVars.globalSummaryTabHandler.updateHardDiskCapacityInfo()
 
-        MPCrashReporter.LogViewer.LogEvent(0, "Initializing File System Watcher")
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Initializing File System Watcher")
         SplashScreen1.SplashScreenTextUpdate(My.Resources.LocalizedResources.txtSplashTextInitializingFileSystemWatcher)
         GlobalVars.globalFileSystemWatcher = New FileSystemWatcher
 
-        MPCrashReporter.LogViewer.LogEvent(0, "Current Directory: " + System.IO.Directory.GetCurrentDirectory())
-        MPCrashReporter.LogViewer.LogEvent(0, "iTunes Directory: " + My.Settings.iTunesMusicLibraryXMLpath)
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Current Directory: " + System.IO.Directory.GetCurrentDirectory())
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "iTunes Directory: " + My.Settings.iTunesMusicLibraryXMLpath)
 
         ' Reads the destination setting at this point in startup.
         TransferSongs.targetMusicFolder = My.Settings.destinationSavePath
-        MPCrashReporter.LogViewer.LogEvent(0, "targetMusicFolder = " + My.Settings.destinationSavePath)
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "targetMusicFolder = " + My.Settings.destinationSavePath)
 
         Me.BringToFront()
 
@@ -249,7 +249,7 @@ Public Class P2PMainView
 #Region "code to update window title, because no property results in this code responding from thread that doesn't own the form. Sandbox test application freezes if this is not given special treatment."
 
     ''' <summary>
-    ''' Matches the parameterless signature of updatePodToPCTitleForRegisterring so it can be passed
+    ''' Matches the parameterless signature of updatePodToPCTitleForRegistering so it can be passed
     ''' to Invoke.
     ''' </summary>
     Delegate Sub thisDelSub()
@@ -261,11 +261,11 @@ Public Class P2PMainView
     ''' InvokeRequired, the method re-runs itself on the UI thread through Invoke and then takes the
     ''' Else branch there.
     ''' </summary>
-    Private Sub updatePodToPCTitleForRegisterring() Handles Me.RegisterPodToPC
+    Private Sub updatePodToPCTitleForRegistering() Handles Me.RegisterPodToPC
 
         If (Me.InvokeRequired) Then
             'do delegate code here
-            Me.Invoke(New thisDelSub(AddressOf updatePodToPCTitleForRegisterring))
+            Me.Invoke(New thisDelSub(AddressOf updatePodToPCTitleForRegistering))
         Else
             Me.Text = My.Resources.LocalizedResources.txtPhoneToPC
             Me.MenuStrip1.Items.Remove(Me.RegisterPodToPCToolStripMenuItem)

@@ -128,9 +128,7 @@ Public Class P2PMediaView
 
         Dim lvi As ListViewItem = lv_Playlists.SelectedItems(0)
         ' The Tag must hold a PodPlaylist or Nothing, or DirectCast throws.
-        Dim playList As PodPlaylist = DirectCast(lvi.Tag, PodPlaylist)
-
-        Return playList
+        Return DirectCast(lvi.Tag, PodPlaylist)
     End Function
 
     Private Sub playlistSelectionChanged(sender As System.Object, e As System.EventArgs) Handles lv_Playlists.SelectedIndexChanged
@@ -273,12 +271,12 @@ Public Class P2PMediaView
     Public ReadOnly Property SelectedTrack As PodMusicTrack
         Get
             ' This returns Nothing when no row is selected.
-            Dim strSelectedCellValue = Nothing
+            Dim selTrack = Nothing
             If Me.PodMusicTrackDataGridView.SelectedRows.Count > 0 Then
                 Dim iRowIndex As Integer = PodMusicTrackDataGridView.SelectedRows.Item(0).Index
-                strSelectedCellValue = trackList.Item(iRowIndex)
+                selTrack = trackList.Item(iRowIndex)
             End If
-            Return strSelectedCellValue
+            Return selTrack
         End Get
 
     End Property
