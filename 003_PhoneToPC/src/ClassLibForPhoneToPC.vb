@@ -218,7 +218,7 @@ Public Class ListViewComparer
     End Function
 End Class
 
-Public Class PodMuiscTrackComparer
+Public Class PodMusicTrackComparer
     Implements IComparer(Of PodMusicTrack)
 
     Private _propertyName As String

@@ -208,7 +208,7 @@ Public Class P2PMediaView
     Private trackList As New BindingSource
     Private sortColIdx As Integer = -1 ' no sorting by any columns unless otherwise setup
     Private sort_order As SortOrder = SortOrder.None
-    Private pmtComparer As New PodMuiscTrackComparer
+    Private pmtComparer As New PodMusicTrackComparer
 
     Private Sub PodMusicTrackDataGridView_ColumnHeaderMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles PodMusicTrackDataGridView.ColumnHeaderMouseClick
 
