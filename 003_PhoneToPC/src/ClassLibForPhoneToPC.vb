@@ -287,7 +287,7 @@ Public Class AutoTransferMethods
 
         Dim ToCopy As New TransferSongs
         For Each curTrack As PodMusicTrack In ipodSourceDevice.musicLib
-            If DLG_TransferStatus.trnasferIsCancelled = True Then Exit For
+            If DLG_TransferStatus.transferIsCancelled = True Then Exit For
             If curTrack.PCLocation Is Nothing Then
                 DLG_TransferStatus.transferStatusMessage = String.Format("{0} - {1}" & vbNewLine & "{2}", curTrack.Artist, curTrack.Name, My.Resources.LocalizedResources.txtBusyStatusCopyingToComputer)
                 DLG_TransferStatus.updateTransferStatus()
@@ -304,7 +304,7 @@ Public Class AutoTransferMethods
         Next
 
         For Each curTrack As PodMusicTrack In ipodSourceDevice.musicLib
-            If DLG_TransferStatus.trnasferIsCancelled = True Then Exit For
+            If DLG_TransferStatus.transferIsCancelled = True Then Exit For
             If curTrack.PCLocation IsNot Nothing Then
                 DLG_TransferStatus.transferStatusMessage = String.Format("{0} - {1}" & vbNewLine & "{2}", curTrack.Artist, curTrack.Name, My.Resources.LocalizedResources.txtBusyStatusImportingToItunes)
                 DLG_TransferStatus.updateTransferStatus()
@@ -322,7 +322,7 @@ Public Class AutoTransferMethods
 
         Dim tracksInTransferredPlaylists As Integer = 0
         For Each myPodPlaylist As PodPlaylist In playlistsToCopy
-            If DLG_TransferStatus.trnasferIsCancelled = True Then Exit For
+            If DLG_TransferStatus.transferIsCancelled = True Then Exit For
             Dim newPlaylist As iTunesLib.IITPlaylist = TransferSongs.getTargetIITPlaylist(myPodPlaylist.Name)
             transferredCount = 0
             DLG_TransferStatus.currentTransferValue = 0

@@ -3,7 +3,7 @@ Public Class DLG_TransferStatus
     ''' <summary>
     ''' These shared values are set by the transfer code, which then calls updateTransferStatus.
     ''' </summary>
-    Public Shared trnasferIsCancelled As Boolean = False
+    Public Shared transferIsCancelled As Boolean = False
     Public Shared transferStatusMessage As String = ""
     Public Shared currentTransferValue As Integer = 0
     Public Shared maxTransferValue As Integer = 100
@@ -13,7 +13,7 @@ Public Class DLG_TransferStatus
     ''' Closing here counts as a cancel and re-enables both transfer buttons.
     ''' </summary>
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        trnasferIsCancelled = True
+        transferIsCancelled = True
         P2PMainView.commonInstance.P2PSummaryView1.btn_AutoTransfer.Enabled = True
         P2PMainView.commonInstance.P2PMediaView1.btn_Transfer.Enabled = True
         DialogResult = DialogResult.OK
@@ -21,7 +21,7 @@ Public Class DLG_TransferStatus
     End Sub
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        trnasferIsCancelled = True
+        transferIsCancelled = True
         P2PMainView.commonInstance.P2PSummaryView1.btn_AutoTransfer.Enabled = True
         P2PMainView.commonInstance.P2PMediaView1.btn_Transfer.Enabled = True
         DialogResult = DialogResult.Cancel
@@ -31,7 +31,7 @@ Public Class DLG_TransferStatus
 
     Private Sub DLG_TransferStatus_Shown(sender As Object, e As System.EventArgs) Handles Me.Shown
         ' Cleared on each show so a cancel from an earlier transfer does not stop the next one.
-        trnasferIsCancelled = False
+        transferIsCancelled = False
     End Sub
 
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click

@@ -359,7 +359,7 @@ Public Class P2PMainView
         P2PPhotoView.willExit = True
 
         Try
-            DLG_TransferStatus.trnasferIsCancelled = True
+            DLG_TransferStatus.transferIsCancelled = True
         Catch ex As Exception
 
         End Try

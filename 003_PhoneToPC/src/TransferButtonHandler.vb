@@ -154,7 +154,7 @@ Public Class TransferButtonHandler
             Catch ex As Exception
                 ' A failed display update marks the transfer as cancelled rather than letting it
                 ' continue silently.
-                DLG_TransferStatus.trnasferIsCancelled = True
+                DLG_TransferStatus.transferIsCancelled = True
                 MsgBox(My.Resources.LocalizedResources.txtTransferButtonErrorUpdatingTrack)
             End Try
 

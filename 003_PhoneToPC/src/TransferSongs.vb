@@ -263,7 +263,7 @@ Public Class TransferSongs
                 thisIITTrack = CType(GlobalVars.iTApp, iTunesLib.IiTunes).LibraryPlaylist.Tracks.ItemByPersistentID(hiddenID, lowID)
             Catch ex As System.Runtime.InteropServices.COMException
                 If MsgBox(My.Resources.LocalizedResources.txtTrackTransferErrorUnableToCommunicateWithItunes, MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then Continue While
-                DLG_TransferStatus.trnasferIsCancelled = True
+                DLG_TransferStatus.transferIsCancelled = True
             End Try
             Exit While
         End While
@@ -472,7 +472,7 @@ Public Class TransferSongs
         For Each podTrack As PodMusicTrack In checkTrackList
             ' Cancel is seen only between tracks; a track that has started finishes copy, import
             ' and playlist steps.
-            If DLG_TransferStatus.trnasferIsCancelled Then
+            If DLG_TransferStatus.transferIsCancelled Then
                 LogEvent(4, "Transferring cancelled")
                 Exit For
             End If
