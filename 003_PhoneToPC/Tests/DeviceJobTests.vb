@@ -174,7 +174,7 @@ Public Class DeviceJobTests
     ''' still running beside those that later tests build on other threads can hang the run.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        window.Until(Function() window.CloseDialogs() = 0 AndAlso GlobalVars.globalPlaylistTableHanlder.lv_playlists.Enabled)
+        window.Until(Function() window.CloseDialogs() = 0 AndAlso GlobalVars.globalPlaylistTableHandler.lv_playlists.Enabled)
     End Sub
 
     <Theory>

@@ -24,8 +24,8 @@ Public Class GlobalVars
 
     Public Shared globalBusyStatusIconHandler As BusyStatusIconHandler
     Public Shared globalTransferButtonHandler As TransferButtonHandler
-    Public Shared globalPlaylistTableHanlder As PlaylistTableHandler
-    Public Shared globalConnectedDeviceHander As ConnectedDeviceHandler
+    Public Shared globalPlaylistTableHandler As PlaylistTableHandler
+    Public Shared globalConnectedDeviceHandler As ConnectedDeviceHandler
     Public Shared globalFilterMethods As FilterSelector
 
     Public Shared globalFileSystemWatcher As FileSystemWatcher

@@ -154,7 +154,7 @@ Public Class P2PMainView
             End If
         End If
 
-        GlobalVars.globalConnectedDeviceHander.initializeDeviceListener()
+        GlobalVars.globalConnectedDeviceHandler.initializeDeviceListener()
 
         ' The flag is cleared and saved before the message box, so the warning appears once even
         ' if the program ends while the box is open.
@@ -307,15 +307,15 @@ Public Class P2PMainView
             .chkbx_importTransfersToItunes = Me.P2PMediaView1.chkbx_importTransfersToItunes
         End With
 
-        GlobalVars.globalPlaylistTableHanlder = New PlaylistTableHandler
-        With GlobalVars.globalPlaylistTableHanlder
+        GlobalVars.globalPlaylistTableHandler = New PlaylistTableHandler
+        With GlobalVars.globalPlaylistTableHandler
             .lv_playlists = Me.P2PMediaView1.lv_Playlists
             .tbox_playlistDestinationName = Me.P2PMediaView1.tbox_playlistDestinationName
             .lbl_PlaylistName = Me.P2PMediaView1.lbl_PlaylistName
         End With
 
-        GlobalVars.globalConnectedDeviceHander = New ConnectedDeviceHandler
-        GlobalVars.globalConnectedDeviceHander.cmbxConnectedDevices = Me.cmbxConnectedDevices
+        GlobalVars.globalConnectedDeviceHandler = New ConnectedDeviceHandler
+        GlobalVars.globalConnectedDeviceHandler.cmbxConnectedDevices = Me.cmbxConnectedDevices
 
         Me.P2PMediaView1.tbox_search = Me.tbox_Search
 

@@ -71,7 +71,7 @@ Public Class ParseAndLoadDevice
         If loadedDatabases = 2 Then
             thisDevice.isFinishedParsing = True
             ConnectedDeviceHandler.SharedInstance.setSelectedDevice(thisDevice)
-            GlobalVars.globalConnectedDeviceHander.raseRefreshEvent()
+            GlobalVars.globalConnectedDeviceHandler.raiseRefreshEvent()
         End If
     End Sub
 End Class

@@ -117,7 +117,7 @@ Public Class TransferButtonHandler
             'Close the progress dialog
             DLG_TransferStatus.closeTransferStatus()
 
-            GlobalVars.globalPlaylistTableHanlder.lv_playlists.Enabled = True
+            GlobalVars.globalPlaylistTableHandler.lv_playlists.Enabled = True
 
             'destroy the songTransfer instance
             songTransfer = Nothing

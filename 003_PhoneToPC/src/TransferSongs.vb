@@ -542,10 +542,10 @@ Public Class TransferSongs
     Public Delegate Sub enablePlaylistListviewCallback()
     Public Sub enablePlaylistListview()
         ' The worker thread calls this, so it re-enters itself on the control's UI thread.
-        If GlobalVars.globalPlaylistTableHanlder.lv_playlists.InvokeRequired Then
-            GlobalVars.globalPlaylistTableHanlder.lv_playlists.Invoke(New enablePlaylistListviewCallback(AddressOf enablePlaylistListview))
+        If GlobalVars.globalPlaylistTableHandler.lv_playlists.InvokeRequired Then
+            GlobalVars.globalPlaylistTableHandler.lv_playlists.Invoke(New enablePlaylistListviewCallback(AddressOf enablePlaylistListview))
         Else
-            GlobalVars.globalPlaylistTableHanlder.lv_playlists.Enabled = True
+            GlobalVars.globalPlaylistTableHandler.lv_playlists.Enabled = True
         End If
     End Sub
 
@@ -614,7 +614,7 @@ Public Class TransferSongs
 
         My.Forms.DLG_TransferStatus.ProgressBar1.Value = 0
         ' Re-enabled by enablePlaylistListview when the worker finishes.
-        GlobalVars.globalPlaylistTableHanlder.lv_playlists.Enabled = False
+        GlobalVars.globalPlaylistTableHandler.lv_playlists.Enabled = False
         My.Forms.P2PMainView.tabCtrl_MainTabControl.SelectTab(My.Forms.P2PMainView.tab_Songs)
 
         ' Init the list of tracks to be transfered.

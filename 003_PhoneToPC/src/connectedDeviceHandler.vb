@@ -8,7 +8,7 @@ Imports MPCrashReporter
 ''' </summary>
 Public Class ConnectedDeviceHandler
     Public Shared programWillExit As Boolean = False
-    Private Shared numberOfConnectedDeveces As Integer = 0
+    Private Shared numberOfConnectedDevices As Integer = 0
 
     Friend WithEvents cmbxConnectedDevices As System.Windows.Forms.ComboBox
     Friend WithEvents podFinder As PodSearch
@@ -74,14 +74,14 @@ Public Class ConnectedDeviceHandler
         ' -1 if there was a device removed
 
         Dim toReturn As Integer
-        If numberOfConnectedDeveces < connectedDevices.Count Then
+        If numberOfConnectedDevices < connectedDevices.Count Then
             toReturn = driveAdded
-        ElseIf numberOfConnectedDeveces > connectedDevices.Count Then
+        ElseIf numberOfConnectedDevices > connectedDevices.Count Then
             toReturn = driveRemoved
         Else
             toReturn = noChange
         End If
-        numberOfConnectedDeveces = connectedDevices.Count
+        numberOfConnectedDevices = connectedDevices.Count
         Return toReturn
     End Function
 
@@ -128,7 +128,7 @@ Public Class ConnectedDeviceHandler
     End Sub
 
 
-    Public Sub raseRefreshEvent()
+    Public Sub raiseRefreshEvent()
         RaiseEvent refreshSelectedDevice()
     End Sub
     Public Delegate Sub refreshConnectedDevicesCallback()
@@ -251,7 +251,7 @@ Public Class ConnectedDeviceHandler
                 globalSummaryTabHandler.updateLibraryDataLabels(currentDevice)
                 globalFilterMethods.populateFilterListViewsWithAllItems(currentDevice)
                 P2PVideoView.SharedInstance.loadPreviewsWithDevice(currentDevice)
-                globalPlaylistTableHanlder.populatePlaylistTableWithDevice(currentDevice)
+                globalPlaylistTableHandler.populatePlaylistTableWithDevice(currentDevice)
                 P2PPhotoView.SharedInstance.populatePhotoAlbumsToListview(currentDevice)
 
             Catch ex As Exception

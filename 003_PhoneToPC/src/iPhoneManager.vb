@@ -31,7 +31,7 @@ Public Class iPhoneManager
             ' A fresh GUID per connect, so a reconnected phone gets a new id.
             idev.ipodGuid = Guid.NewGuid.ToString
             connectedDevices.Add(idev)
-            globalConnectedDeviceHander.parseAndLoadNewDevice(idev)
+            globalConnectedDeviceHandler.parseAndLoadNewDevice(idev)
         End If
     End Sub
 
@@ -60,8 +60,8 @@ Public Class iPhoneManager
         ' would break the enumeration.
         If iPhoneObjectF IsNot Nothing Then
             connectedDevices.Remove(iPhoneObjectF)
-            globalConnectedDeviceHander.refreshConnectedDevices()
-            globalConnectedDeviceHander.refreshAllInfoToSelectedDevice()
+            globalConnectedDeviceHandler.refreshConnectedDevices()
+            globalConnectedDeviceHandler.refreshAllInfoToSelectedDevice()
         End If
     End Sub
 
