@@ -270,7 +270,7 @@ Public Class AutoTransferMethods
         autoCopyThread.Start()
     End Sub
     Sub AutoCopyThreadStart()
-        Dim transferredCount As Integer = 0, copiedTracksCount As Integer = 0, copyFailures As Integer = 0, transferToItunesFalures As Integer = 0
+        Dim transferredCount As Integer = 0, copiedTracksCount As Integer = 0, copyFailures As Integer = 0, transferToItunesFailures As Integer = 0
 
         DLG_TransferStatus.lbl_nowTransferring.Text = My.Resources.LocalizedResources.txtBusyStatusCalculatingTracksToCopy
         DLG_TransferStatus.updateTransferStatus()
@@ -312,7 +312,7 @@ Public Class AutoTransferMethods
                 If curTrack.isTransfered Then
                     TransferSongs.addPodTrackToItunes(curTrack, ipodSourceDevice)
                 Else
-                    transferToItunesFalures += 1
+                    transferToItunesFailures += 1
                 End If
 
                 transferredCount += 1 'Increment progress value.

@@ -22,13 +22,13 @@ Public Class DLG_TransferComplete
     ''' <summary>
     ''' Callers may be on any thread; the counts are stored first and then the show event is raised.
     ''' </summary>
-    Public Shared Sub showTransferCompleteMessage(theseSuccesses As Integer, theseFails As Integer, playlistAddtions As Integer)
+    Public Shared Sub showTransferCompleteMessage(theseSuccesses As Integer, theseFails As Integer, playlistAdditions As Integer)
 
         If _thisInstance Is Nothing Then _thisInstance = New DLG_TransferComplete
 
         _thisInstance.successes = theseSuccesses
         _thisInstance.fails = theseFails
-        _thisInstance.playlistAdds = playlistAddtions
+        _thisInstance.playlistAdds = playlistAdditions
 
         _thisInstance.raiseNeedsToShowEvent()
 

@@ -46,7 +46,7 @@ Public Class Utilities
 
   Public Shared Sub initiateGlobalVars()
     SplashScreen1.SplashScreenTextUpdate(My.Resources.LocalizedResources.txtInitializingItunesInterface)
-    initalizeItunesInterface()
+    initializeItunesInterface()
     ' This first call stores the path in settings and swallows any exception. The call below then
     ' returns the stored value.
     Try
@@ -57,7 +57,7 @@ Public Class Utilities
     GlobalVars.globalSummaryTabHandler.updateHardDiskCapacityInfo()
   End Sub
 
-  Private Shared Sub initalizeItunesInterface()
+  Private Shared Sub initializeItunesInterface()
     ' Loops until the COM object is created. Each failure shows the launch-failure dialog and
     ' tries again.
     While GlobalVars.iTApp Is Nothing
