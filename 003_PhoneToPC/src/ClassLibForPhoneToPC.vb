@@ -18,11 +18,11 @@ Public Class FileSystemWatcher
         If filesToCopyToPC Is Nothing Then
             Exit Sub
         End If
-        Dim iPhoneDir As String = targetDirForTransferFromIPhoneToPC, targetFile As String = "", targetForCopy As String
+        Dim targetDir As String = targetDirForTransferFromIPhoneToPC, targetFile As String = "", targetForCopy As String
         For copyFileIndex = 0 To filesToCopyToPC.Length - 1
             Dim sourceFile As String = filesToCopyToPC(copyFileIndex)
             targetFile = filesToCopyToPC(copyFileIndex).Substring(IO.Directory.GetParent(filesToCopyToPC(copyFileIndex)).ToString.Length)
-            targetForCopy = iPhoneDir & targetFile
+            targetForCopy = targetDir & targetFile
             Try
                 IO.File.Copy(sourceFile, targetForCopy)
                 If IO.File.Exists(targetForCopy) = False Then
@@ -42,11 +42,11 @@ Public Class FileSystemWatcher
                 P2PPhotoView.SharedInstance.lvThumbnails.Invoke(New copyLVSelectedFilesFromIPhoneToPCCallback(AddressOf copyLVSelectedFilesFromIPhoneToPC))
                 Exit Sub
             End If
-            Dim iPhoneDir As String = targetDirForTransferFromIPhoneToPC, targetFile As String
+            Dim targetDir As String = targetDirForTransferFromIPhoneToPC, targetFile As String
             For Each lvItem As ListViewItem In P2PPhotoView.SharedInstance.lvThumbnails.SelectedItems
                 Dim thumbImageData As PodImageData = lvItem.Tag, pictureToCopy As Image = thumbImageData.getImageForImageData(True)
 
-                targetFile = IO.Path.Combine(iPhoneDir, IO.Path.GetFileNameWithoutExtension(P2PPhotoView.getDestinationFileNameForImageData(thumbImageData, iPhoneDir)))
+                targetFile = IO.Path.Combine(targetDir, IO.Path.GetFileNameWithoutExtension(P2PPhotoView.getDestinationFileNameForImageData(thumbImageData, targetDir)))
                 targetFile &= ".jpg"
                 pictureToCopy.Save(targetFile, System.Drawing.Imaging.ImageFormat.Jpeg)
                 If IO.File.Exists(targetFile) = False Then

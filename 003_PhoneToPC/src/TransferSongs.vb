@@ -252,7 +252,7 @@ Public Class TransferSongs
         ' The 16 hex digits of the Persistent ID split into high and low 32-bit halves. For
         ' "0123456789ABCDEF" that gives 0x01234567 and 0x89ABCDEF, and the latter parses as a
         ' negative Integer. IDs shorter than 16 characters throw here.
-        Dim hiddenID As Integer = Integer.Parse(trackID.Substring(0, 8), NumberStyles.HexNumber)
+        Dim highID As Integer = Integer.Parse(trackID.Substring(0, 8), NumberStyles.HexNumber)
         Dim lowID As Integer = Integer.Parse(trackID.Substring(8, 8), NumberStyles.HexNumber)
         Dim thisIITTrack As IITTrack
         ' Retries for as long as the user picks Retry. Cancel sets the transfer-wide cancel flag
@@ -260,7 +260,7 @@ Public Class TransferSongs
         While True
             thisIITTrack = Nothing
             Try
-                thisIITTrack = CType(GlobalVars.iTApp, iTunesLib.IiTunes).LibraryPlaylist.Tracks.ItemByPersistentID(hiddenID, lowID)
+                thisIITTrack = CType(GlobalVars.iTApp, iTunesLib.IiTunes).LibraryPlaylist.Tracks.ItemByPersistentID(highID, lowID)
             Catch ex As System.Runtime.InteropServices.COMException
                 If MsgBox(My.Resources.LocalizedResources.txtTrackTransferErrorUnableToCommunicateWithItunes, MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then Continue While
                 DLG_TransferStatus.transferIsCancelled = True

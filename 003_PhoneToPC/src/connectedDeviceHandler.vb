@@ -118,10 +118,10 @@ Public Class ConnectedDeviceHandler
     ''' </summary>
     Public Sub parseAndLoadNewDevice(ByRef thisDevice As PodObject)
         BusyStatusIconHandler.startBusyStatusIndicatorWithText(My.Resources.LocalizedResources.txtBusyStatusLoadingIPodDatabases)
-        Dim newThread As New ParseAndLoadDevice
+        Dim deviceLoader As New ParseAndLoadDevice
         MPCrashReporter.LogViewer.LogEvent(1, "initializing parse thread")
-        newThread.thisDevice = thisDevice
-        Dim parseThread As New Thread(AddressOf newThread.startParseThread)
+        deviceLoader.thisDevice = thisDevice
+        Dim parseThread As New Thread(AddressOf deviceLoader.startParseThread)
         MPCrashReporter.LogViewer.LogEvent(1, "starting parse thread")
         parseThread.IsBackground = True
         parseThread.Start()

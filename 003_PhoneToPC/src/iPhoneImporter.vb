@@ -61,10 +61,10 @@ Public Class iPhoneImporter
         Dim sizeOfPlaylist As UInteger = idevice.iphoneObject.FileSize(pathOnDevice)
         Dim playlistVALUE As Byte() = idevice.iphoneObject.copyBytesFromDevice(pathOnDevice, 0, sizeOfPlaylist)
 
-        Dim rePlistLocationTemp As Byte() = Nothing
-        iphonebackupbrowser.BinaryPlist.bplist2xml(playlistVALUE, CInt(sizeOfPlaylist), rePlistLocationTemp, False)
+        Dim plistXml As Byte() = Nothing
+        iphonebackupbrowser.BinaryPlist.bplist2xml(playlistVALUE, CInt(sizeOfPlaylist), plistXml, False)
 
-        Dim StreamReader As New IO.StreamReader(New IO.MemoryStream(rePlistLocationTemp))
+        Dim StreamReader As New IO.StreamReader(New IO.MemoryStream(plistXml))
 
         Dim xmllib As xdict = xdict.open(StreamReader)
         If xmllib Is Nothing Then
