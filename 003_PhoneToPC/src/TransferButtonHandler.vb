@@ -173,7 +173,7 @@ Public Class TransferButtonHandler
             Try
                 If DLG_TransferStatus.ProgressBar1.Style = ProgressBarStyle.Continuous Then
                     'update the progresbar
-                    Dim progress As Double = CDbl(songTransfer.nowTransferingCount + 1) / Double.Parse(songTransfer.checkTrackList.Count)
+                    Dim progress As Double = (songTransfer.nowTransferingCount + 1) / songTransfer.checkTrackList.Count
                     ' Capping at 1 keeps Value from going past Maximum, which would throw.
                     progress = Math.Min(1, progress)
 

@@ -260,7 +260,7 @@ Public Class TransferSongs
         While True
             thisIITTrack = Nothing
             Try
-                thisIITTrack = CType(GlobalVars.iTApp, iTunesLib.IiTunes).LibraryPlaylist.Tracks.ItemByPersistentID(highID, lowID)
+                thisIITTrack = GlobalVars.iTApp.LibraryPlaylist.Tracks.ItemByPersistentID(highID, lowID)
             Catch ex As System.Runtime.InteropServices.COMException
                 If MsgBox(My.Resources.LocalizedResources.txtTrackTransferErrorUnableToCommunicateWithItunes, MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then Continue While
                 DLG_TransferStatus.transferIsCancelled = True
@@ -326,7 +326,7 @@ Public Class TransferSongs
         Try
 
             ' Add the actual file to iTunes Library.
-            Dim status As IITOperationStatus = CType(GlobalVars.iTApp, iTunesLib.IiTunes).LibraryPlaylist.AddFile(thisPodTrack.PCLocation)
+            Dim status As IITOperationStatus = GlobalVars.iTApp.LibraryPlaylist.AddFile(thisPodTrack.PCLocation)
             Dim trackCollection As IITTrackCollection
             Dim sleepCount As Integer = 0
 
@@ -558,7 +558,7 @@ Public Class TransferSongs
         Dim Playlists As IITPlaylistCollection = Nothing
         Dim existingPlaylist As IITPlaylist = Nothing
         Try
-            Playlists = CType(GlobalVars.iTApp, iTunesLib.IiTunes).LibrarySource.Playlists
+            Playlists = GlobalVars.iTApp.LibrarySource.Playlists
             ' Any lookup failure is treated as not found and a new playlist is created. If
             ' creation fails, a message is shown and Nothing is returned.
             existingPlaylist = Playlists.ItemByName(playlistName)
@@ -567,7 +567,7 @@ Public Class TransferSongs
         End Try
         Try
             If existingPlaylist Is Nothing Then
-                existingPlaylist = DirectCast(GlobalVars.iTApp, iTunesLib.IiTunes).CreatePlaylist(playlistName)
+                existingPlaylist = GlobalVars.iTApp.CreatePlaylist(playlistName)
             End If
         Catch ex As Exception
             MsgBox(String.Format(My.Resources.LocalizedResources.txtTransferTracksErrorCreatingPlaylistInItunes, ex.ToString))
