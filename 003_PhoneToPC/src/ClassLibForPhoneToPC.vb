@@ -239,11 +239,10 @@ Public Class PodMusicTrackComparer
     Public m_SortOrder As SortOrder
     Public Function Compare(ByVal x As PodMusicTrack, ByVal y As PodMusicTrack) As Integer Implements IComparer(Of PodMusicTrack).Compare
 
-        Dim tX As PodMusicTrack = x, tY As PodMusicTrack = y
         Dim retVal As Integer
 
-        Dim rowItemA As Object = CallByName(tX, PropertyName, CallType.Get)
-        Dim rowItemB As Object = CallByName(tY, PropertyName, CallType.Get)
+        Dim rowItemA As Object = CallByName(x, PropertyName, CallType.Get)
+        Dim rowItemB As Object = CallByName(y, PropertyName, CallType.Get)
         retVal = rowItemA.CompareTo(rowItemB)
 
         If m_SortOrder = SortOrder.Descending Then

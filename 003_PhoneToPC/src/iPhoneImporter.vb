@@ -56,8 +56,6 @@ Public Class iPhoneImporter
     ''' did not parse.
     ''' </summary>
     Public Shared Function readPlaylistToDictionary(ByVal pathOnDevice As String, ByRef idevice As PodObject) As Dictionary(Of String, Object)
-        Dim jhandler As New Dictionary(Of String, Object)
-
         Dim sizeOfPlaylist As UInteger = idevice.iphoneObject.FileSize(pathOnDevice)
         Dim playlistVALUE As Byte() = idevice.iphoneObject.copyBytesFromDevice(pathOnDevice, 0, sizeOfPlaylist)
 
@@ -70,9 +68,7 @@ Public Class iPhoneImporter
         If xmllib Is Nothing Then
             Return Nothing
         End If
-        jhandler = xmllib.toDictionary()
-
-        Return jhandler
+        Return xmllib.toDictionary()
     End Function
 
 End Class
