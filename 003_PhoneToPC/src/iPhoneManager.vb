@@ -11,23 +11,23 @@ Public Class iPhoneManager
     End Sub
 
     Private Sub iPhoneConnectedHandler(sender As Object, args As IDeviceLibrary.ConnectEventArgs)
-        Dim thissockett As New IDeviceLibrary.IDIDevice
-        If thissockett.ConnectToPhone(args, False) Then
+        Dim iphoneDevice As New IDeviceLibrary.IDIDevice
+        If iphoneDevice.ConnectToPhone(args, False) Then
             Dim idev As New PodObject
             idev.isIPhone = True
 
             ' Probe order matters: a phone holding MediaLibrary.sqlitedb is typed SQLite even if
             ' Library.itdb also exists. With neither, iTunesDB is assumed without a check.
-            If thissockett.Exists("/iTunes_Control/iTunes/MediaLibrary.sqlitedb", "com.apple.afc") Then
+            If iphoneDevice.Exists("/iTunes_Control/iTunes/MediaLibrary.sqlitedb", "com.apple.afc") Then
                 idev.MediaDatabaseType = P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite
-            ElseIf thissockett.Exists("/iTunes_Control/iTunes/iTunes Library.itlp/Library.itdb", "com.apple.afc") Then
+            ElseIf iphoneDevice.Exists("/iTunes_Control/iTunes/iTunes Library.itlp/Library.itdb", "com.apple.afc") Then
                 idev.MediaDatabaseType = P2PDATABASETYPE.P2PDATABASETYPE_iTunesLibraryItlp
             Else
                 idev.MediaDatabaseType = P2PDATABASETYPE.P2PDATABASETYPE_iTunesDB
             End If
 
-            idev.iphoneObject = thissockett
-            idev.DeviceName = thissockett.deviceName
+            idev.iphoneObject = iphoneDevice
+            idev.DeviceName = iphoneDevice.deviceName
             ' A fresh GUID per connect, so a reconnected phone gets a new id.
             idev.ipodGuid = Guid.NewGuid.ToString
             connectedDevices.Add(idev)
@@ -41,11 +41,11 @@ Public Class iPhoneManager
     ''' </summary>
     Private Sub iPhoneDisconnectedHandler(sender As Object, args As IDeviceLibrary.ConnectEventArgs)
         Dim iPhoneObjectF As PodObject = Nothing
-        For Each thissocket As PodObject In connectedDevices
-            If thissocket.isIPhone Then
-                If thissocket.iphoneObject.eventArgsContainDeviceHandle(args) = True Then
-                    iPhoneObjectF = thissocket
-                    If ConnectedDeviceHandler.SharedInstance.SelectedDevice IsNot Nothing AndAlso thissocket.Equals(ConnectedDeviceHandler.SharedInstance.SelectedDevice) Then
+        For Each thisDevice As PodObject In connectedDevices
+            If thisDevice.isIPhone Then
+                If thisDevice.iphoneObject.eventArgsContainDeviceHandle(args) = True Then
+                    iPhoneObjectF = thisDevice
+                    If ConnectedDeviceHandler.SharedInstance.SelectedDevice IsNot Nothing AndAlso thisDevice.Equals(ConnectedDeviceHandler.SharedInstance.SelectedDevice) Then
                         Try
                             ' Errors clearing the view are ignored so removal still proceeds.
                             P2PMediaView.SharedInstance.clearSongTracks()
