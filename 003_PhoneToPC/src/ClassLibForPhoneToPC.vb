@@ -18,11 +18,11 @@ Public Class FileSystemWatcher
         If filesToCopyToPC Is Nothing Then
             Exit Sub
         End If
-        Dim iPhoneDir As String = targetDirForTransferFromIPhoneToPC, targetFile As String = "", targetForCopy As String
+        Dim targetDir As String = targetDirForTransferFromIPhoneToPC, targetFile As String = "", targetForCopy As String
         For copyFileIndex = 0 To filesToCopyToPC.Length - 1
             Dim sourceFile As String = filesToCopyToPC(copyFileIndex)
             targetFile = filesToCopyToPC(copyFileIndex).Substring(IO.Directory.GetParent(filesToCopyToPC(copyFileIndex)).ToString.Length)
-            targetForCopy = iPhoneDir & targetFile
+            targetForCopy = targetDir & targetFile
             Try
                 IO.File.Copy(sourceFile, targetForCopy)
                 If IO.File.Exists(targetForCopy) = False Then
@@ -42,11 +42,11 @@ Public Class FileSystemWatcher
                 P2PPhotoView.SharedInstance.lvThumbnails.Invoke(New copyLVSelectedFilesFromIPhoneToPCCallback(AddressOf copyLVSelectedFilesFromIPhoneToPC))
                 Exit Sub
             End If
-            Dim iPhoneDir As String = targetDirForTransferFromIPhoneToPC, targetFile As String
+            Dim targetDir As String = targetDirForTransferFromIPhoneToPC, targetFile As String
             For Each lvItem As ListViewItem In P2PPhotoView.SharedInstance.lvThumbnails.SelectedItems
                 Dim thumbImageData As PodImageData = lvItem.Tag, pictureToCopy As Image = thumbImageData.getImageForImageData(True)
 
-                targetFile = IO.Path.Combine(iPhoneDir, IO.Path.GetFileNameWithoutExtension(P2PPhotoView.getDestinationFileNameForImageData(thumbImageData, iPhoneDir)))
+                targetFile = IO.Path.Combine(targetDir, IO.Path.GetFileNameWithoutExtension(P2PPhotoView.getDestinationFileNameForImageData(thumbImageData, targetDir)))
                 targetFile &= ".jpg"
                 pictureToCopy.Save(targetFile, System.Drawing.Imaging.ImageFormat.Jpeg)
                 If IO.File.Exists(targetFile) = False Then
@@ -218,7 +218,7 @@ Public Class ListViewComparer
     End Function
 End Class
 
-Public Class PodMuiscTrackComparer
+Public Class PodMusicTrackComparer
     Implements IComparer(Of PodMusicTrack)
 
     Private _propertyName As String
@@ -239,11 +239,10 @@ Public Class PodMuiscTrackComparer
     Public m_SortOrder As SortOrder
     Public Function Compare(ByVal x As PodMusicTrack, ByVal y As PodMusicTrack) As Integer Implements IComparer(Of PodMusicTrack).Compare
 
-        Dim tX As PodMusicTrack = x, tY As PodMusicTrack = y
         Dim retVal As Integer
 
-        Dim rowItemA As Object = CallByName(tX, PropertyName, CallType.Get)
-        Dim rowItemB As Object = CallByName(tY, PropertyName, CallType.Get)
+        Dim rowItemA As Object = CallByName(x, PropertyName, CallType.Get)
+        Dim rowItemB As Object = CallByName(y, PropertyName, CallType.Get)
         retVal = rowItemA.CompareTo(rowItemB)
 
         If m_SortOrder = SortOrder.Descending Then
@@ -270,7 +269,7 @@ Public Class AutoTransferMethods
         autoCopyThread.Start()
     End Sub
     Sub AutoCopyThreadStart()
-        Dim transferredCount As Integer = 0, copiedTracksCount As Integer = 0, copyFailures As Integer = 0, transferToItunesFalures As Integer = 0
+        Dim transferredCount As Integer = 0, copiedTracksCount As Integer = 0, copyFailures As Integer = 0, transferToItunesFailures As Integer = 0
 
         DLG_TransferStatus.lbl_nowTransferring.Text = My.Resources.LocalizedResources.txtBusyStatusCalculatingTracksToCopy
         DLG_TransferStatus.updateTransferStatus()
@@ -287,7 +286,7 @@ Public Class AutoTransferMethods
 
         Dim ToCopy As New TransferSongs
         For Each curTrack As PodMusicTrack In ipodSourceDevice.musicLib
-            If DLG_TransferStatus.trnasferIsCancelled = True Then Exit For
+            If DLG_TransferStatus.transferIsCancelled = True Then Exit For
             If curTrack.PCLocation Is Nothing Then
                 DLG_TransferStatus.transferStatusMessage = String.Format("{0} - {1}" & vbNewLine & "{2}", curTrack.Artist, curTrack.Name, My.Resources.LocalizedResources.txtBusyStatusCopyingToComputer)
                 DLG_TransferStatus.updateTransferStatus()
@@ -304,7 +303,7 @@ Public Class AutoTransferMethods
         Next
 
         For Each curTrack As PodMusicTrack In ipodSourceDevice.musicLib
-            If DLG_TransferStatus.trnasferIsCancelled = True Then Exit For
+            If DLG_TransferStatus.transferIsCancelled = True Then Exit For
             If curTrack.PCLocation IsNot Nothing Then
                 DLG_TransferStatus.transferStatusMessage = String.Format("{0} - {1}" & vbNewLine & "{2}", curTrack.Artist, curTrack.Name, My.Resources.LocalizedResources.txtBusyStatusImportingToItunes)
                 DLG_TransferStatus.updateTransferStatus()
@@ -312,7 +311,7 @@ Public Class AutoTransferMethods
                 If curTrack.isTransfered Then
                     TransferSongs.addPodTrackToItunes(curTrack, ipodSourceDevice)
                 Else
-                    transferToItunesFalures += 1
+                    transferToItunesFailures += 1
                 End If
 
                 transferredCount += 1 'Increment progress value.
@@ -322,7 +321,7 @@ Public Class AutoTransferMethods
 
         Dim tracksInTransferredPlaylists As Integer = 0
         For Each myPodPlaylist As PodPlaylist In playlistsToCopy
-            If DLG_TransferStatus.trnasferIsCancelled = True Then Exit For
+            If DLG_TransferStatus.transferIsCancelled = True Then Exit For
             Dim newPlaylist As iTunesLib.IITPlaylist = TransferSongs.getTargetIITPlaylist(myPodPlaylist.Name)
             transferredCount = 0
             DLG_TransferStatus.currentTransferValue = 0

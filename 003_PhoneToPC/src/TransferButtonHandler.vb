@@ -117,7 +117,7 @@ Public Class TransferButtonHandler
             'Close the progress dialog
             DLG_TransferStatus.closeTransferStatus()
 
-            GlobalVars.globalPlaylistTableHanlder.lv_playlists.Enabled = True
+            GlobalVars.globalPlaylistTableHandler.lv_playlists.Enabled = True
 
             'destroy the songTransfer instance
             songTransfer = Nothing
@@ -154,7 +154,7 @@ Public Class TransferButtonHandler
             Catch ex As Exception
                 ' A failed display update marks the transfer as cancelled rather than letting it
                 ' continue silently.
-                DLG_TransferStatus.trnasferIsCancelled = True
+                DLG_TransferStatus.transferIsCancelled = True
                 MsgBox(My.Resources.LocalizedResources.txtTransferButtonErrorUpdatingTrack)
             End Try
 
@@ -173,7 +173,7 @@ Public Class TransferButtonHandler
             Try
                 If DLG_TransferStatus.ProgressBar1.Style = ProgressBarStyle.Continuous Then
                     'update the progresbar
-                    Dim progress As Double = CDbl(songTransfer.nowTransferingCount + 1) / Double.Parse(songTransfer.checkTrackList.Count)
+                    Dim progress As Double = (songTransfer.nowTransferingCount + 1) / songTransfer.checkTrackList.Count
                     ' Capping at 1 keeps Value from going past Maximum, which would throw.
                     progress = Math.Min(1, progress)
 

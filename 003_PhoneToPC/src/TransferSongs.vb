@@ -252,7 +252,7 @@ Public Class TransferSongs
         ' The 16 hex digits of the Persistent ID split into high and low 32-bit halves. For
         ' "0123456789ABCDEF" that gives 0x01234567 and 0x89ABCDEF, and the latter parses as a
         ' negative Integer. IDs shorter than 16 characters throw here.
-        Dim hiddenID As Integer = Integer.Parse(trackID.Substring(0, 8), NumberStyles.HexNumber)
+        Dim highID As Integer = Integer.Parse(trackID.Substring(0, 8), NumberStyles.HexNumber)
         Dim lowID As Integer = Integer.Parse(trackID.Substring(8, 8), NumberStyles.HexNumber)
         Dim thisIITTrack As IITTrack
         ' Retries for as long as the user picks Retry. Cancel sets the transfer-wide cancel flag
@@ -260,10 +260,10 @@ Public Class TransferSongs
         While True
             thisIITTrack = Nothing
             Try
-                thisIITTrack = CType(GlobalVars.iTApp, iTunesLib.IiTunes).LibraryPlaylist.Tracks.ItemByPersistentID(hiddenID, lowID)
+                thisIITTrack = GlobalVars.iTApp.LibraryPlaylist.Tracks.ItemByPersistentID(highID, lowID)
             Catch ex As System.Runtime.InteropServices.COMException
                 If MsgBox(My.Resources.LocalizedResources.txtTrackTransferErrorUnableToCommunicateWithItunes, MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then Continue While
-                DLG_TransferStatus.trnasferIsCancelled = True
+                DLG_TransferStatus.transferIsCancelled = True
             End Try
             Exit While
         End While
@@ -326,7 +326,7 @@ Public Class TransferSongs
         Try
 
             ' Add the actual file to iTunes Library.
-            Dim status As IITOperationStatus = CType(GlobalVars.iTApp, iTunesLib.IiTunes).LibraryPlaylist.AddFile(thisPodTrack.PCLocation)
+            Dim status As IITOperationStatus = GlobalVars.iTApp.LibraryPlaylist.AddFile(thisPodTrack.PCLocation)
             Dim trackCollection As IITTrackCollection
             Dim sleepCount As Integer = 0
 
@@ -472,7 +472,7 @@ Public Class TransferSongs
         For Each podTrack As PodMusicTrack In checkTrackList
             ' Cancel is seen only between tracks; a track that has started finishes copy, import
             ' and playlist steps.
-            If DLG_TransferStatus.trnasferIsCancelled Then
+            If DLG_TransferStatus.transferIsCancelled Then
                 LogEvent(4, "Transferring cancelled")
                 Exit For
             End If
@@ -542,10 +542,10 @@ Public Class TransferSongs
     Public Delegate Sub enablePlaylistListviewCallback()
     Public Sub enablePlaylistListview()
         ' The worker thread calls this, so it re-enters itself on the control's UI thread.
-        If GlobalVars.globalPlaylistTableHanlder.lv_playlists.InvokeRequired Then
-            GlobalVars.globalPlaylistTableHanlder.lv_playlists.Invoke(New enablePlaylistListviewCallback(AddressOf enablePlaylistListview))
+        If GlobalVars.globalPlaylistTableHandler.lv_playlists.InvokeRequired Then
+            GlobalVars.globalPlaylistTableHandler.lv_playlists.Invoke(New enablePlaylistListviewCallback(AddressOf enablePlaylistListview))
         Else
-            GlobalVars.globalPlaylistTableHanlder.lv_playlists.Enabled = True
+            GlobalVars.globalPlaylistTableHandler.lv_playlists.Enabled = True
         End If
     End Sub
 
@@ -558,7 +558,7 @@ Public Class TransferSongs
         Dim Playlists As IITPlaylistCollection = Nothing
         Dim existingPlaylist As IITPlaylist = Nothing
         Try
-            Playlists = CType(GlobalVars.iTApp, iTunesLib.IiTunes).LibrarySource.Playlists
+            Playlists = GlobalVars.iTApp.LibrarySource.Playlists
             ' Any lookup failure is treated as not found and a new playlist is created. If
             ' creation fails, a message is shown and Nothing is returned.
             existingPlaylist = Playlists.ItemByName(playlistName)
@@ -567,7 +567,7 @@ Public Class TransferSongs
         End Try
         Try
             If existingPlaylist Is Nothing Then
-                existingPlaylist = DirectCast(GlobalVars.iTApp, iTunesLib.IiTunes).CreatePlaylist(playlistName)
+                existingPlaylist = GlobalVars.iTApp.CreatePlaylist(playlistName)
             End If
         Catch ex As Exception
             MsgBox(String.Format(My.Resources.LocalizedResources.txtTransferTracksErrorCreatingPlaylistInItunes, ex.ToString))
@@ -614,7 +614,7 @@ Public Class TransferSongs
 
         My.Forms.DLG_TransferStatus.ProgressBar1.Value = 0
         ' Re-enabled by enablePlaylistListview when the worker finishes.
-        GlobalVars.globalPlaylistTableHanlder.lv_playlists.Enabled = False
+        GlobalVars.globalPlaylistTableHandler.lv_playlists.Enabled = False
         My.Forms.P2PMainView.tabCtrl_MainTabControl.SelectTab(My.Forms.P2PMainView.tab_Songs)
 
         ' Init the list of tracks to be transfered.

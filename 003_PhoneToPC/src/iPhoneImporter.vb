@@ -56,23 +56,19 @@ Public Class iPhoneImporter
     ''' did not parse.
     ''' </summary>
     Public Shared Function readPlaylistToDictionary(ByVal pathOnDevice As String, ByRef idevice As PodObject) As Dictionary(Of String, Object)
-        Dim jhandler As New Dictionary(Of String, Object)
-
         Dim sizeOfPlaylist As UInteger = idevice.iphoneObject.FileSize(pathOnDevice)
         Dim playlistVALUE As Byte() = idevice.iphoneObject.copyBytesFromDevice(pathOnDevice, 0, sizeOfPlaylist)
 
-        Dim rePlistLocationTemp As Byte() = Nothing
-        iphonebackupbrowser.BinaryPlist.bplist2xml(playlistVALUE, CInt(sizeOfPlaylist), rePlistLocationTemp, False)
+        Dim plistXml As Byte() = Nothing
+        iphonebackupbrowser.BinaryPlist.bplist2xml(playlistVALUE, CInt(sizeOfPlaylist), plistXml, False)
 
-        Dim StreamReader As New IO.StreamReader(New IO.MemoryStream(rePlistLocationTemp))
+        Dim StreamReader As New IO.StreamReader(New IO.MemoryStream(plistXml))
 
         Dim xmllib As xdict = xdict.open(StreamReader)
         If xmllib Is Nothing Then
             Return Nothing
         End If
-        jhandler = xmllib.toDictionary()
-
-        Return jhandler
+        Return xmllib.toDictionary()
     End Function
 
 End Class
