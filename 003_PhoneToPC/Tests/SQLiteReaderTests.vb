@@ -117,7 +117,7 @@ Public Class SQLiteReaderTests
         File.WriteAllBytes(DevicePath("iTunes_Control/Artwork/F1055_1.ithmb"), Enumerable.Repeat(New Byte() {&H1F, &H80}, 64).SelectMany(Function(b) b).ToArray())
         Dim phone As New PodObject With {.isIPhone = True, .iphoneObject = ConnectedDevice(), .MediaDatabaseType = P2PDATABASETYPE.P2PDATABASETYPE_iTunesDB}
         Dim scanner As New DBScanner, artwork As New ArtworkDBParser, done As New AutoResetEvent(False)
-        AddHandler scanner.iTunesDBPraseComplete, Sub() done.Set()
+        AddHandler scanner.iTunesDBParseComplete, Sub() done.Set()
         AddHandler artwork.artworkDBScanComplete, Sub() done.Set()
         scanner.parseITunesDB(phone)
         Assert.True(done.WaitOne(10000))

@@ -31,7 +31,7 @@ Public Class DBScanner
    ''' Occurs when the iTunesDB is finished being processed. Updates are available immediately.
    ''' </summary>
    ''' <remarks></remarks>
-   Public Event iTunesDBPraseComplete()
+   Public Event iTunesDBParseComplete()
 
    ''' <summary>
    ''' Reads the section of the iTunesDB that is a sequence of bytes and converts it to a unicode string
@@ -330,7 +330,7 @@ Public Class DBScanner
    ''' <remarks>Thread in this function executes parseITunesDBThreadStart()</remarks>
    Public Sub parseITunesDB(ByRef thisIPodObj As PodObject)
       ' The worker thread reads the device from this field. A second call before
-      ' iTunesDBPraseComplete fires would switch the device under the running parse.
+      ' iTunesDBParseComplete fires would switch the device under the running parse.
       thisDevice = thisIPodObj
       Dim iTunesDBThread As New System.Threading.Thread(AddressOf parseITunesDBThreadStart)
       ' The worker creates Windows Forms objects and may show a message box, so it gets a
@@ -338,7 +338,7 @@ Public Class DBScanner
       iTunesDBThread.SetApartmentState(Threading.ApartmentState.STA)
       iTunesDBThread.Name = "parseITunesDBThreadStart"
       ' Returns at once; the device's tracks and playlists are filled in only when
-      ' iTunesDBPraseComplete is raised.
+      ' iTunesDBParseComplete is raised.
       iTunesDBThread.Start()
    End Sub
 
@@ -425,6 +425,6 @@ Public Class DBScanner
 
       ' Raised on the worker thread, also after a parse error has been reported. Handlers must
       ' check what was filled in and marshal to the UI thread before touching controls.
-      RaiseEvent iTunesDBPraseComplete()
+      RaiseEvent iTunesDBParseComplete()
    End Sub
 End Class

@@ -55,7 +55,7 @@ Public Class ParseAndLoadDevice
     ''' Handles whichever track parser was started. The local-existence check runs before the load
     ''' is counted.
     ''' </summary>
-    Private Sub trackDBFinishedParse() Handles ios5MediaLibraryParser.iOS5MediaLibParseComplete, sqlDBParser.SQLite3ParseComplete, itunesDBParser.iTunesDBPraseComplete
+    Private Sub trackDBFinishedParse() Handles ios5MediaLibraryParser.iOS5MediaLibParseComplete, sqlDBParser.SQLite3ParseComplete, itunesDBParser.iTunesDBParseComplete
         If My.Settings.checkItunesForExistingTracks Then
             Dim itunesExistTracksChecker As New iTunesXMLreader
             itunesExistTracksChecker.setTracksExistLocally(thisDevice)
