@@ -270,8 +270,8 @@ Public Class ArtworkDBParser
         tempPodImageData.originalDate = epochDate_OriginalDate.AddSeconds(originalDateSeconds)
 
         Dim epochDate_DigitizedDate As New DateTime(1904, 1, 1, 0, 0, 0, 0)
-        Dim digitaizedDateSeconds As UInt32 = photoDB_ByteStream.ReadUInt32
-        tempPodImageData.digitaizedDate = epochDate_DigitizedDate.AddSeconds(digitaizedDateSeconds)
+        Dim digitizedDateSeconds As UInt32 = photoDB_ByteStream.ReadUInt32
+        tempPodImageData.digitizedDate = epochDate_DigitizedDate.AddSeconds(digitizedDateSeconds)
 
         Dim sizeOfOriginalImageInBytes As UInt32 = photoDB_ByteStream.ReadUInt32
         tempPodImageData.sizeOfOriginal = sizeOfOriginalImageInBytes

@@ -138,7 +138,7 @@ Public Class PhotoDBParser
 		' Dates are stored as unsigned seconds since 1 Jan 1904. For example, 86400 gives 2 Jan
 		' 1904.
 		thisImage.originalDate = New Date(1904, 1, 1, 0, 0, 0, 0).AddSeconds(photoDB_ByteStream.ReadUInt32)
-		thisImage.digitaizedDate = New Date(1904, 1, 1, 0, 0, 0, 0).AddSeconds(photoDB_ByteStream.ReadUInt32)
+		thisImage.digitizedDate = New Date(1904, 1, 1, 0, 0, 0, 0).AddSeconds(photoDB_ByteStream.ReadUInt32)
 		thisImage.sizeOfOriginal = photoDB_ByteStream.ReadUInt32
 		' The fields read above take 52 bytes (4-char tag, six UInt32, one UInt64, five UInt32).
 		' The rest of the declared header is skipped.

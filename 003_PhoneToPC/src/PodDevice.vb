@@ -23,7 +23,7 @@ Public Class PodArtwork
     Public idNum As Int32
     Public rating As Int32
     Public originalDate As DateTime
-    Public digitaizedDate As DateTime
+    Public digitizedDate As DateTime
     Public sizeOfOriginal As UInt32
     Public subDatas() As PodSubImageData
     Public songID As Int64

@@ -12,7 +12,7 @@ Public Class PodImageData
     Public idNum As Integer
     Public rating As Integer
     Public originalDate As DateTime
-    Public digitaizedDate As DateTime
+    Public digitizedDate As DateTime
     Public sizeOfOriginal As UInt32
     Public subDatas() As PodSubImageData
     Public listviewIndex As Integer
