@@ -120,7 +120,7 @@ Public Class ITunesPlaylist
     Public ITunesTrackIDs As New ArrayList()
     Public Name As String
     Public isSmartPlaylist As Boolean = False
-    Public PersisentID As String = ""
+    Public PersistentID As String = ""
     Public isMaster As Boolean = False
     Public isNewPlaylist As Boolean = False
 
@@ -157,7 +157,7 @@ Public Class iTunesTrack
     Public isProtected As Boolean = False
     Public isPurchased As Boolean = False
     Public sortAlbumArtist As String
-    Public sortArtst As String
+    Public sortArtist As String
     Public sortName As String
     Public year As String = ""
     Public trackID As Int32 = 0
