@@ -63,7 +63,7 @@ Public Class PodSubImageData
     ''' 32-bit ones included, falls back to 2. A 100x100 Format24bppRgb image takes 100*100*3 =
     ''' 30000 bytes.
     ''' </summary>
-    Public Shared Function pixelsForPixelFormat(pf As System.Drawing.Imaging.PixelFormat) As Integer
+    Public Shared Function bytesPerPixelForPixelFormat(pf As System.Drawing.Imaging.PixelFormat) As Integer
         Select Case pf
             Case System.Drawing.Imaging.PixelFormat.Format16bppArgb1555, _
                  System.Drawing.Imaging.PixelFormat.Format16bppRgb565, _

@@ -283,11 +283,11 @@ Public Class PodImageData
         Dim bmpData As System.Drawing.Imaging.BitmapData = bmp.LockBits(bmpRect, Imaging.ImageLockMode.ReadWrite, pformat)
 
         Dim sourceImageLength As ULong = CULng(iThumbData.Length)
-        Dim pixelWidth As Integer = PodSubImageData.pixelsForPixelFormat(pformat)
+        Dim bytesPerPixel As Integer = PodSubImageData.bytesPerPixelForPixelFormat(pformat)
 
         ' The copy is capped so it never exceeds the bitmap size. For example, 120×90 at 2
         ' gives at most 21,600 bytes even if more data came back.
-        sourceImageLength = CULng(Math.Min(CInt(bmpRect.Height * bmpRect.Width * pixelWidth), iThumbData.Length))
+        sourceImageLength = CULng(Math.Min(bmpRect.Height * bmpRect.Width * bytesPerPixel, iThumbData.Length))
         Try
             Marshal.Copy(iThumbData, 0, bmpData.Scan0, CInt(sourceImageLength))
         Catch ex As Exception
