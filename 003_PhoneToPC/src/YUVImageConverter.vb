@@ -5,7 +5,7 @@ Public Class YUVImageConverter
     Public Shared Function convertBytesIfNeeded(ByRef rawByteArrays() As Byte, height As Integer, width As Integer, ByVal correlationID As Integer) As Byte()
         Select Case correlationID
             Case 1067
-                Return YV12toRGP(width, height, rawByteArrays)
+                Return YV12toRGB(width, height, rawByteArrays)
             Case 1019, 1020
                 Return Yuy2toRgb(width, height, rawByteArrays)
             Case Else
@@ -33,7 +33,7 @@ Public Class YUVImageConverter
         Return w
     End Function
 
-    Private Shared Function YV12toRGP(width As Integer, height As Integer, ByRef rawByteArrays() As Byte) As Byte()
+    Private Shared Function YV12toRGB(width As Integer, height As Integer, ByRef rawByteArrays() As Byte) As Byte()
         Dim jpgByteArray As Byte()
 
         Try
