@@ -371,7 +371,7 @@ Public Class ArtworkDBParser
             readMHOD()
 
         Catch ex As Exception
-            LogViewer.LogEvent(1, "Exception! Unable to parse mhni structure.")
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "Exception! Unable to parse mhni structure.")
         End Try
 
     End Sub
@@ -510,7 +510,7 @@ Public Class ArtworkDBParser
 
     Public Sub parseAlbumArtThreadStart()
 
-        LogViewer.LogEvent(1, "***Started Album Art DB Parse******")
+        LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "***Started Album Art DB Parse******")
         Try
             Dim strPhotoDbFile As String
 
@@ -566,9 +566,9 @@ Public Class ArtworkDBParser
             End If
 
         Catch ex As Exception
-            LogViewer.LogEvent(1, "artworkParse Issue #2: " & ex.ToString)
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "artworkParse Issue #2: " & ex.ToString)
         End Try
-        LogViewer.LogEvent(1, "***Finished Album Art DB Parse******")
+        LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "***Finished Album Art DB Parse******")
 
         'fire event
         RaiseEvent artworkDBScanComplete()

@@ -198,7 +198,7 @@ Public Class PodImageData
                 Return smallImg
             Catch ex As Exception
                 ' Errors are logged and the method falls through to the database sub-images.
-                LogViewer.LogEvent(4, ex.ToString)
+                LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, ex.ToString)
             End Try
         End If
 
@@ -291,7 +291,7 @@ Public Class PodImageData
         Try
             Marshal.Copy(iThumbData, 0, bmpData.Scan0, CInt(sourceImageLength))
         Catch ex As Exception
-            LogViewer.LogEvent(4, "Error! Unable to load image.")
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, "Error! Unable to load image.")
             ' Unlock before returning so the bitmap is not left locked.
             bmp.UnlockBits(bmpData)
             'If it fails, something is really wrong...
