@@ -370,16 +370,16 @@ Public Class DBScanner
          itemList = New ListViewGroup
 
          Dim tempString As New String(iTunesDBfile.ReadChars(4))
-         Dim tempInt32 As UInt32 = iTunesDBfile.ReadUInt32
+         Dim dbLenOfHeader As UInt32 = iTunesDBfile.ReadUInt32
          Dim dbFileLength As UInt32 = iTunesDBfile.ReadUInt32
          iTunesDBfile.ReadBytes(8)
          Dim numberOfsections As UInt32 = iTunesDBfile.ReadUInt32
          ' The fixed header fields read above take 24 bytes; the rest of the file header is
          ' skipped.
-         skipBytes(tempInt32 - 24)
+         skipBytes(dbLenOfHeader - 24)
 
          'read through each musicLib section.
-         For sectionNumer As Long = 0 To numberOfsections - 1
+         For sectionNumber As Long = 0 To numberOfsections - 1
             Dim sectionHeader As String = New String(iTunesDBfile.ReadChars(4))
             Dim sectionLenOfHeader As UInt32 = iTunesDBfile.ReadUInt32
             Dim sectionLenOfEntry As UInt32 = iTunesDBfile.ReadUInt32
@@ -391,21 +391,21 @@ Public Class DBScanner
             ' end, so each parser must leave the reader exactly there.
             Select Case sectionType
                Case 1
-                  Dim playlistSectionHeader As String = New String(iTunesDBfile.ReadChars(4))
-                  Dim sectionNumOfTracks As UInt32 = iTunesDBfile.ReadUInt32
+                  Dim trackListHeader As String = New String(iTunesDBfile.ReadChars(4))
+                  Dim trackListLenOfHeader As UInt32 = iTunesDBfile.ReadUInt32
                   Dim sectionTrackCount As UInt32 = iTunesDBfile.ReadUInt32
                   'skip the header
-                  skipBytes(sectionNumOfTracks - 12)
+                  skipBytes(trackListLenOfHeader - 12)
                   ' The second field of the list header is used as its length. After the 12 bytes
                   ' already read, the rest is skipped so the track parser starts at the first
                   ' track record.
                   find_lib_mhits(sectionTrackCount)
                Case 2
                   Dim playlistsection As String = New String(iTunesDBfile.ReadChars(4))
-                  Dim sectionNumOfPlaylists As UInt32 = iTunesDBfile.ReadUInt32
+                  Dim playlistListLenOfHeader As UInt32 = iTunesDBfile.ReadUInt32
                   Dim sectionPlaylistCount As UInt32 = iTunesDBfile.ReadUInt32
                   'skip the header
-                  skipBytes(sectionNumOfPlaylists - 12)
+                  skipBytes(playlistListLenOfHeader - 12)
                   ' Same layout as the track list header, leading into the first playlist record.
                   find_playlists(sectionPlaylistCount)
                Case Else
