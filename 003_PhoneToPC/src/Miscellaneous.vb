@@ -388,17 +388,17 @@ Public Class ArtworkDBParser
 
         headerIdentifier = photoDB_ByteStream.ReadChars(4)
         headerLength = photoDB_ByteStream.ReadUInt32
-        Dim MHLA_HowAlbumsExist As UInt32 = photoDB_ByteStream.ReadUInt32()
+        Dim MHLA_HowManyAlbumsExist As UInt32 = photoDB_ByteStream.ReadUInt32()
 
         'Jump to the end of the header
-        ReDim thisPod.podArtworkAlbums(MHLA_HowAlbumsExist)
+        ReDim thisPod.podArtworkAlbums(MHLA_HowManyAlbumsExist)
         photoDB_ByteStream.ReadBytes(headerLength - 12)
 
         'Foundation header, ie has to occur and only the mhii's will actually contain the relevant bits
-        For storeFirstDeviceAlbumArtCount As Int64 = 0 To MHLA_HowAlbumsExist - 1
+        For albumCount As Int64 = 0 To MHLA_HowManyAlbumsExist - 1
             tempAlbumInfo = New PodImageAlbum
             readMHBA()
-            thisPod.podArtworkAlbums(storeFirstDeviceAlbumArtCount) = tempAlbumInfo
+            thisPod.podArtworkAlbums(albumCount) = tempAlbumInfo
         Next
 
     End Sub

@@ -260,10 +260,10 @@ Public Class PhotoDBParser
 		' UInt16, two UInt32).
 		skipBytes(CInt(mhniHeaderLength - 44))
 
-		Dim pdbib As PhotoDbMhodData = readMHOD()
+		Dim mhodData As PhotoDbMhodData = readMHOD()
 		' An MHNI must be followed by a string MHOD holding its file reference. Any other type
 		' throws, and the whole parse stops in the caller's Catch.
-		If pdbib.mhodTypeIsStringData Then thisSubImg.dataString = pdbib.strVal Else Throw New ApplicationException("Unexpected value in Photo database.  MHNI encountered unexpected MHOD type.")
+		If mhodData.mhodTypeIsStringData Then thisSubImg.dataString = mhodData.strVal Else Throw New ApplicationException("Unexpected value in Photo database.  MHNI encountered unexpected MHOD type.")
 
 		Return thisSubImg
 	End Function

@@ -180,13 +180,13 @@ Partial Public Class iOS5PhotoDBParser
          'the 16 bit format means there are two bytes per color. http://itunes.apple.com/au/app/thumbsdb/id452569794?mt=12
          'which means there are 120 * 120 = 14400 colors per image, 28800 bytes for the x & y
          'the final values are 28 off the original 28828 width
-         Dim antialiasBuffer(arraySize - 1) As Byte 'this specifies the arraysize to be == 28828 values
+         Dim thumbBuffer(arraySize - 1) As Byte 'this specifies the arraysize to be == 28828 values
          Dim curCharPointer As Integer = 0, i As Integer = 0
          ' because of the header we have to do this and then read it into the bmp in portions.
-         While reader.Read(antialiasBuffer, 0, arraySize) > 0
+         While reader.Read(thumbBuffer, 0, arraySize) > 0
             'lets try to make a bmp out of this.
             'copy over the pixel information to the bmp
-            Dim tempBmp As Bitmap = bitmapFrom16bppPixels(antialiasBuffer, 120, 120, PixelFormat.Format16bppRgb555)
+            Dim tempBmp As Bitmap = bitmapFrom16bppPixels(thumbBuffer, 120, 120, PixelFormat.Format16bppRgb555)
             ' Keys count up from 0 in file order, so the n-th record becomes the image keyed "n".
             thumbs.Add(i, tempBmp)
             curCharPointer += 28 + arraySize
