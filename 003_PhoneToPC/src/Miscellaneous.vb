@@ -615,9 +615,7 @@ Public Class ArtworkMethods
 
         End If
 
-        Dim ThisPEC_bmp As Bitmap = bitmapFrom16bppPixels(inByte, thisSubData.imageWidth + thisSubData.horizontalPadding, thisSubData.imageHeight + thisSubData.verticalPadding, pixelFormatOfImage)
-
-        Return ThisPEC_bmp
+        Return bitmapFrom16bppPixels(inByte, thisSubData.imageWidth + thisSubData.horizontalPadding, thisSubData.imageHeight + thisSubData.verticalPadding, pixelFormatOfImage)
 
     End Function
 
@@ -653,8 +651,7 @@ Public Class ArtworkMethods
                 ' the Bitmap lives.
                 Dim pngStream As New System.IO.MemoryStream(thumbData)
                 Dim pngStreamReader As New System.IO.StreamReader(pngStream)
-                Dim pngBitmap As Bitmap = New Bitmap(pngStreamReader.BaseStream)
-                Return pngBitmap
+                Return New Bitmap(pngStreamReader.BaseStream)
 
             Else
 
@@ -718,8 +715,7 @@ Public Class ArtworkMethods
 
                     'Select the largest album art image of the matching artwork
                     Dim largestSubImage As PodSubImageData = getLargestSubImage(thisPodArtwork)
-                    Dim finalArtwork As System.Drawing.Bitmap = getArtworkAsBitmap(largestSubImage, thisPod)
-                    Return finalArtwork
+                    Return getArtworkAsBitmap(largestSubImage, thisPod)
 
                 End If
 

@@ -283,8 +283,7 @@ Public Class PhotoDBParser
 	'refer to names from a photo database 2.0 file.
 	Private Function readUTF8MHODstring(ByVal stringLength As Integer) As String
 		Dim stringBytes() As Byte = photoDB_ByteStream.ReadBytes(checkedCount(stringLength))
-		Dim stringUnicode As String = System.Text.Encoding.UTF8.GetString(stringBytes, 0, stringLength)
-		Return stringUnicode
+		Return System.Text.Encoding.UTF8.GetString(stringBytes, 0, stringLength)
 	End Function
 
 	'This function reads/parses the MHLA (list of image albums) header form a photo database file

@@ -209,8 +209,7 @@ Public Class i5PhotoInfo
                     Dim ms As New System.IO.MemoryStream(readBytes)
                     ' The MemoryStream is not closed because a Bitmap built from a stream needs
                     ' that stream for as long as the Bitmap lives.
-                    Dim retImage As Bitmap = New Drawing.Bitmap(ms)
-                    Return retImage
+                    Return New Drawing.Bitmap(ms)
                 End If
             End If
             Return Nothing

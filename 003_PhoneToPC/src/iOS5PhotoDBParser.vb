@@ -289,8 +289,7 @@ Partial Public Class iOS5PhotoDBParser
          Return ""
       Else
          Try
-            Dim result As String = thisObj.ToString
-            Return result
+            Return thisObj.ToString
          Catch ex As Exception
             Return ""
          End Try
@@ -311,8 +310,7 @@ Partial Public Class iOS5PhotoDBParser
          Try
             ' CType applies Visual Basic conversion, so a numeric string converts. A value beyond
             ' Integer range or a non-numeric string throws and yields 0.
-            Dim result As Integer = CType(thisInt, Integer)
-            Return result
+            Return CType(thisInt, Integer)
          Catch ex As Exception
             Return 0
          End Try
@@ -332,8 +330,7 @@ Partial Public Class iOS5PhotoDBParser
       Else
          Try
             ' Same rules at 64 bits, so row ids beyond Integer range survive here.
-            Dim result As Long = CType(thisInt, Long)
-            Return result
+            Return CType(thisInt, Long)
          Catch ex As Exception
             Return 0
          End Try
@@ -346,11 +343,9 @@ Partial Public Class iOS5PhotoDBParser
       Else
          Try
             Dim startDateTime1 As New DateTime(2001, 1, 1, 0, 0, 0, 0)
-            Dim addDateTime As New DateTime
             ' Seconds after the base date built above, so 60 gives one minute past it. A failed
             ' conversion or an out-of-range result returns DateTime.MinValue.
-            addDateTime = startDateTime1.AddSeconds(CType(thisStr, Double))
-            Return addDateTime
+            Return startDateTime1.AddSeconds(CType(thisStr, Double))
          Catch ex As Exception
             Return DateTime.MinValue
          End Try
