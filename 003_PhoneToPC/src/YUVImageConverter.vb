@@ -158,12 +158,12 @@ Public Class YUVImageConverter
                     E = fixValue(CInt((1.164383 * (cVal - 16)) + (1.596027 * (v - 128))))
 
                     'place the three converted bytes into the output array
-                    YUVArrayTemp(CInt(yuvIndex * 3 / 2 + 0)) = CByte(R)
-                    YUVArrayTemp(CInt(yuvIndex * 3 / 2 + 1)) = CByte(G)
-                    YUVArrayTemp(CInt(yuvIndex * 3 / 2 + 2)) = CByte(B)
-                    YUVArrayTemp(CInt(yuvIndex * 3 / 2 + 3)) = CByte(C)
-                    YUVArrayTemp(CInt(yuvIndex * 3 / 2 + 4)) = CByte(D)
-                    YUVArrayTemp(CInt(yuvIndex * 3 / 2 + 5)) = CByte(E)
+                    YUVArrayTemp(CInt(yuvIndex * 3 / 2 + 0)) = R
+                    YUVArrayTemp(CInt(yuvIndex * 3 / 2 + 1)) = G
+                    YUVArrayTemp(CInt(yuvIndex * 3 / 2 + 2)) = B
+                    YUVArrayTemp(CInt(yuvIndex * 3 / 2 + 3)) = C
+                    YUVArrayTemp(CInt(yuvIndex * 3 / 2 + 4)) = D
+                    YUVArrayTemp(CInt(yuvIndex * 3 / 2 + 5)) = E
                 Next
             Next
 
@@ -192,12 +192,12 @@ Public Class YUVImageConverter
                     E = fixValue(CInt((1.164383 * (cVal - 16)) + (1.596027 * (v - 128))))
 
                     'place the three converted bytes into the output array
-                    YUVArrayTemp2(CInt(yuvIndexY * 3 / 2 + 0)) = CByte(R)
-                    YUVArrayTemp2(CInt(yuvIndexY * 3 / 2 + 1)) = CByte(G)
-                    YUVArrayTemp2(CInt(yuvIndexY * 3 / 2 + 2)) = CByte(B)
-                    YUVArrayTemp2(CInt(yuvIndexY * 3 / 2 + 3)) = CByte(C)
-                    YUVArrayTemp2(CInt(yuvIndexY * 3 / 2 + 4)) = CByte(D)
-                    YUVArrayTemp2(CInt(yuvIndexY * 3 / 2 + 5)) = CByte(E)
+                    YUVArrayTemp2(CInt(yuvIndexY * 3 / 2 + 0)) = R
+                    YUVArrayTemp2(CInt(yuvIndexY * 3 / 2 + 1)) = G
+                    YUVArrayTemp2(CInt(yuvIndexY * 3 / 2 + 2)) = B
+                    YUVArrayTemp2(CInt(yuvIndexY * 3 / 2 + 3)) = C
+                    YUVArrayTemp2(CInt(yuvIndexY * 3 / 2 + 4)) = D
+                    YUVArrayTemp2(CInt(yuvIndexY * 3 / 2 + 5)) = E
                 Next
             Next
 
