@@ -31,7 +31,7 @@ Public Class DBScanner
    ''' Occurs when the iTunesDB is finished being processed. Updates are available immediately.
    ''' </summary>
    ''' <remarks></remarks>
-   Public Event iTunesDBPraseComplete()
+   Public Event iTunesDBParseComplete()
 
    ''' <summary>
    ''' Reads the section of the iTunesDB that is a sequence of bytes and converts it to a unicode string
@@ -330,7 +330,7 @@ Public Class DBScanner
    ''' <remarks>Thread in this function executes parseITunesDBThreadStart()</remarks>
    Public Sub parseITunesDB(ByRef thisIPodObj As PodObject)
       ' The worker thread reads the device from this field. A second call before
-      ' iTunesDBPraseComplete fires would switch the device under the running parse.
+      ' iTunesDBParseComplete fires would switch the device under the running parse.
       thisDevice = thisIPodObj
       Dim iTunesDBThread As New System.Threading.Thread(AddressOf parseITunesDBThreadStart)
       ' The worker creates Windows Forms objects and may show a message box, so it gets a
@@ -338,7 +338,7 @@ Public Class DBScanner
       iTunesDBThread.SetApartmentState(Threading.ApartmentState.STA)
       iTunesDBThread.Name = "parseITunesDBThreadStart"
       ' Returns at once; the device's tracks and playlists are filled in only when
-      ' iTunesDBPraseComplete is raised.
+      ' iTunesDBParseComplete is raised.
       iTunesDBThread.Start()
    End Sub
 
@@ -370,16 +370,16 @@ Public Class DBScanner
          itemList = New ListViewGroup
 
          Dim tempString As New String(iTunesDBfile.ReadChars(4))
-         Dim tempInt32 As UInt32 = iTunesDBfile.ReadUInt32
+         Dim dbLenOfHeader As UInt32 = iTunesDBfile.ReadUInt32
          Dim dbFileLength As UInt32 = iTunesDBfile.ReadUInt32
          iTunesDBfile.ReadBytes(8)
          Dim numberOfsections As UInt32 = iTunesDBfile.ReadUInt32
          ' The fixed header fields read above take 24 bytes; the rest of the file header is
          ' skipped.
-         skipBytes(tempInt32 - 24)
+         skipBytes(dbLenOfHeader - 24)
 
          'read through each musicLib section.
-         For sectionNumer As Long = 0 To numberOfsections - 1
+         For sectionNumber As Long = 0 To numberOfsections - 1
             Dim sectionHeader As String = New String(iTunesDBfile.ReadChars(4))
             Dim sectionLenOfHeader As UInt32 = iTunesDBfile.ReadUInt32
             Dim sectionLenOfEntry As UInt32 = iTunesDBfile.ReadUInt32
@@ -391,21 +391,21 @@ Public Class DBScanner
             ' end, so each parser must leave the reader exactly there.
             Select Case sectionType
                Case 1
-                  Dim playlistSectionHeader As String = New String(iTunesDBfile.ReadChars(4))
-                  Dim sectionNumOfTracks As UInt32 = iTunesDBfile.ReadUInt32
+                  Dim trackListHeader As String = New String(iTunesDBfile.ReadChars(4))
+                  Dim trackListLenOfHeader As UInt32 = iTunesDBfile.ReadUInt32
                   Dim sectionTrackCount As UInt32 = iTunesDBfile.ReadUInt32
                   'skip the header
-                  skipBytes(sectionNumOfTracks - 12)
+                  skipBytes(trackListLenOfHeader - 12)
                   ' The second field of the list header is used as its length. After the 12 bytes
                   ' already read, the rest is skipped so the track parser starts at the first
                   ' track record.
                   find_lib_mhits(sectionTrackCount)
                Case 2
                   Dim playlistsection As String = New String(iTunesDBfile.ReadChars(4))
-                  Dim sectionNumOfPlaylists As UInt32 = iTunesDBfile.ReadUInt32
+                  Dim playlistListLenOfHeader As UInt32 = iTunesDBfile.ReadUInt32
                   Dim sectionPlaylistCount As UInt32 = iTunesDBfile.ReadUInt32
                   'skip the header
-                  skipBytes(sectionNumOfPlaylists - 12)
+                  skipBytes(playlistListLenOfHeader - 12)
                   ' Same layout as the track list header, leading into the first playlist record.
                   find_playlists(sectionPlaylistCount)
                Case Else
@@ -425,6 +425,6 @@ Public Class DBScanner
 
       ' Raised on the worker thread, also after a parse error has been reported. Handlers must
       ' check what was filled in and marshal to the UI thread before touching controls.
-      RaiseEvent iTunesDBPraseComplete()
+      RaiseEvent iTunesDBParseComplete()
    End Sub
 End Class

@@ -270,8 +270,8 @@ Public Class ArtworkDBParser
         tempPodImageData.originalDate = epochDate_OriginalDate.AddSeconds(originalDateSeconds)
 
         Dim epochDate_DigitizedDate As New DateTime(1904, 1, 1, 0, 0, 0, 0)
-        Dim digitaizedDateSeconds As UInt32 = photoDB_ByteStream.ReadUInt32
-        tempPodImageData.digitaizedDate = epochDate_DigitizedDate.AddSeconds(digitaizedDateSeconds)
+        Dim digitizedDateSeconds As UInt32 = photoDB_ByteStream.ReadUInt32
+        tempPodImageData.digitizedDate = epochDate_DigitizedDate.AddSeconds(digitizedDateSeconds)
 
         Dim sizeOfOriginalImageInBytes As UInt32 = photoDB_ByteStream.ReadUInt32
         tempPodImageData.sizeOfOriginal = sizeOfOriginalImageInBytes
@@ -371,7 +371,7 @@ Public Class ArtworkDBParser
             readMHOD()
 
         Catch ex As Exception
-            LogViewer.LogEvent(1, "Exception! Unable to parse mhni structure.")
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "Exception! Unable to parse mhni structure.")
         End Try
 
     End Sub
@@ -388,17 +388,17 @@ Public Class ArtworkDBParser
 
         headerIdentifier = photoDB_ByteStream.ReadChars(4)
         headerLength = photoDB_ByteStream.ReadUInt32
-        Dim MHLA_HowAlbumsExist As UInt32 = photoDB_ByteStream.ReadUInt32()
+        Dim MHLA_HowManyAlbumsExist As UInt32 = photoDB_ByteStream.ReadUInt32()
 
         'Jump to the end of the header
-        ReDim thisPod.podArtworkAlbums(MHLA_HowAlbumsExist)
+        ReDim thisPod.podArtworkAlbums(MHLA_HowManyAlbumsExist)
         photoDB_ByteStream.ReadBytes(headerLength - 12)
 
         'Foundation header, ie has to occur and only the mhii's will actually contain the relevant bits
-        For storeFirstDeviceAlbumArtCount As Int64 = 0 To MHLA_HowAlbumsExist - 1
+        For albumCount As Int64 = 0 To MHLA_HowManyAlbumsExist - 1
             tempAlbumInfo = New PodImageAlbum
             readMHBA()
-            thisPod.podArtworkAlbums(storeFirstDeviceAlbumArtCount) = tempAlbumInfo
+            thisPod.podArtworkAlbums(albumCount) = tempAlbumInfo
         Next
 
     End Sub
@@ -510,7 +510,7 @@ Public Class ArtworkDBParser
 
     Public Sub parseAlbumArtThreadStart()
 
-        LogViewer.LogEvent(1, "***Started Album Art DB Parse******")
+        LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "***Started Album Art DB Parse******")
         Try
             Dim strPhotoDbFile As String
 
@@ -566,9 +566,9 @@ Public Class ArtworkDBParser
             End If
 
         Catch ex As Exception
-            LogViewer.LogEvent(1, "artworkParse Issue #2: " & ex.ToString)
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "artworkParse Issue #2: " & ex.ToString)
         End Try
-        LogViewer.LogEvent(1, "***Finished Album Art DB Parse******")
+        LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "***Finished Album Art DB Parse******")
 
         'fire event
         RaiseEvent artworkDBScanComplete()
@@ -615,9 +615,7 @@ Public Class ArtworkMethods
 
         End If
 
-        Dim ThisPEC_bmp As Bitmap = bitmapFrom16bppPixels(inByte, thisSubData.imageWidth + thisSubData.horizontalPadding, thisSubData.imageHeight + thisSubData.verticalPadding, pixelFormatOfImage)
-
-        Return ThisPEC_bmp
+        Return bitmapFrom16bppPixels(inByte, thisSubData.imageWidth + thisSubData.horizontalPadding, thisSubData.imageHeight + thisSubData.verticalPadding, pixelFormatOfImage)
 
     End Function
 
@@ -653,8 +651,7 @@ Public Class ArtworkMethods
                 ' the Bitmap lives.
                 Dim pngStream As New System.IO.MemoryStream(thumbData)
                 Dim pngStreamReader As New System.IO.StreamReader(pngStream)
-                Dim pngBitmap As Bitmap = New Bitmap(pngStreamReader.BaseStream)
-                Return pngBitmap
+                Return New Bitmap(pngStreamReader.BaseStream)
 
             Else
 
@@ -718,8 +715,7 @@ Public Class ArtworkMethods
 
                     'Select the largest album art image of the matching artwork
                     Dim largestSubImage As PodSubImageData = getLargestSubImage(thisPodArtwork)
-                    Dim finalArtwork As System.Drawing.Bitmap = getArtworkAsBitmap(largestSubImage, thisPod)
-                    Return finalArtwork
+                    Return getArtworkAsBitmap(largestSubImage, thisPod)
 
                 End If
 

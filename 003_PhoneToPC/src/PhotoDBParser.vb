@@ -138,7 +138,7 @@ Public Class PhotoDBParser
 		' Dates are stored as unsigned seconds since 1 Jan 1904. For example, 86400 gives 2 Jan
 		' 1904.
 		thisImage.originalDate = New Date(1904, 1, 1, 0, 0, 0, 0).AddSeconds(photoDB_ByteStream.ReadUInt32)
-		thisImage.digitaizedDate = New Date(1904, 1, 1, 0, 0, 0, 0).AddSeconds(photoDB_ByteStream.ReadUInt32)
+		thisImage.digitizedDate = New Date(1904, 1, 1, 0, 0, 0, 0).AddSeconds(photoDB_ByteStream.ReadUInt32)
 		thisImage.sizeOfOriginal = photoDB_ByteStream.ReadUInt32
 		' The fields read above take 52 bytes (4-char tag, six UInt32, one UInt64, five UInt32).
 		' The rest of the declared header is skipped.
@@ -260,10 +260,10 @@ Public Class PhotoDBParser
 		' UInt16, two UInt32).
 		skipBytes(CInt(mhniHeaderLength - 44))
 
-		Dim pdbib As PhotoDbMhodData = readMHOD()
+		Dim mhodData As PhotoDbMhodData = readMHOD()
 		' An MHNI must be followed by a string MHOD holding its file reference. Any other type
 		' throws, and the whole parse stops in the caller's Catch.
-		If pdbib.mhodTypeIsStringData Then thisSubImg.dataString = pdbib.strVal Else Throw New ApplicationException("Unexpected value in Photo database.  MHNI encountered unexpected MHOD type.")
+		If mhodData.mhodTypeIsStringData Then thisSubImg.dataString = mhodData.strVal Else Throw New ApplicationException("Unexpected value in Photo database.  MHNI encountered unexpected MHOD type.")
 
 		Return thisSubImg
 	End Function
@@ -283,8 +283,7 @@ Public Class PhotoDBParser
 	'refer to names from a photo database 2.0 file.
 	Private Function readUTF8MHODstring(ByVal stringLength As Integer) As String
 		Dim stringBytes() As Byte = photoDB_ByteStream.ReadBytes(checkedCount(stringLength))
-		Dim stringUnicode As String = System.Text.Encoding.UTF8.GetString(stringBytes, 0, stringLength)
-		Return stringUnicode
+		Return System.Text.Encoding.UTF8.GetString(stringBytes, 0, stringLength)
 	End Function
 
 	'This function reads/parses the MHLA (list of image albums) header form a photo database file

@@ -23,7 +23,7 @@ Public Class PodArtwork
     Public idNum As Int32
     Public rating As Int32
     Public originalDate As DateTime
-    Public digitaizedDate As DateTime
+    Public digitizedDate As DateTime
     Public sizeOfOriginal As UInt32
     Public subDatas() As PodSubImageData
     Public songID As Int64
@@ -63,7 +63,7 @@ Public Class PodSubImageData
     ''' 32-bit ones included, falls back to 2. A 100x100 Format24bppRgb image takes 100*100*3 =
     ''' 30000 bytes.
     ''' </summary>
-    Public Shared Function pixelsForPixelFormat(pf As System.Drawing.Imaging.PixelFormat) As Integer
+    Public Shared Function bytesPerPixelForPixelFormat(pf As System.Drawing.Imaging.PixelFormat) As Integer
         Select Case pf
             Case System.Drawing.Imaging.PixelFormat.Format16bppArgb1555, _
                  System.Drawing.Imaging.PixelFormat.Format16bppRgb565, _
@@ -120,7 +120,7 @@ Public Class ITunesPlaylist
     Public ITunesTrackIDs As New ArrayList()
     Public Name As String
     Public isSmartPlaylist As Boolean = False
-    Public PersisentID As String = ""
+    Public PersistentID As String = ""
     Public isMaster As Boolean = False
     Public isNewPlaylist As Boolean = False
 
@@ -157,7 +157,7 @@ Public Class iTunesTrack
     Public isProtected As Boolean = False
     Public isPurchased As Boolean = False
     Public sortAlbumArtist As String
-    Public sortArtst As String
+    Public sortArtist As String
     Public sortName As String
     Public year As String = ""
     Public trackID As Int32 = 0
@@ -209,8 +209,7 @@ Public Class i5PhotoInfo
                     Dim ms As New System.IO.MemoryStream(readBytes)
                     ' The MemoryStream is not closed because a Bitmap built from a stream needs
                     ' that stream for as long as the Bitmap lives.
-                    Dim retImage As Bitmap = New Drawing.Bitmap(ms)
-                    Return retImage
+                    Return New Drawing.Bitmap(ms)
                 End If
             End If
             Return Nothing

@@ -12,7 +12,7 @@ Public Class PodImageData
     Public idNum As Integer
     Public rating As Integer
     Public originalDate As DateTime
-    Public digitaizedDate As DateTime
+    Public digitizedDate As DateTime
     Public sizeOfOriginal As UInt32
     Public subDatas() As PodSubImageData
     Public listviewIndex As Integer
@@ -198,7 +198,7 @@ Public Class PodImageData
                 Return smallImg
             Catch ex As Exception
                 ' Errors are logged and the method falls through to the database sub-images.
-                LogViewer.LogEvent(4, ex.ToString)
+                LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, ex.ToString)
             End Try
         End If
 
@@ -283,15 +283,15 @@ Public Class PodImageData
         Dim bmpData As System.Drawing.Imaging.BitmapData = bmp.LockBits(bmpRect, Imaging.ImageLockMode.ReadWrite, pformat)
 
         Dim sourceImageLength As ULong = CULng(iThumbData.Length)
-        Dim pixelWidth As Integer = PodSubImageData.pixelsForPixelFormat(pformat)
+        Dim bytesPerPixel As Integer = PodSubImageData.bytesPerPixelForPixelFormat(pformat)
 
         ' The copy is capped so it never exceeds the bitmap size. For example, 120×90 at 2
         ' gives at most 21,600 bytes even if more data came back.
-        sourceImageLength = CULng(Math.Min(CInt(bmpRect.Height * bmpRect.Width * pixelWidth), iThumbData.Length))
+        sourceImageLength = CULng(Math.Min(bmpRect.Height * bmpRect.Width * bytesPerPixel, iThumbData.Length))
         Try
             Marshal.Copy(iThumbData, 0, bmpData.Scan0, CInt(sourceImageLength))
         Catch ex As Exception
-            LogViewer.LogEvent(4, "Error! Unable to load image.")
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, "Error! Unable to load image.")
             ' Unlock before returning so the bitmap is not left locked.
             bmp.UnlockBits(bmpData)
             'If it fails, something is really wrong...
