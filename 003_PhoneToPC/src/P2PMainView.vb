@@ -115,7 +115,7 @@ Public Class P2PMainView
             Me.MenuStrip1.Items.Remove(Me.RegisterPodToPCToolStripMenuItem)
         End If
 
-        MPCrashReporter.LogViewer.LogEvent(0, "Is Registered = " + My.Settings.isRegistered.ToString())
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Is Registered = " + My.Settings.isRegistered.ToString())
 
         GlobalVars.globalSummaryTabHandler.updateHardDiskCapacityInfo()
 

@@ -14,12 +14,12 @@ Public Class ParseAndLoadDevice
 
 
     Public Sub startParseThread()
-        MPCrashReporter.LogViewer.LogEvent(1, "parse thread started")
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "parse thread started")
         If thisDevice.isIPhone Then
             thisDevice.DeviceName = thisDevice.iphoneObject.deviceName
-            MPCrashReporter.LogViewer.LogEvent(1, "device name set")
+            MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "device name set")
         End If
-        MPCrashReporter.LogViewer.LogEvent(1, "music DB parse starting")
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "music DB parse starting")
         If thisDevice.MediaDatabaseType = P2PDATABASETYPE.P2PDATABASETYPE_MediaLibrarySqlite Then
             ios5MediaLibraryParser = New P2PiOS5MediaLibraryParser()
             ios5MediaLibraryParser.initSQLite3Parser(thisDevice)
@@ -30,7 +30,7 @@ Public Class ParseAndLoadDevice
             itunesDBParser = New DBScanner()
             itunesDBParser.parseITunesDB(thisDevice)
         End If
-        MPCrashReporter.LogViewer.LogEvent(1, "music DB parse finished")
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "music DB parse finished")
 
         ' No artwork database is parsed for media library sqlite devices, so their artwork slot is
         ' counted at once below.

@@ -180,10 +180,10 @@ Public Class TransferSongs
 
             ' Copy the file form the PodObject to the PC.
             If ipodSourceDevice.isIPhone Then
-                LogEvent(4, "copying from iPhone@: " & currentTrack.FileSource.Replace(":", "/") & " ::: to: " & destinationPathFileName)
+                LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, "copying from iPhone@: " & currentTrack.FileSource.Replace(":", "/") & " ::: to: " & destinationPathFileName)
                 ' A failed device copy returns False and counts in failedTransfers.
                 If Not ipodSourceDevice.iphoneObject.CopyFromDeviceToComputer(currentTrack.FileSource, destinationPathFileName, "com.apple.afc") Then
-                    LogEvent(4, "file not copied from iphone")
+                    LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, "file not copied from iphone")
                     failedTransfers += 1
                     Return False
                 End If
@@ -191,7 +191,7 @@ Public Class TransferSongs
                 ' Device paths use ":" or "/" as separators. The leading "\" is trimmed because
                 ' Path.Combine would drop the drive root if the second part were rooted.
                 trackSourcePathFilename = Path.Combine(ipodSourceDevice.driveInfo.RootDirectory.ToString, (currentTrack.FileSource.Replace(":", "\").Replace("/", "\")).TrimStart("\"))
-                LogEvent(4, "copying from iPod@: " & trackSourcePathFilename & " ::: to: " & destinationPathFileName)
+                LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, "copying from iPod@: " & trackSourcePathFilename & " ::: to: " & destinationPathFileName)
                 ' Ignore stops asking for this track, a DialogResult of None stops asking for the
                 ' rest of the transfer, and any other answer checks the file again. If the file is
                 ' still missing, File.Copy throws and the track fails below.
@@ -218,7 +218,7 @@ Public Class TransferSongs
             End If
 
         Catch ex As Exception
-            LogEvent(4, "!!copyFromPod failed!! from: " & currentTrack.FileSource & " to " & destinationPathFileName & "!!ex: " & ex.ToString)
+            LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, "!!copyFromPod failed!! from: " & currentTrack.FileSource & " to " & destinationPathFileName & "!!ex: " & ex.ToString)
             failedTransfers += 1
             Return False
         End Try
@@ -306,7 +306,7 @@ Public Class TransferSongs
 
             targetPlaylist.AddTrack(thisPodTrack.iiTrack)
         Catch ex As Exception
-            LogEvent(4, "This track has not been added to a playlist: " & thisPodTrack.Name)
+            LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, "This track has not been added to a playlist: " & thisPodTrack.Name)
             Return False
         End Try
         Return True
@@ -332,7 +332,7 @@ Public Class TransferSongs
 
             ' Bug #110 spin wheel fix.
             If status Is Nothing Then
-                LogEvent(4, "There was a problem adding this track to the iTunes library: " & thisPodTrack.Name)
+                LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, "There was a problem adding this track to the iTunes library: " & thisPodTrack.Name)
                 Return False
             End If
 
@@ -364,7 +364,7 @@ Public Class TransferSongs
             End If
 
         Catch ex As Exception
-            LogEvent(4, "Exception adding track to iTunes!! " & ex.ToString)
+            LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, "Exception adding track to iTunes!! " & ex.ToString)
         End Try
 
         Return False
@@ -427,7 +427,7 @@ Public Class TransferSongs
         Catch ex As Exception
             ' Try again.
             Thread.Sleep(100)
-            LogEvent(4, "Retrying metadata update for " & thisPodTrack.Name)
+            LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, "Retrying metadata update for " & thisPodTrack.Name)
             ' Each retry rewrites every field from the start, waiting 100 ms first. After 20
             ' failures the tags are left as they are and artwork is still tried.
             thisPodTrack.retryCount += 1
@@ -473,7 +473,7 @@ Public Class TransferSongs
             ' Cancel is seen only between tracks; a track that has started finishes copy, import
             ' and playlist steps.
             If DLG_TransferStatus.transferIsCancelled Then
-                LogEvent(4, "Transferring cancelled")
+                LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, "Transferring cancelled")
                 Exit For
             End If
 
@@ -486,9 +486,9 @@ Public Class TransferSongs
             RaiseEvent CurrentListIndexChanged()
 
             If Not podTrack.isAlreadyOnPC Then
-                LogEvent(4, "Copying... " & podTrack.Name)
+                LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, "Copying... " & podTrack.Name)
                 If CopySong(podTrack, targetDevice) Then
-                    LogEvent(4, "TRANSFER SUCCESS: " & successfulTransfers.ToString())
+                    LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, "TRANSFER SUCCESS: " & successfulTransfers.ToString())
                 End If
             End If
 
@@ -504,7 +504,7 @@ Public Class TransferSongs
                     ' A failed import clears isAlreadyOnPC, so a later transfer copies the song
                     ' again.
                     podTrack.isAlreadyOnPC = addPodTrackToItunes(podTrack, targetDevice)
-                    LogEvent(4, "Importing... " & podTrack.Name)
+                    LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Critical, "Importing... " & podTrack.Name)
                 End If
 
             End If
@@ -583,7 +583,7 @@ Public Class TransferSongs
         Dim isRegistered As String = My.Settings.registrationKey
         ' Only whether a key is present is logged, never the key itself.
         If isRegistered Is Nothing Then isRegistered = ""
-        LogEvent(1, "Beginning song transfer!" + vbCrLf +
+        LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "Beginning song transfer!" + vbCrLf +
                     "  CreatePlaylist=" + (My.Settings.shouldAddTracksToPlaylistsInItunes).ToString + vbCrLf +
                     "  isRegistered=" + (isRegistered <> "").ToString + vbCrLf +
                     "  isAutoTransfer=" + isAutoTransfer.ToString)

@@ -55,7 +55,7 @@ Namespace Global.MPUpdater
                     If Version.TryParse(newest, Nothing) Then Return newest
                 End Using
             Catch ex As Exception
-                LogViewer.LogEvent(1, "Update check failed: " & ex.Message)
+                LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "Update check failed: " & ex.Message)
             End Try
             Return Nothing
         End Function

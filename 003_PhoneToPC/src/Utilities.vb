@@ -77,9 +77,9 @@ Public Class Utilities
     If My.Settings.iTunesMusicLibraryXMLpath = "" And Not GlobalVars.iTApp Is Nothing Then
       Try
         My.Settings.iTunesMusicLibraryXMLpath = GlobalVars.iTApp.LibraryXMLPath
-        LogViewer.LogEvent(1, "iTunes indicates that a library file exists at the following path: " & GlobalVars.iTApp.LibraryXMLPath)
+        LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "iTunes indicates that a library file exists at the following path: " & GlobalVars.iTApp.LibraryXMLPath)
       Catch ex As Exception
-        LogViewer.LogEvent(1, "Failed to load iTunes Music Library.xml: " & ex.ToString)
+        LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "Failed to load iTunes Music Library.xml: " & ex.ToString)
       End Try
     End If
 

@@ -119,10 +119,10 @@ Public Class ConnectedDeviceHandler
     Public Sub parseAndLoadNewDevice(ByRef thisDevice As PodObject)
         BusyStatusIconHandler.startBusyStatusIndicatorWithText(My.Resources.LocalizedResources.txtBusyStatusLoadingIPodDatabases)
         Dim deviceLoader As New ParseAndLoadDevice
-        MPCrashReporter.LogViewer.LogEvent(1, "initializing parse thread")
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "initializing parse thread")
         deviceLoader.thisDevice = thisDevice
         Dim parseThread As New Thread(AddressOf deviceLoader.startParseThread)
-        MPCrashReporter.LogViewer.LogEvent(1, "starting parse thread")
+        MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "starting parse thread")
         parseThread.IsBackground = True
         parseThread.Start()
     End Sub
@@ -169,7 +169,7 @@ Public Class ConnectedDeviceHandler
                 End If
             Catch ex As Exception
                 MsgBox(String.Format(My.Resources.LocalizedResources.txtConnectedDeviceErrorLoadingConnectedDevice, ex.ToString))
-                LogViewer.LogEvent(0, "Error refreshing device list: " & ex.ToString)
+                LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "Error refreshing device list: " & ex.ToString)
             End Try
         End If
     End Sub
@@ -178,7 +178,7 @@ Public Class ConnectedDeviceHandler
     Public Sub iPodHasBeenDisconnected()
         Dim theDisconnectedDevice As PodObject = cmbxConnectedDevices.SelectedItem.tag
 
-        LogViewer.LogEvent(0, "iPodHasBeenDisconnected")
+        LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Info, "iPodHasBeenDisconnected")
 
         If connectedDevices.Count = 0 Then
             P2PMainView.commonInstance.P2PSummaryView1.btn_AutoTransfer.Enabled = False

@@ -27,7 +27,7 @@ Public Class iPhoneImporter
             ' Kilobytes on both sides, so maxMBSize 5 allows 5120 KB. And does not short-circuit,
             ' so FileSize is queried even when maxMBSize is 0, and a throw there returns Nothing.
             If maxMBSize > 0 And (iphoneDevice.FileSize(sourceOnPhone, "com.apple.afc") / 1024) > (maxMBSize * 1024) Then
-                MPCrashReporter.LogViewer.LogEvent(2, "Unable to load " & sourceOnPhone & ". Size = " & (iphoneDevice.FileSize(sourceOnPhone, "com.apple.afc") / 1024) & " MB")
+                MPCrashReporter.LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Warning, "Unable to load " & sourceOnPhone & ". Size = " & (iphoneDevice.FileSize(sourceOnPhone, "com.apple.afc") / 1024) & " MB")
                 Return Nothing
             End If
         Catch ex As Exception

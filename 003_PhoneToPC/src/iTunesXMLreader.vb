@@ -117,7 +117,7 @@ Public Class iTunesXMLreader
             While ((Not IO.File.Exists(xmlFilePath)) And secondsTried < 10)
                 System.Threading.Thread.Sleep(100)
                 secondsTried += 1
-                LogViewer.LogEvent(2, "looking for " & xmlFilePath & "...")
+                LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Warning, "looking for " & xmlFilePath & "...")
             End While
 
             If Not IO.File.Exists(xmlFilePath) Then
@@ -134,7 +134,7 @@ Public Class iTunesXMLreader
             readerSettings.ValidationType = Xml.ValidationType.None
             readerSettings.XmlResolver = Nothing
             Dim xmlReader As Xml.XmlReader = Xml.XmlReader.Create(objBrowse, readerSettings)
-            LogViewer.LogEvent(2, "Phone to PC has located the iTunes library file:" & xmlFilePath)
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Warning, "Phone to PC has located the iTunes library file:" & xmlFilePath)
             ' Starting the load at the plist element makes ChildNodes(0) below the plist element
             ' rather than the declaration or DOCTYPE.
             xmlReader.ReadToFollowing("plist")
@@ -149,7 +149,7 @@ Public Class iTunesXMLreader
 
         Catch ex As Exception
             Dim errStr As String = String.Format(My.Resources.LocalizedResources.txtITunesXMLReaderErrorParsingMessage, ex.ToString())
-            LogViewer.LogEvent(1, errStr)
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, errStr)
             MsgBox(errStr)
             Return Nothing
         Finally
@@ -163,13 +163,13 @@ Public Class iTunesXMLreader
     ''' it is logged and returned as Nothing without a message box.
     ''' </summary>
     Public Shared Function loadITunesMusicLibrary(ByVal iTunesMusicLibXMLPath As String) As Dictionary(Of String, Object)
-        LogViewer.LogEvent(1, "***Started iTunes Library XML DB Parse******")
+        LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "***Started iTunes Library XML DB Parse******")
         SplashScreen1.SplashScreenTextUpdate(My.Resources.LocalizedResources.txtSplashTextParsingItunesMusicLibrary)
         If (iTunesMusicLibXMLPath) Is Nothing Then Return Nothing
         Try
             Dim itunesLibRead As Dictionary(Of String, Object) = parseXMLFile(iTunesMusicLibXMLPath)
             If itunesLibRead Is Nothing Then
-                LogViewer.LogEvent(1, "***Finished iTunes Library XML DB Parse******")
+                LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "***Finished iTunes Library XML DB Parse******")
                 MsgBox(My.Resources.LocalizedResources.txtITunesXMLReaderCantFindLibraryFiles)
                 Return Nothing
             End If
@@ -188,12 +188,12 @@ Public Class iTunesXMLreader
             If (My.Settings.destinationSavePath = "") Then
                 My.Settings.destinationSavePath = getURLDecodeOfString(itunesLibRead("Music Folder")).Replace("\\localhost\", "")
             End If
-            LogViewer.LogEvent(1, "***Finished (successfully) iTunes Library XML DB Parse******")
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "***Finished (successfully) iTunes Library XML DB Parse******")
             Return itunesLibRead
         Catch e As Exception
-            LogViewer.LogEvent(1, "Exception in loadITunesMusicLibrary: " & e.ToString())
-            LogViewer.LogEvent(1, "Phone to PC was unable to load your music library at the following path: " & iTunesMusicLibXMLPath)
-            LogViewer.LogEvent(1, "***Finished iTunes Library XML DB Parse******")
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "Exception in loadITunesMusicLibrary: " & e.ToString())
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "Phone to PC was unable to load your music library at the following path: " & iTunesMusicLibXMLPath)
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "***Finished iTunes Library XML DB Parse******")
             Return Nothing
         End Try
     End Function
@@ -215,11 +215,11 @@ Public Class iTunesXMLreader
         Dim sanityCheckCopyVal As Dictionary(Of String, Object)
         Dim localValsStruc As ipodVSitunesValues
         Dim splashScreenString As String = My.Resources.LocalizedResources.txtSplashTextMatchingTracksOnDeviceToITunes
-        LogViewer.LogEvent(1, splashScreenString)
+        LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, splashScreenString)
         SplashScreen1.SplashScreenTextUpdate(splashScreenString)
 
         If ((GlobalVars.itunesMusicLibraryXMLParsed Is Nothing) = True) Or ipodDevice Is Nothing Then
-            LogViewer.LogEvent(1, "iTunes XML Music Library parse failed")
+            LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "iTunes XML Music Library parse failed")
             Return
         End If
         localValsStruc = New ipodVSitunesValues
@@ -277,7 +277,7 @@ Public Class iTunesXMLreader
             ' written either way.
             GlobalVars.globalSummaryTabHandler.updateIPODvsITUNESvalues(localValsStruc)
         End If
-        LogViewer.LogEvent(1, "iTunes XML Library Parse succeeded")
+        LogViewer.LogEvent(LogViewer.P2PSEVERITY.P2PSEVERITY_Debug, "iTunes XML Library Parse succeeded")
     End Sub
 
 End Class 'end class
