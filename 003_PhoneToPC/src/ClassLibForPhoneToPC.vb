@@ -104,9 +104,9 @@ Public Class FileSystemWatcher
 
 
                 IO.File.Delete(e.FullPath)
-                If podToPCCommands(0) = "IPHONE BACKUP FILE COPY LIST" Then
+                If podToPCCommands(0) = DeviceBackups.DragDropFileHeader Then
                     DeviceBackups.commonInstance.ReadDragDropFile(e.FullPath, podToPCCommands)
-                ElseIf podToPCCommands(0) = "VOICEMAIL BACKUP FILE COPY LIST" Then
+                ElseIf podToPCCommands(0) = VoicemailBackupExplorer.DragDropFileHeader Then
                     VoicemailBackupExplorer.commonInstance.ReadDragDropFile(e.FullPath, podToPCCommands)
                 Else
                     targetDirForTransferFromIPhoneToPC = phoneToPCTargetDir

@@ -649,7 +649,7 @@ Public Class DeviceBackups
 
 
         Dim theseFiles As New List(Of String)
-        ' The header text is the same as DragDropFileHeader. Each file then adds two CrLf-ended
+        ' After the header, each file adds two CrLf-ended
         ' lines, source first and relative name second, matching ReadDragDropFile's i and i + 1.
         Dim copyFileLines As String = DragDropFileHeader & ControlChars.CrLf
 

@@ -120,7 +120,7 @@ Public Class SafariBackupExplorer
                     newHistory.title = newHistory.url
                 End If
                 If lastVisitedIndex >= 0 Then
-                    newHistory.lastVisitedDate = SQLiteDBParser.polishSQLDate(dictItem.Items(lastVisitedIndex))
+                    newHistory.lastVisitedDate = sqliteDBParser.polishSQLDate(dictItem.Items(lastVisitedIndex))
                 End If
                 If visitCountIndex >= 0 Then
                     newHistory.visitCount = dictItem.Items(visitCountIndex)
@@ -231,12 +231,12 @@ Public Class SafariBackupExplorer
         End If
 
         Dim bmConnect As SQLiteConnection = Nothing
-        Dim reader As SQLiteDataReader = SQLiteDBParser.loadSQLiteReader(bookmarksDBPath, "bookmarks", bmConnect)
+        Dim reader As SQLiteDataReader = sqliteDBParser.loadSQLiteReader(bookmarksDBPath, "bookmarks", bmConnect)
 
         Dim rootDirectoryBookmarks As BookmarkObject = Nothing
         Try
             While reader.Read
-                Dim titleStr As String = SQLiteDBParser.polishSQLStr(reader.Item("title"))
+                Dim titleStr As String = sqliteDBParser.polishSQLStr(reader.Item("title"))
                 ' True marks a folder. Only non-folders get a URL, which is what later keeps folders
                 ' out of the grid.
                 Dim bkmkObjType As Boolean = reader.Item("type")
@@ -245,7 +245,7 @@ Public Class SafariBackupExplorer
                                                             reader.Item("id"))
                 If Not bkmkObjType Then
                     ' This is a bookmark object, thus we need to get the url
-                    newBookmarkObject._url = SQLiteDBParser.polishSQLStr(reader.Item("url"))
+                    newBookmarkObject._url = sqliteDBParser.polishSQLStr(reader.Item("url"))
                 End If
                 Dim bookmarkParentRowId As Object = reader.Item("parent")
 
